@@ -1,0 +1,6 @@
+Namespace Finestre
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+End Class
+End Namespace

@@ -1,0 +1,18 @@
+Namespace Controlli
+Public Class IconImageList
+    Inherits ImageListBase
+    Public Sub New()
+        MyBase.New()
+    End Sub
+    Protected Overloads Overrides Sub Initialize()
+        ' Small 16×16 32-bit icons. The keys match IconImageList32, so either size serves.
+        ImageList.ImageSize = New System.Drawing.Size(16, 16)
+        ImageList.ColorDepth = ColorDepth.Depth32Bit
+        ImageList.TransparentColor = Color.Transparent
+        For Each kIcon As ImageListCommon.KeyIcon In ImageListCommon.GetImageList
+            AddIcon(kIcon.Key, kIcon.Icon)
+        Next
+    End Sub
+
+End Class
+End Namespace

@@ -1,0 +1,5 @@
+Namespace Finestre
+Friend Partial Class frmByPass
+
+End Class
+End Namespace

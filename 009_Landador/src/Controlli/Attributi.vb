@@ -1,0 +1,5 @@
+Namespace Controlli
+
+
+
+End Namespace
