@@ -5,7 +5,7 @@ Public Class AlreadyRunningException
     Sub New()
         ' The message text is taken from TestiDLL rather than written here, so wording changes
         ' belong there.
-        MyBase.New(Landador.Risorse.TestiDLL.AlreadyRunningExceptionText)
+        MyBase.New(Landador.Testi.TestiDLL.AlreadyRunningExceptionText)
     End Sub
 End Class
 

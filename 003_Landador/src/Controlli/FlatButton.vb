@@ -15,7 +15,7 @@ Namespace Controlli
     Public Class FlatButton
         Inherits System.Windows.Forms.Button
 
-        Private mBackColor As Drawing.Color
+        Private mBackColor As System.Drawing.Color
         Private mFocus As Boolean
         Private mMouseEntered As Boolean
 
@@ -23,7 +23,7 @@ Namespace Controlli
         ''' Changing this or the other state colours does not touch BackColor; a new value shows
         ''' only at the next focus or mouse change.
         ''' </summary>
-        Private mHighlightColor As Drawing.Color
+        Private mHighlightColor As System.Drawing.Color
         <System.ComponentModel.Category("Appearance")>
         <System.ComponentModel.Description("BackColor for the button when it has the focus.")>
         <System.ComponentModel.DefaultValue(GetType(Color), "Gainsboro")>
@@ -36,7 +36,7 @@ Namespace Controlli
             End Set
         End Property
 
-        Private mHoverColor As Drawing.Color
+        Private mHoverColor As System.Drawing.Color
         <System.ComponentModel.Category("Appearance")>
         <System.ComponentModel.Description("BackColor for the button when the mouse is hovering over it.")>
         <System.ComponentModel.DefaultValue(GetType(Color), "Silver")>
@@ -49,7 +49,7 @@ Namespace Controlli
             End Set
         End Property
 
-        Private mHighlightHover As Drawing.Color
+        Private mHighlightHover As System.Drawing.Color
         <System.ComponentModel.Category("Appearance")>
         <System.ComponentModel.Description("BackColor for the button when it has the focus and the mouse is hovering over it.")>
         <System.ComponentModel.DefaultValue(GetType(Color), "DarkGray")>
@@ -169,7 +169,7 @@ Namespace Controlli
             If Me.Enabled Then
                 br = New SolidBrush(Me.ForeColor)
             Else
-                br = New SolidBrush(Drawing.SystemColors.ControlDark)
+                br = New SolidBrush(System.Drawing.SystemColors.ControlDark)
             End If
 
             ' (2.5) Disegno il testo.

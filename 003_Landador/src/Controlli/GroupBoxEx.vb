@@ -19,7 +19,7 @@ Namespace Controlli
 
         'Tecnica utilizzata: https://www.codeproject.com/Articles/18342/Custom-GroupBox-C
 
-        Private mBorderColor As Drawing.Color = SystemColors.ControlDark
+        Private mBorderColor As System.Drawing.Color = SystemColors.ControlDark
         <Description("The border color.")>
         <DefaultValue(GetType(Color), "ControlDark")>
         <Category("Appearance")>
@@ -41,7 +41,7 @@ Namespace Controlli
         End Property
 
 
-        Private mBorderColorLight As Drawing.Color = Color.Transparent
+        Private mBorderColorLight As System.Drawing.Color = Color.Transparent
         <Description("Colour of second border for decoration purposes.")>
         <DefaultValue(GetType(Color), "Transparent")>
         <Category("Appearance")>

@@ -459,16 +459,16 @@ Public Class ChannelSerial
                             error2 = True
                         Else
                             Do
-                                ' OK means complete. Pending means drain until the line is quiet.
-                                ' NewResponse means wait for more bytes and check again. Any other
+                                ' MessageComplete means complete. Wait means drain until the line is quiet.
+                                ' FewBytes means wait for more bytes and check again. Any other
                                 ' value is the expected total length.
                                 Dim result As Integer = mCheckIncomingData(mDataBuffer)
                                 Select Case result
-                                    Case CheckIncomingDataResult.OK
+                                    Case CheckIncomingDataResult.MessageComplete
                                         error1 = True
-                                    Case CheckIncomingDataResult.Pending
+                                    Case CheckIncomingDataResult.Wait
                                         error2 = True
-                                    Case CheckIncomingDataResult.NewResponse
+                                    Case CheckIncomingDataResult.FewBytes
                                         StartTimeout(mReadTotalTimeoutConstant)
                                         Do
                                             If disposo Then
@@ -489,7 +489,7 @@ Public Class ChannelSerial
                                     Case Else
                                         resLen = result
                                 End Select
-                                If result <> CheckIncomingDataResult.NewResponse Then
+                                If result <> CheckIncomingDataResult.FewBytes Then
                                     Exit Do
                                 End If
                             Loop Until error1

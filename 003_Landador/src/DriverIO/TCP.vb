@@ -218,6 +218,13 @@ Public Class TCP
 
     End Function
 
+    Private Shared Function SendErrorPrefix() As String
+        Return "TCP send: "
+    End Function
+
+    Private Shared Function ConnectErrorPrefix() As String
+        Return "TCP connect: "
+    End Function
 End Class
 
 End Namespace

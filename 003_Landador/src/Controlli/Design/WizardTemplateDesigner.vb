@@ -221,7 +221,7 @@ Public Class WizardTemplateDesigner
 
     'Show about
     Protected Sub OnShowAbout(ByVal sender As Object, ByVal e As EventArgs)
-        Dim abt As New Forms.frmAbout
+        Dim abt As New Finestre.frmAbout
         abt.ShowDialog()
         ' A form shown with ShowDialog is not disposed on close, so it is disposed here.
         abt.Dispose()
