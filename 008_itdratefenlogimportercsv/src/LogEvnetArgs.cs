@@ -2,7 +2,6 @@ using System;
 
 namespace it.dratefen.logimporter.csv
 {
-    public enum LogLevel { Info, Error, Debug }
 
 
     public class LogEventArgs : EventArgs

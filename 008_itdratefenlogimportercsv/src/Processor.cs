@@ -44,7 +44,7 @@ namespace it.dratefen.logimporter.csv
             this.config = config;
             this.config.Status = ConfigurationStatus.PAUSE;
 
-            if (config.Source.Type == ConfigurationSource.LocalFolder)
+            if (config.Source.Type == ConfigurationSource.DIRCTORY)
             {
                 this.input = new Drivers.Input.LoacalPath();
             }

@@ -161,7 +161,7 @@ namespace it.dratefen.logimporter.csv.Drivers.Output
             }
             catch (SQLiteException sqe)
             {
-                if (sqe.ErrorCode == SQLiteErrorCode.Constraint)
+                if (sqe.ResultCode == SQLiteErrorCode.Constraint)
                 {
                     Logger.Info("DUPLICATE TIMESTAMP SKIP");
                 }
