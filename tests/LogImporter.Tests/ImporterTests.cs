@@ -1,0 +1,165 @@
+using it.dratefen.logimporter;
+using it.dratefen.logimporter.csv;
+using it.dratefen.logimporter.csv.Models;
+using it.dratefen.updater;
+using System;
+using System.Collections.Concurrent;
+using System.Data.SQLite;
+using System.Diagnostics;
+using System.IO;
+using System.Linq;
+using System.Net;
+using System.Net.Sockets;
+using System.Text;
+using System.Threading;
+using Xunit;
+
+public class ImporterTests : IDisposable
+{
+    const string LogName = "dev1_log20240102100000.csv";
+    const string Log = "INDEX;TIME;T1;P1\n1;2024-01-02 10:00:00;21;FAIL\n2;2024-01-02 10:01:00;22;3\n3;2024-01-02 10:02:00;UNKNOW;4\n";
+
+    readonly string root = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName;
+    string Destination => Directory.CreateDirectory(Path.Combine(root, "out")).FullName;
+    Processor processor;
+
+    public void Dispose()
+    {
+        processor?.Exit(true);
+        Directory.Delete(root, true);
+    }
+
+    // A log written a minute ago: the importer skips files younger than its poll delay.
+    static void WriteLog(string folder, string name, string text)
+    {
+        string file = Path.Combine(Directory.CreateDirectory(folder).FullName, name);
+        File.WriteAllText(file, text);
+        File.SetLastWriteTime(file, DateTime.Now.AddMinutes(-1));
+    }
+
+    // Saves the configuration, loads it back and starts the importer as the App does.
+    void Start(Source source)
+    {
+        string project = Path.Combine(root, "project.json");
+        new Configuration { Source = source, Destination = Destination, PollDelay = 200, LogToFile = false }.SaveToFile(project);
+        processor = Launcher.Start(project);
+    }
+
+    static void WaitFor(Func<bool> done)
+    {
+        Stopwatch watch = Stopwatch.StartNew();
+        while (!done())
+        {
+            Assert.True(watch.Elapsed < TimeSpan.FromSeconds(40), "timed out");
+            Thread.Sleep(100);
+        }
+    }
+
+    static int FreePort()
+    {
+        TcpListener listener = new TcpListener(IPAddress.Loopback, 0);
+        listener.Start();
+        int port = ((IPEndPoint)listener.LocalEndpoint).Port;
+        listener.Stop();
+        return port;
+    }
+
+    // Waits for the source in bkp/, then reads the device's database.
+    void AssertImported()
+    {
+        WaitFor(() => Directory.GetFiles(Destination, LogName, SearchOption.AllDirectories).Any(f => f.Contains("bkp")));
+        using (SQLiteConnection db = new SQLiteConnection("Data Source=" + Path.Combine(Destination, "dev1_0.sqlite")))
+        {
+            db.Open();
+            SQLiteDataReader rows = new SQLiteCommand("SELECT T1, P1, T1_Max FROM DataTable0 ORDER BY TimeStamp", db).ExecuteReader();
+            string values = "";
+            while (rows.Read())
+                values += string.Format("{0} {1} {2};", rows[0], rows[1], rows[2]);
+            Assert.Equal("21 0 21;22 3 22;-130 4 -130;", values);
+            Assert.Equal(60, new SQLiteCommand("SELECT SamplingTime FROM Channels WHERE Name='P1'", db).ExecuteScalar());
+        }
+    }
+
+    [Fact]
+    public void ImportsLocalFolder()
+    {
+        WriteLog(Path.Combine(root, "in"), LogName, Log);
+        Start(new Source { Type = ConfigurationSource.DIRCTORY, Path = Path.Combine(root, "in") });
+        AssertImported();
+        Assert.Empty(Directory.GetFiles(Path.Combine(root, "in")));
+    }
+
+    [Fact]
+    public void ImportsFromFtp()
+    {
+        int port = FreePort();
+        WriteLog(Path.Combine(root, "ftp", "logs"), LogName, Log);
+        Process server = Process.Start("/usr/bin/python3", string.Format("-m pyftpdlib -i 127.0.0.1 -p {0} -w -d \"{1}\"", port, Path.Combine(root, "ftp")));
+        try
+        {
+            WaitFor(() => { try { new TcpClient("127.0.0.1", port).Close(); return true; } catch (SocketException) { return false; } });
+            Start(new Source { Type = ConfigurationSource.FTP, Server = "127.0.0.1", Port = port, Username = "anonymous", Password = "test", Path = "/logs" });
+            AssertImported();
+            Assert.False(File.Exists(Path.Combine(root, "ftp", "logs", LogName)));
+        }
+        finally
+        {
+            server.Kill();
+        }
+    }
+
+    [Fact]
+    public void MovesFileWithoutIndexToErrors()
+    {
+        WriteLog(Path.Combine(root, "in"), LogName, "TIME;T1\n2024-01-02 10:00:00;21\n");
+        Start(new Source { Type = ConfigurationSource.DIRCTORY, Path = Path.Combine(root, "in") });
+        WaitFor(() => File.Exists(Path.Combine(Destination, "err", LogName)));
+        Assert.Empty(Directory.GetFiles(Destination, "*.sqlite"));
+    }
+
+    [Fact]
+    public void UpdaterReportsNewerVersionAndDownloadsSetup()
+    {
+        int port = FreePort();
+        string url = string.Format("http://127.0.0.1:{0}/", port);
+        HttpListener http = new HttpListener();
+        http.Prefixes.Add(url);
+        http.Start();
+        new Thread(() =>
+        {
+            while (true)
+            {
+                HttpListenerContext call = http.GetContext();
+                byte[] body = Encoding.UTF8.GetBytes(call.Request.Url.AbsolutePath == "/li_ver.xml" ? "<li><version>2.1.0.0</version><url>" + url + "li_setup.exe</url></li>" : "SETUP");
+                call.Response.OutputStream.Write(body, 0, body.Length);
+                call.Response.Close();
+            }
+        }) { IsBackground = true }.Start();
+        try
+        {
+            Updater updater = new Updater(url + "li_ver.xml", "/li/version", "/li/url", "li_test_setup.exe");
+            BlockingCollection<OnUpdateAvailableHandlerEventArgs> checks = new BlockingCollection<OnUpdateAvailableHandlerEventArgs>();
+            BlockingCollection<OnUpdateDownloadCompleteHandlerEventArgs> downloads = new BlockingCollection<OnUpdateDownloadCompleteHandlerEventArgs>();
+            updater.OnUpdateAvailable += (s, e) => checks.Add(e);
+            updater.OnUpdateDownloaded += (s, e) => downloads.Add(e);
+
+            updater.Check(false, new Version(2, 0, 0, 0));
+            Assert.True(checks.TryTake(out OnUpdateAvailableHandlerEventArgs newer, 20000));
+            Assert.True(newer.Available);
+            Assert.Equal(new Version(2, 1, 0, 0), newer.Version);
+
+            updater.Check(true, new Version(2, 1, 0, 0));
+            Assert.True(checks.TryTake(out OnUpdateAvailableHandlerEventArgs same, 20000));
+            Assert.False(same.Available);
+
+            updater.Download();
+            Assert.True(downloads.TryTake(out OnUpdateDownloadCompleteHandlerEventArgs setup, 20000));
+            Assert.False(setup.Error);
+            Assert.Equal("SETUP", File.ReadAllText(setup.Exe));
+        }
+        finally
+        {
+            http.Stop();
+        }
+    }
+}
