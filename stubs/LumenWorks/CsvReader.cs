@@ -15,7 +15,7 @@ namespace LumenWorks.Framework.IO.Csv
         {
             parser = new TextFieldParser(reader) { Delimiters = new[] { delimiter.ToString() } };
             if (hasHeaders)
-                headers = parser.ReadFields() ?? new string[0];
+                headers = parser.ReadFields();
         }
 
         public int FieldCount => headers.Length;

@@ -19,9 +19,14 @@ public class ImporterTests : IDisposable
     const string LogName = "dev1_log20240102100000.csv";
     const string Log = "INDEX;TIME;T1;P1\n1;2024-01-02 10:00:00;21;FAIL\n2;2024-01-02 10:01:00;22;3\n3;2024-01-02 10:02:00;UNKNOW;4\n";
 
-    readonly string root = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName;
-    string Destination => Directory.CreateDirectory(Path.Combine(root, "out")).FullName;
+    readonly string root = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName());
+    readonly string destination;
     Processor processor;
+
+    public ImporterTests()
+    {
+        destination = Directory.CreateDirectory(Path.Combine(root, "out")).FullName;
+    }
 
     public void Dispose()
     {
@@ -41,7 +46,7 @@ public class ImporterTests : IDisposable
     void Start(Source source)
     {
         string project = Path.Combine(root, "project.json");
-        new Configuration { Source = source, Destination = Destination, PollDelay = 200, LogToFile = false }.SaveToFile(project);
+        new Configuration { Source = source, Destination = destination, PollDelay = 200, LogToFile = false }.SaveToFile(project);
         processor = Launcher.Start(project);
     }
 
@@ -67,8 +72,8 @@ public class ImporterTests : IDisposable
     // Waits for the source in bkp/, then reads the device's database.
     void AssertImported()
     {
-        WaitFor(() => Directory.GetFiles(Destination, LogName, SearchOption.AllDirectories).Any(f => f.Contains("bkp")));
-        using (SQLiteConnection db = new SQLiteConnection("Data Source=" + Path.Combine(Destination, "dev1_0.sqlite")))
+        WaitFor(() => Directory.GetFiles(destination, LogName, SearchOption.AllDirectories).Any(f => f.Contains("bkp")));
+        using (SQLiteConnection db = new SQLiteConnection("Data Source=" + Path.Combine(destination, "dev1_0.sqlite")))
         {
             db.Open();
             SQLiteDataReader rows = new SQLiteCommand("SELECT T1, P1, T1_Max FROM DataTable0 ORDER BY TimeStamp", db).ExecuteReader();
@@ -113,8 +118,8 @@ public class ImporterTests : IDisposable
     {
         WriteLog(Path.Combine(root, "in"), LogName, "TIME;T1\n2024-01-02 10:00:00;21\n");
         Start(new Source { Type = ConfigurationSource.DIRCTORY, Path = Path.Combine(root, "in") });
-        WaitFor(() => File.Exists(Path.Combine(Destination, "err", LogName)));
-        Assert.Empty(Directory.GetFiles(Destination, "*.sqlite"));
+        WaitFor(() => File.Exists(Path.Combine(destination, "err", LogName)));
+        Assert.Empty(Directory.GetFiles(destination, "*.sqlite"));
     }
 
     [Fact]
