@@ -151,14 +151,14 @@ Module FanSim
         Loop
     End Sub
 
-    Sub ServeSerial(port As IO.Stream)
+    Sub ServeSerial(port As IO.Stream, portOut As IO.Stream)
         Dim buffer As New List(Of Byte), chunk(4095) As Byte
         Do
             Dim count = port.Read(chunk, 0, chunk.Length)
             buffer.AddRange(chunk.Take(count))
             Process(buffer, "COM", Sub(r)
-                                       port.Write(r, 0, r.Length)
-                                       port.Flush()
+                                       portOut.Write(r, 0, r.Length)
+                                       portOut.Flush()
                                    End Sub)
         Loop
     End Sub
@@ -191,9 +191,11 @@ Module FanSim
         Dim workers As New List(Of Thread) From {New Thread(Sub() ServeTcp(listener)), New Thread(Sub() ServeUdp(udp))}
         If serial IsNot Nothing Then
             ' A file stream, not SerialPort: Mono's SerialPort.Open sets DTR, which a pty refuses.
-            ' socat's "raw,echo=0" has already set the line up.
-            Dim port As New IO.FileStream(serial, IO.FileMode.Open, IO.FileAccess.ReadWrite, IO.FileShare.ReadWrite, 1)
-            workers.Add(New Thread(Sub() ServeSerial(port)))
+            ' socat's "raw,echo=0" has already set the line up. One stream a direction: Mono's
+            ' FileStream would write back what it read.
+            Dim port As New IO.FileStream(serial, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite, 1)
+            Dim portOut As New IO.FileStream(serial, IO.FileMode.Open, IO.FileAccess.Write, IO.FileShare.ReadWrite, 1)
+            workers.Add(New Thread(Sub() ServeSerial(port, portOut)))
         End If
         Console.WriteLine($"FanSim: fans {String.Join(",", Fans.Select(Function(f) $"{f.Address}/{f.Group}"))} on TCP 127.0.0.1:{tcpPort}, UDP 127.0.0.1:{udpPort}" &
                           If(serial Is Nothing, "", $", serial {serial}"))

@@ -23,6 +23,7 @@ Namespace DriverIO
     Public Class RS232
         Private mSerial As SerialPort
         Private mStream As Stream
+        Private mInStream As Stream
         Private mReader As Threading.Thread
         Private ReadOnly mInBuffer As New Queue(Of Byte)
         Private mInputStream As Byte() = New Byte() {}
@@ -82,14 +83,17 @@ Namespace DriverIO
             Try
                 mSerial.Open()
                 mStream = mSerial.BaseStream
+                mInStream = mStream
             Catch ex As IOException When name.StartsWith("/")
-                ' A pseudo terminal refuses the modem-line calls of SerialPort.Open.
+                ' A pseudo terminal refuses the modem-line calls of SerialPort.Open. One stream
+                ' a direction: Mono's FileStream would write back what it read.
                 mSerial.Dispose()
                 mSerial = Nothing
-                mStream = New FileStream(name, FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite, 1)
+                mStream = New FileStream(name, FileMode.Open, FileAccess.Write, FileShare.ReadWrite, 1)
+                mInStream = New FileStream(name, FileMode.Open, FileAccess.Read, FileShare.ReadWrite, 1)
             End Try
             mReader = New Threading.Thread(AddressOf readLoop) With {.IsBackground = True}
-            mReader.Start(mStream)
+            mReader.Start(mInStream)
         End Sub
 
         Private Sub readLoop(ByVal stream As Object)
@@ -112,6 +116,7 @@ Namespace DriverIO
         Public Sub Close()
             If mStream IsNot Nothing Then
                 mStream.Dispose()
+                mInStream.Dispose()
                 mStream = Nothing
             End If
             If mSerial IsNot Nothing Then
