@@ -29,11 +29,11 @@ Public Class ServerOPC
 
     Private Declare Function UnregisterServer Lib "WtOPCSvr" Alias "_UnregisterServer@8" (ByRef CLSID_Svr As Byte, ByVal Name As String) As Integer
 
-    Private Declare Function CreateTag Lib "WtOPCSvr" Alias "_CreateTag@28" (ByVal name As String, ByVal value As Object, ByVal initialQuality As Short, ByVal isWritable As Integer) As Integer
+    Private Declare Function CreateTag Lib "WtOPCSvr" Alias "_CreateTag@28" (ByVal name As String, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Struct)> ByVal value As Object, ByVal initialQuality As Short, ByVal isWritable As Integer) As Integer
 
-    Private Declare Function UpdateTag Lib "WtOPCSvr" Alias "_UpdateTag@24" (ByVal tagHandle As Integer, ByVal value As Object, ByVal quality As Short) As Integer
+    Private Declare Function UpdateTag Lib "WtOPCSvr" Alias "_UpdateTag@24" (ByVal tagHandle As Integer, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Struct)> ByVal value As Object, ByVal quality As Short) As Integer
 
-    Private Declare Function UpdateTagWithTimeStamp Lib "WtOPCSvr" Alias "_UpdateTagWithTimeStamp@32" (ByVal TagHandle As Integer, ByVal Value As Object, ByVal Quality As Short, ByVal Timestamp As Long) As Integer
+    Private Declare Function UpdateTagWithTimeStamp Lib "WtOPCSvr" Alias "_UpdateTagWithTimeStamp@32" (ByVal TagHandle As Integer, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Struct)> ByVal Value As Object, ByVal Quality As Short, ByVal Timestamp As Long) As Integer
 
     Private Declare Function UpdateTagByName Lib "WtOPCSvr" Alias "_UpdateTagByName@24" (ByVal Name As String, ByVal Value As Object, ByVal Quality As Short) As Integer
 
@@ -95,7 +95,7 @@ Public Class ServerOPC
 
 #Region "Dichiarazioni Delegate of Callback API OPC"
 
-    Private Delegate Sub WriteDelegate(ByVal itemHandle As Integer, ByRef newValue As Object, ByRef deviceError As Integer)
+    Private Delegate Sub WriteDelegate(ByVal itemHandle As Integer, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.Struct)> ByRef newValue As Object, ByRef deviceError As Integer)
 
     Private Delegate Sub UnknownItemDelegate(ByVal path As String, ByVal item As String)
 
