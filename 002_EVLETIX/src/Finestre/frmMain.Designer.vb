@@ -17,7 +17,7 @@ Partial Class frmMain
     Friend WithEvents tpTrend As System.Windows.Forms.TabPage
     Friend WithEvents tpAlarm As System.Windows.Forms.TabPage
     Friend WithEvents AC As EVLETIX.Finestre.AlarmControl
-    Friend WithEvents TC As EVLETIX.Finestre.TrendControl
+    Friend WithEvents TC As EVLETIX.TrendControl
 
     'Richiesto da Progettazione Windows Form
     Private components As System.ComponentModel.IContainer
@@ -32,11 +32,11 @@ Partial Class frmMain
         Dim AlarmsSettings1 As AlarmsSettings = New AlarmsSettings()
         Me.TabControl = New Landador.Controlli.TabControlEx()
         Me.tpTrend = New System.Windows.Forms.TabPage()
-        Me.TC = New EVLETIX.Finestre.TrendControl()
+        Me.TC = New EVLETIX.TrendControl()
         Me.tpAlarm = New System.Windows.Forms.TabPage()
         Me.AC = New EVLETIX.Finestre.AlarmControl()
         Me.tpNote = New System.Windows.Forms.TabPage()
-        Me.Note = New EVLETIX.Finestre.ctlNote()
+        Me.Note = New EVLETIX.ctlNote()
         Me.tpLog = New System.Windows.Forms.TabPage()
         Me.lvErrori = New Landador.Controlli.ListViewEx()
         Me.ColumnHeader1 = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
@@ -585,6 +585,6 @@ Partial Class frmMain
     Friend WithEvents tbAggiorna As System.Windows.Forms.ToolStripButton
     Friend WithEvents msStrumentiAutoUpdate As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents tpNote As System.Windows.Forms.TabPage
-    Friend WithEvents Note As EVLETIX.Finestre.ctlNote
+    Friend WithEvents Note As EVLETIX.ctlNote
 End Class
 End Namespace

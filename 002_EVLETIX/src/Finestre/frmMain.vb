@@ -9,7 +9,7 @@ Public Class frmMain
 
     Private mDBopened As Boolean = False
 
-    Public HTMLHelp As New Landador.Configurazione.HTMLHelp(Landador.Configurazione.App.GetFileApp(Landador.Configurazione.Estensioni.Help))
+    Public HTMLHelp As New Landador.Configurazione.HTMLHelp(Landador.Configurazione.App.GetFileApp(Landador.Configurazione.Estensioni.CHM))
     Private mReportSettings As ReportSettings
     Private mLayoutSetting As LayoutSettings
     Private mFile As String
@@ -266,7 +266,7 @@ Public Class frmMain
 
             WriteOnLogger(TestiLoc.MDBErrore, Landador.WelroFen.TipoLog.Errore)
 
-            WriteOnLogger(ex.ToString, Landador.WelroFen.TipoLog.Eccezione)
+            WriteOnLogger(ex.ToString, Landador.WelroFen.TipoLog.Exception)
             msStampaReport.Enabled = False
         End Try
 
@@ -377,8 +377,8 @@ Public Class frmMain
     End Sub
 
     Private Sub msHelpUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles msHelpUpdate.Click
-        Dim f As New frmUpdate
-        f.ShowDialog()
+        Dim f As New Landador.Update.frmUpdate(0, Me)
+        f.ShowDialog(Me)
     End Sub
 
     Private Sub msFileEsci_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles msFileEsci.Click, tbEsci.Click
@@ -492,7 +492,7 @@ Public Class frmMain
 #Region "Rendering"
     Private mColor As Color = Color.AliceBlue
     Private Sub rendering()
-        SetManagerRenderer(Landador.Controlli.Renderer.Utils.RendererType.VisualStudio2010)
+        SetManagerRenderer(Landador.Controlli.Renderer.Utils.RendererType.VS2010)
         mColor = Color.FromArgb(&HFF, &HC4, &HDA, &HFA)
         Me.BackColor = mColor
         Me.ms.BackColor = mColor

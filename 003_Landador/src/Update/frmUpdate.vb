@@ -4,7 +4,7 @@ Imports Landador.Configurazione
 Imports Landador.Extensions
 
 Namespace Update
-Friend Class frmUpdate
+Public Class frmUpdate
 
     Private mUpdater As Updater
     ''' <summary>

@@ -1,0 +1,20 @@
+''' <summary>Texts of the trend viewer's messages and labels.</summary>
+Public NotInheritable Class TestiLoc
+    Public Const MDBaperto As String = "Database: {0}"
+    Public Const DBApertoCorrettamente As String = "Database opened."
+    Public Const MDBErrore As String = "The database could not be opened."
+    Public Const ImpossibileSerializzare As String = "The settings could not be saved."
+    Public Const CSVGenerato As String = "CSV file written: {0}"
+    Public Const CSVErrore As String = "The CSV file could not be written."
+    Public Const Tempo As String = "Time"
+    Public Const Valore As String = "Value"
+    Public Const Valori As String = "Values"
+    Public Const Code As String = "Code"
+    Public Const ErroreStampante As String = "No printer is installed."
+    Public Const ErrorePenne As String = "Select at least one pen."
+    Public Const ErroreData As String = "The start date is after the end date."
+    Public Const ErroreElementi As String = "Select at least one element to print."
+    Public Const ErroreSettingsStampante As String = "The printer settings are not valid."
+    Public Const LogoTroppoGrande As String = "The logo may be at most {0} x {1} pixels."
+    Public Const ErorreCaricamentoImmagine As String = "The image could not be loaded."
+End Class
