@@ -12,20 +12,20 @@ Public Class ctlPenna
 
     Private WithEvents chkVisibile As New CheckBox With {.Checked = True, .Bounds = New Rectangle(4, 2, 16, 16)}
     Private WithEvents btnColore As New Button With {.Bounds = New Rectangle(22, 1, 18, 18), .FlatStyle = FlatStyle.Flat}
-    Friend WithEvents cmbPenna As New ComboBox With {.Bounds = New Rectangle(42, 0, 150, 20), .DropDownStyle = ComboBoxStyle.DropDownList, .BindingContext = New BindingContext}
-    Friend WithEvents txtScale As New RegExTextBox2 With {.Bounds = New Rectangle(196, 0, 55, 20), .Text = "100"}
-    Friend WithEvents txtOffset As New RegExTextBox2 With {.Bounds = New Rectangle(253, 0, 55, 20), .Text = "0"}
-    Private lblInizio As New Label With {.Bounds = New Rectangle(310, 3, 60, 16)}
-    Private lblFondo As New Label With {.Bounds = New Rectangle(372, 3, 60, 16)}
-    Friend lblCursorValue As New Label With {.Bounds = New Rectangle(434, 3, 70, 16)}
-    Private WithEvents btnRimuovi As New Button With {.Bounds = New Rectangle(506, 0, 20, 20), .Text = "X", .FlatStyle = FlatStyle.Flat}
+    Friend WithEvents cmbPenna As New ComboBox With {.Bounds = New Rectangle(42, 0, 140, 20), .DropDownStyle = ComboBoxStyle.DropDownList, .BindingContext = New BindingContext}
+    Friend WithEvents txtScale As New RegExTextBox2 With {.BorderStyle = BorderStyle.FixedSingle, .Bounds = New Rectangle(186, 0, 55, 20), .Text = "100"}
+    Friend WithEvents txtOffset As New RegExTextBox2 With {.BorderStyle = BorderStyle.FixedSingle, .Bounds = New Rectangle(243, 0, 55, 20), .Text = "0"}
+    Private lblInizio As New Label With {.Bounds = New Rectangle(300, 3, 60, 16)}
+    Private lblFondo As New Label With {.Bounds = New Rectangle(362, 3, 60, 16)}
+    Friend lblCursorValue As New Label With {.Bounds = New Rectangle(424, 3, 70, 16)}
+    Private WithEvents btnRimuovi As New Button With {.Bounds = New Rectangle(496, 0, 24, 20), .Text = "X", .Padding = Padding.Empty, .Font = New Font(FontFamily.GenericSansSerif, 6)}
     Private mIndex As Integer = -1
     Private mCarica As Boolean
 
     Public Event ToRemove As EventHandler
 
     Public Sub New()
-        Size = New Size(530, 20)
+        Size = New Size(522, 20)
         txtScale.Pattern = "^-?\d+([.,]\d+)?$"
         txtOffset.Pattern = txtScale.Pattern
         cmbPenna.DisplayMember = "Name"
