@@ -427,6 +427,8 @@ Namespace Controlli
             Dim hitIndex = Me.GetTabIndexFromPoint(e.Location)
             If hitIndex <> -1 Then
                 RaiseEvent TabMouseDown(Me, e)
+                ' Mono selects a tab from the base MouseDown, which is not raised over a tab.
+                If e.Button = MouseButtons.Left Then Me.SelectedIndex = hitIndex
             Else
                 Try
                     Dim e1 As New TabControlCancelEventArgs(TabPages(hitIndex), hitIndex, False, TabControlAction.Selecting)
