@@ -8,3 +8,4 @@ Imports System.Reflection
 <Assembly: AssemblyCopyright(Global.EVLETIX.AssemblyVersion.Copyright)>
 <Assembly: AssemblyVersionAttribute(Global.EVLETIX.AssemblyVersion.VersionEVLETIX)>
 <Assembly: AssemblyFileVersion(Global.EVLETIX.AssemblyVersion.VersionEVLETIX)>
+<Assembly: Runtime.CompilerServices.InternalsVisibleTo("EVLETIX.Tests")>
