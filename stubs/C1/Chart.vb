@@ -449,14 +449,14 @@ Namespace C1.Win.C1Chart
         End Function
 
         ''' <summary>Positions and texts along the axis; on a time axis the step is a round time.</summary>
-        Friend Function Annotations(lo As Double, hi As Double, pixels As Integer) As List(Of KeyValuePair(Of Double, String))
+        Friend Function Annotations(lo As Double, hi As Double, count As Integer) As List(Of KeyValuePair(Of Double, String))
             Dim list As New List(Of KeyValuePair(Of Double, String))
             If AnnoMethod <> AnnotationMethodEnum.ValueLabels AndAlso hi > lo Then
                 Dim isDate = mIsX AndAlso mChart.XIsDate
-                Dim s = NiceStep(hi - lo, Math.Max(2, pixels \ 60))
+                Dim s = NiceStep(hi - lo, count)
                 If isDate Then
                     Dim secs = {1, 5, 10, 30, 60, 300, 600, 1800, 3600, 7200, 21600, 43200, 86400, 172800, 604800, 2592000, 31536000}
-                    s = secs.Select(Function(c) c / 86400).Where(Function(d) (hi - lo) / d <= Math.Max(2, pixels \ 90)).DefaultIfEmpty(365).First()
+                    s = secs.Select(Function(c) c / 86400).Where(Function(d) (hi - lo) / d <= count).DefaultIfEmpty(365).First()
                 End If
                 For t = Math.Ceiling(lo / s) * s To hi + s / 1000 Step s
                     list.Add(New KeyValuePair(Of Double, String)(t, If(isDate, Date.FromOADate(t).ToString("dd/MM/yy" & vbLf & "HH:mm:ss"), t.ToString("G6"))))
@@ -580,7 +580,7 @@ Namespace C1.Win.C1Chart
         ''' <summary>When True the printer dialog comes before each print.</summary>
         Public Property PrintDialogUsage As Boolean = True
 
-        Private ReadOnly mTip As New System.Windows.Forms.ToolTip
+        Private ReadOnly mTip As New System.Windows.Forms.ToolTip With {.ShowAlways = True}
         Private WithEvents mDoc As New PrintDocument
         Private mPrintScale As PrintScaleEnum, mPrintBounds As Rectangle, mDrag As ValueLabel
 
@@ -644,8 +644,8 @@ Namespace C1.Win.C1Chart
                 g.FillRectangle(br, b)
             End Using
             Dim a = ChartArea, hAx = If(a.Inverted, a.AxisY, a.AxisX), vAx = If(a.Inverted, a.AxisX, a.AxisY)
-            Dim lineH = Font.Height, est = Frame(b)
-            Dim vAnn = vAx.Annotations(est.V0, est.V1, b.Height), hAnn = hAx.Annotations(est.H0, est.H1, b.Width)
+            Dim lineH = Font.Height, f = Frame(b)
+            Dim vAnn = vAx.Annotations(f.V0, f.V1, Math.Max(2, b.Height \ 40)), hAnn = hAx.Annotations(f.H0, f.H1, Math.Max(2, b.Width \ 100))
             Dim left = CInt(vAnn.Select(Function(t) g.MeasureString(t.Value, Font).Width).DefaultIfEmpty(20).Max()) + 12
             Dim bottom = lineH * hAnn.Select(Function(t) t.Value.Split(ChrW(10)).Length).DefaultIfEmpty(1).Max() + 10
             Dim legendItems = Shown().ToList(), legendW = 0
@@ -653,12 +653,12 @@ Namespace C1.Win.C1Chart
             Dim footerH = If(Footer.Visible, lineH + 6, 0)
             Dim plot = Rectangle.FromLTRB(b.Left + left, b.Top + 12, b.Right - 16 - legendW, b.Bottom - bottom - footerH)
             If plot.Width < 10 OrElse plot.Height < 10 Then Return plot
-            Dim f = Frame(plot)
+            f.Plot = plot
             Using br As New SolidBrush(a.Style.BackColor)
                 g.FillRectangle(br, plot)
             End Using
-            DrawAnnotations(g, f, hAx, hAx.Annotations(f.H0, f.H1, plot.Width), True)
-            DrawAnnotations(g, f, vAx, vAx.Annotations(f.V0, f.V1, plot.Height), False)
+            DrawAnnotations(g, f, hAx, hAnn, True)
+            DrawAnnotations(g, f, vAx, vAnn, False)
             g.SetClip(plot)
             For Each grp In ChartGroups
                 DrawSeries(g, f, grp)
@@ -684,7 +684,7 @@ Namespace C1.Win.C1Chart
             End If
             If footerH > 0 Then
                 Using sf As New StringFormat With {.Alignment = StringAlignment.Center}
-                    g.DrawString(Footer.Text, Font, Brushes.Black, New RectangleF(b.Left, b.Bottom - footerH, b.Width, footerH), sf)
+                    g.DrawString(Footer.Text, Font, Brushes.Black, b.Left + b.Width \ 2, b.Bottom - footerH, sf)
                 End Using
             End If
             If Style.Border.BorderStyle = BorderStyleEnum.Solid Then g.DrawRectangle(Pens.Black, b.X, b.Y, b.Width - 1, b.Height - 1)
@@ -880,7 +880,7 @@ Namespace C1.Win.C1Chart
             PrintChart(scale, Rectangle.Empty, mDoc.DefaultPageSettings)
         End Sub
 
-        ''' <summary>Prints one page with the chart in bounds, or in the page margins when bounds is empty.</summary>
+        ''' <summary>Prints one page with the chart in bounds, or in the page margins when bounds has no area.</summary>
         Public Sub PrintChart(scale As PrintScaleEnum, bounds As Rectangle, page As PageSettings)
             If PrintDialogUsage Then
                 Using d As New PrintDialog With {.Document = mDoc}
@@ -894,11 +894,17 @@ Namespace C1.Win.C1Chart
             mDoc.Print()
         End Sub
 
-        ''' <summary>Fill stretches; ScaleToPageMaximum keeps the shape as large as fits; FitHeight takes the height.</summary>
+        ''' <summary>
+        ''' Fill stretches; ScaleToPageMaximum keeps the shape as large as fits; FitHeight takes the
+        ''' height and at most the width. The page is drawn in points, the bounds being in hundredths
+        ''' of an inch.
+        ''' </summary>
         Private Sub PrintPage(sender As Object, e As PrintPageEventArgs) Handles mDoc.PrintPage
-            Dim area = If(mPrintBounds.IsEmpty, e.MarginBounds, mPrintBounds), w = Math.Max(1, Width), h = Math.Max(1, Height)
+            Dim area = If(mPrintBounds.Width <= 0 OrElse mPrintBounds.Height <= 0, e.MarginBounds, mPrintBounds), w = Math.Max(1, Width), h = Math.Max(1, Height)
             Dim k = If(mPrintScale = PrintScaleEnum.FitHeight, area.Height / h, Math.Min(area.Width / w, area.Height / h))
-            Draw(e.Graphics, If(mPrintScale = PrintScaleEnum.Fill, area, New Rectangle(area.X, area.Y, CInt(w * k), CInt(h * k))))
+            If mPrintScale <> PrintScaleEnum.Fill Then area.Size = New Size(Math.Min(area.Width, CInt(w * k)), CInt(h * k))
+            e.Graphics.PageUnit = GraphicsUnit.Point
+            Draw(e.Graphics, New Rectangle(CInt(area.X * 0.72), CInt(area.Y * 0.72), CInt(area.Width * 0.72), CInt(area.Height * 0.72)))
         End Sub
 #End Region
 

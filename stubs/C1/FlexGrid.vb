@@ -744,11 +744,11 @@ Namespace C1.Win.FlexGrid
         Friend Sub Changed() Implements IGrid.Changed
             mRow = Clamp(mRow, Rows.Fixed, Rows.Count) : mRowSel = Clamp(mRowSel, Rows.Fixed, Rows.Count)
             mCol = Clamp(mCol, Cols.Fixed, Cols.Count) : mColSel = Clamp(mColSel, Cols.Fixed, Cols.Count)
-            Dim g = Geometry()
+            Dim g = Geometry(), width = Cols.List.Where(Function(c) c.Visible).Sum(Function(c) c.Width)
             Dim wantV = (mScrollBars And System.Windows.Forms.ScrollBars.Vertical) <> 0 AndAlso g.Y(Rows.Count) > ClientSize.Height
-            Dim wantH = (mScrollBars And System.Windows.Forms.ScrollBars.Horizontal) <> 0 AndAlso g.X(Cols.Count) > ClientSize.Width - If(wantV, mV.Width, 0)
+            Dim wantH = (mScrollBars And System.Windows.Forms.ScrollBars.Horizontal) <> 0 AndAlso width > ClientSize.Width - If(wantV, mV.Width, 0)
             FitBar(mV, wantV, g.Y(Rows.Count) - g.Y(g.FR), ClientSize.Height - If(wantH, mH.Height, 0) - g.Y(g.FR))
-            FitBar(mH, wantH, g.X(Cols.Count) - g.X(g.FC), ClientSize.Width - If(wantV, mV.Width, 0) - g.X(g.FC))
+            FitBar(mH, wantH, width - g.X(g.FC), ClientSize.Width - If(wantV, mV.Width, 0) - g.X(g.FC))
             Invalidate()
         End Sub
 
@@ -1036,7 +1036,7 @@ Namespace C1.Win.FlexGrid
             mEditor.Text = If(first, GetDataDisplay(r, c))
             mEditor.Visible = True
             mEditor.Focus()
-            mEditor.SelectionStart = mEditor.Text.Length
+            If first Is Nothing Then mEditor.SelectAll() Else mEditor.SelectionStart = 1
         End Sub
 
         Private Sub FinishEditing(commit As Boolean)

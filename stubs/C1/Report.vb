@@ -130,6 +130,7 @@ Namespace C1.C1Report
         ''' <summary>Fills one page; each page takes at least one record so a tall detail cannot stall.</summary>
         Private Sub PrintPage(sender As Object, e As PrintPageEventArgs)
             mPage += 1
+            e.Graphics.PageUnit = GraphicsUnit.Point
             Dim table = TryCast(DataSource.Recordset, DataTable), count = If(table Is Nothing, 0, table.Rows.Count)
             Dim bottom = CInt(e.PageBounds.Height * 14.4) - Layout.MarginBottom - HeightOf(Sections(SectionTypeEnum.PageFooter), Nothing)
             Dim y = Layout.MarginTop, first = mRecord
@@ -183,9 +184,9 @@ Namespace C1.C1Report
             Return y + HeightOf(sec, record)
         End Function
 
-        ''' <summary>Twips to the hundredths of an inch that the printer's graphics use.</summary>
+        ''' <summary>Twips to points, the unit the pages are drawn in.</summary>
         Private Shared Function P(twips As Integer) As Single
-            Return twips / 14.4F
+            Return twips / 20.0F
         End Function
     End Class
 
