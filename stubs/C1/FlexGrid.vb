@@ -266,9 +266,8 @@ Namespace C1.Win.FlexGrid
 
     Public Class Column
         Friend Owner As ColumnCollection, Field As String
-        Private mWidth As Integer = 80, mVisible As Boolean = True
+        Private mWidth As Integer = 80, mVisible As Boolean = True, mCaption As String = ""
         Public Property Name As String = ""
-        Public Property Caption As String = ""
         Public Property Style As New CellStyle
         ''' <summary>Value to image; the image is drawn in the cell, with the text too when ImageAndText.</summary>
         Public Property ImageMap As IDictionary
@@ -276,6 +275,17 @@ Namespace C1.Win.FlexGrid
         Public Property ImageAlign As Global.C1.Win.C1FlexGrid.ImageAlignEnum
         ''' <summary>Value to the text shown for it.</summary>
         Public Property DataMap As IDictionary
+
+        ''' <summary>Shown in row 0 when that row is fixed and its cell holds no data.</summary>
+        Public Property Caption As String
+            Get
+                Return mCaption
+            End Get
+            Set(value As String)
+                mCaption = value
+                Owner.Grid.Changed()
+            End Set
+        End Property
 
         Public Property Width As Integer
             Get
@@ -962,15 +972,11 @@ Namespace C1.Win.FlexGrid
             MyBase.OnMouseDoubleClick(e)
         End Sub
 
-        ''' <summary>BeforeSort may cancel; a list that sorts itself is sorted on the column's field.</summary>
+        ''' <summary>A header click asks BeforeSort, whose handler orders the bound list, then shows the order.</summary>
         Private Sub Sort(col As Integer)
             Dim a As New TSort With {.Col = col, .Order = If(col = mSortCol AndAlso mSortOrder = SortFlags.Ascending, SortFlags.Descending, SortFlags.Ascending)}
             RaiseEvent BeforeSort(Me, a)
             If a.Cancel Then Return
-            Dim bl = TryCast(mList, IBindingList)
-            If bl IsNot Nothing AndAlso bl.SupportsSorting AndAlso Field(col) IsNot Nothing Then
-                bl.ApplySort(Field(col), If(a.Order = SortFlags.Ascending, ListSortDirection.Ascending, ListSortDirection.Descending))
-            End If
             ShowSortAt(a.Order, col)
             RaiseEvent AfterSort(Me, a)
         End Sub
