@@ -1,7 +1,7 @@
-' Stand-in for the outside grid control (C1FlexGrid) under the namespace that 001_Landador and
-' 002_EVLETIX import, C1.Win.C1FlexGrid. The grid is the one of FlexGrid.vb; these subclasses only
-' give the events and results this namespace's own class names. The enums repeat the values of
-' FlexGrid.vb's that these callers set; DrawModeEnum and ImageAlignEnum are only used here.
+' Stand-in for the outside grid control under the namespace that 001_Landador and 002_EVLETIX
+' import, C1.Win.C1FlexGrid. The grid is the one of FlexGrid.vb; these subclasses only give the
+' events and results this namespace's own class names. The enums repeat the values of FlexGrid.vb's
+' that these callers set; DrawModeEnum and ImageAlignEnum are only used here.
 Namespace C1.Win.C1FlexGrid
 
     Public Class C1FlexGrid

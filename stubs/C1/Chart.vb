@@ -1,5 +1,5 @@
-' Stand-in for the outside chart control (C1Chart, namespace C1.Win.C1Chart) that this machine
-' cannot have, written from its caller 002_EVLETIX TrendControl and frmMain. The chart draws its
+' Stand-in for the outside chart control (namespace C1.Win.C1Chart) that this machine cannot
+' have, written from its caller 002_EVLETIX TrendControl and frmMain. The chart draws its
 ' series itself (lines, steps or bars, with gaps at the Hole value) on value or time axes, with
 ' value labels and movable arrow markers, data labels, legend, footer and point tooltips; it maps
 ' pixels back to data, prints through a PrintDocument and renders to an image.

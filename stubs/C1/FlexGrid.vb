@@ -1,8 +1,8 @@
-' Stand-in for the outside grid control (C1FlexGrid) that this machine cannot have, written from
-' its callers: 005_LandadorModbusUI (namespace C1.Win.FlexGrid, this file) and 001_Landador and
-' 002_EVLETIX (namespace C1.Win.C1FlexGrid, thin subclasses in C1FlexGrid.vb). The grid draws
-' itself: cells with fixed and frozen rows and columns, data and user data, styles, binding to a
-' list, selection, editing, column resizing, sort and unbound-value events.
+' Stand-in for the outside grid control that this machine cannot have, written from its callers:
+' 005_LandadorModbusUI (namespace C1.Win.FlexGrid, this file) and 001_Landador and 002_EVLETIX
+' (namespace C1.Win.C1FlexGrid, thin subclasses in C1FlexGrid.vb). The grid draws itself: cells with
+' fixed and frozen rows and columns, data and user data, styles, binding to a list, selection,
+' editing, column resizing, sort and unbound-value events.
 ' Two strings come from the forms' resources:
 '   ColumnInfo = "cols,fixedCols[,fixedRows][,...][Columns:Entry|Entry|...]", each Entry being
 '     "Name[=Field][:Width]". Field is the bound property; it is the Name when "=" is left out and

@@ -1,7 +1,7 @@
-' Stand-in for the outside numeric input box (C1NumericEdit, namespace C1.Win.C1Input) that this
-' machine cannot have, written from its caller 005_LandadorModbusUI frmRegisterEdit: a text box
-' that takes only the keys allowed, shows its Value in decimal or hexadecimal, and reads the typed
-' text back into the value's type. The enum values are the numbers the caller stores.
+' Stand-in for the outside numeric input box (namespace C1.Win.C1Input) that this machine cannot
+' have, written from its caller 005_LandadorModbusUI frmRegisterEdit: a text box that takes only the
+' keys allowed, shows its Value in decimal or hexadecimal, and reads the typed text back into the
+' value's type. The enum values are the numbers the caller stores.
 Imports System.Globalization
 
 Namespace C1.Win.C1Input

@@ -1,9 +1,8 @@
-' Stand-in for the outside report engine (C1Report, namespace C1.C1Report) that this machine cannot
-' have, written from its caller 002_EVLETIX TrendControl: sections of fields placed in twips, a
-' data table as record source, printed through Document, a PrintDocument, page by page: the report
-' header on the first page, the page header and footer on each, one detail band per record.
-' A calculated field shows the record's column of that name, the page number for "Page" or the
-' time for "Now".
+' Stand-in for the outside report engine (namespace C1.C1Report) that this machine cannot have,
+' written from its caller 002_EVLETIX TrendControl: sections of fields placed in twips, a data table
+' as record source, printed through Document, a PrintDocument, page by page: the report header on
+' the first page, the page header and footer on each, one detail band per record. A calculated field
+' shows the record's column of that name, the page number for "Page" or the time for "Now".
 Imports System.Drawing.Printing
 
 Namespace C1.C1Report
