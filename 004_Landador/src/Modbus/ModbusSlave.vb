@@ -34,8 +34,8 @@ Partial Public Class ModbusSlave
   Private mLocalPort As Integer = 502
   Private mSerialPort As Integer = 1
   Private mBaudRate As Integer = 9600
-  Private mStopBits As StopBitEnum = StopBitEnum.ONESTOPBIT
-  Private mParity As ParityEnum = ParityEnum.NOPARITY
+  Private mStopBits As StopBitEnum = StopBitEnum.One
+  Private mParity As ParityEnum = ParityEnum.None
   Private mReadIntervalTimeout As Integer = 1
 
   Private mDataBits As Integer
@@ -59,7 +59,7 @@ Partial Public Class ModbusSlave
 
   Friend Sub OnLog(ByVal message As String, ByVal type As LogType)
 
-    Dim tmp As LogEventArgs = New LogEventArgs(message, type)
+    Dim tmp As Landador.Log.LogEventArgs = New Landador.Log.LogEventArgs(message, type)
 
 
     ' Without a target, handlers run on the calling thread, which may be the listener or timer
@@ -391,8 +391,9 @@ Partial Public Class ModbusSlave
 
           Dim end_point As IPEndPoint = New IPEndPoint(IPAddress.IPv6Any, mLocalPort)
           Try
-            mUdpClient = New UdpClient(end_point)
+            mUdpClient = New UdpClient(AddressFamily.InterNetworkV6)
             mUdpClient.Client.DualMode = True
+            mUdpClient.Client.Bind(end_point)
           Catch ex As Exception
             mUdpClient = Nothing
             OnLogError(ex.Message)
@@ -623,7 +624,7 @@ Partial Public Class ModbusSlave
     End Select
   End Function
 
-  Private Function getMemoryArea(ByVal slaveAddress As Integer, ByVal fc As FunctionCode, ByVal startingAddress As UInt16, ByVal elementsNumber As UInt16) As MemoryArea
+  Private Function getMemoryArea(ByVal slaveAddress As Integer, ByVal fc As FunctionCode, ByVal startingAddress As Integer, ByVal elementsNumber As UInt16) As MemoryArea
 
     Dim tmp As MemoryArea = Nothing
 

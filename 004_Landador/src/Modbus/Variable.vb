@@ -66,7 +66,7 @@ Namespace Modbus
     End Sub
 
     Private Sub OnLogError(ByVal value As Object)
-      OnLog(Risorse.TestiLoc.ErroreScritturaVariabile.FormatWith(getDesc, Utils.Converter.AllToString(value)), Log.LogType.Errore)
+      OnLog(Risorse.TestiLoc.ErroreScritturaVariabile.FormatWith(getDesc, Utils.Converter.AllToString(value)), Log.LogType.Error)
     End Sub
 
     ''' <summary>
@@ -74,7 +74,7 @@ Namespace Modbus
     ''' array type builds a new array.
     ''' </summary>
     <XmlIgnore()>
-    Public ReadOnly Property Value() As Object
+    Public Property Value() As Object
       Get
         Dim result As Object
         Select Case DataType
@@ -196,6 +196,43 @@ Namespace Modbus
         End Select
         Return result
       End Get
+      Set(ByVal value As Object)
+        ' Writes where the getter reads, then raises VariablesChanged once for the whole variable.
+        mMemoryArea.SuspendVariableChanged = True
+        Try
+          If DataType = ModbusSlaveDataType.TYPE_STRING Then
+            Dim temp(mLength - 1) As Byte, chars() As Byte = Text.Encoding.ASCII.GetBytes(CStr(value))
+            Array.Copy(chars, temp, Math.Min(chars.Length, mLength))
+            Array.Copy(temp, 0, mMemoryArea.Bytes, mAddress * 2, mLength)
+          End If
+          Dim values() As Object = If(IsArrayType, getArrayValues(value), New Object() {value})
+          For i As Integer = 0 To values.Length - 1
+            Select Case DataType
+              Case ModbusSlaveDataType.TYPE_BOOLEAN, ModbusSlaveDataType.TYPE_ARRAY_BOOLEAN
+                If mMemoryArea.IsRegisterArea Then mMemoryArea(mAddress * 16 + mBit + i) = CBool(values(i)) Else mMemoryArea(mAddress + i) = CBool(values(i))
+              Case ModbusSlaveDataType.TYPE_INT, ModbusSlaveDataType.TYPE_ARRAY_INT
+                mMemoryArea.Int16(mAddress + i) = CShort(values(i))
+              Case ModbusSlaveDataType.TYPE_UINT, ModbusSlaveDataType.TYPE_ARRAY_UINT
+                mMemoryArea.UInt16(mAddress + i) = CUShort(values(i))
+              Case ModbusSlaveDataType.TYPE_LONG, ModbusSlaveDataType.TYPE_ARRAY_LONG
+                mMemoryArea.Int32(mAddress + 2 * i) = CInt(values(i))
+              Case ModbusSlaveDataType.TYPE_ULONG, ModbusSlaveDataType.TYPE_ARRAY_ULONG
+                mMemoryArea.UInt32(mAddress + 2 * i) = CUInt(values(i))
+              Case ModbusSlaveDataType.TYPE_REAL, ModbusSlaveDataType.TYPE_ARRAY_REAL
+                mMemoryArea.Real(mAddress + 2 * i) = CSng(values(i))
+              Case ModbusSlaveDataType.TYPE_DOUBLE, ModbusSlaveDataType.TYPE_ARRAY_DOUBLE
+                mMemoryArea.Double(mAddress + 4 * i) = CDbl(values(i))
+              Case ModbusSlaveDataType.TYPE_LONG64, ModbusSlaveDataType.TYPE_ARRAY_LONG64
+                mMemoryArea.Int64(mAddress + 4 * i) = CLng(values(i))
+              Case ModbusSlaveDataType.TYPE_ULONG64, ModbusSlaveDataType.TYPE_ARRAY_ULONG64
+                mMemoryArea.UInt64(mAddress + 4 * i) = CULng(values(i))
+            End Select
+          Next
+        Finally
+          mMemoryArea.SuspendVariableChanged = False
+        End Try
+        If ModbusSlave IsNot Nothing Then ModbusSlave.checkVariableChanged(mMemoryArea, mAddress, NumElements)
+      End Set
     End Property
 
     ''' <summary>
