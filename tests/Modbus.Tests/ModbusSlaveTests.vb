@@ -164,6 +164,10 @@ Public Class ModbusSlaveTests
         Assert.Equal(New Byte() {1, 3, 20, 0, 5}, reply.Take(5))
         Assert.Equal(New Byte() {1, 6, 0, 1, 0, 9}, mMaster.Request(1, 6, 0, 1, 0, 9))
         Assert.Empty(mMaster.SendRaw(New Byte() {1, 3, 0, 0, 0, 10, &HC5, &HCE}))
+        Assert.Equal(New Byte() {1, 3, 2, 0, 5}, mMaster.Request(1, 3, 0, 0, 0, 1))
+        SyncLock mLog
+            Assert.Contains("Slave S1: Error: CRCError", mLog)
+        End SyncLock
     End Sub
 
     <Fact>

@@ -776,7 +776,8 @@ Partial Public Class ModbusSlave
   Private Function checkIncomingData(ByVal bytes As Byte()) As Integer
 
     ' Buffers shorter than MAX_LENGTH always return -3 without being validated. A buffer that
-    ' forms a valid command returns -2. mCOM reads these codes through CheckIncomingData.
+    ' forms a valid command returns -2; any other ends when the line goes quiet (-1), so a bad CRC
+    ' is logged and the next frame read afresh. mCOM reads these codes through CheckIncomingData.
     If bytes.Length < MAX_LENGTH Then
       Return -3
 
@@ -784,7 +785,7 @@ Partial Public Class ModbusSlave
       Return -2
 
     Else
-      Return -3
+      Return -1
     End If
   End Function
 
