@@ -381,14 +381,13 @@ Public Class NumPadControl
     End Sub
 
     Private Sub checkDim()
-        If (Me.pnlText.Visible) Then
-            ' Any resize snaps back to a fixed size. The control is 226x308 with the input box, or
-            ' 226x282 when the 26-pixel text panel is hidden. Setting the same size again raises
-            ' no further resize, so OnResize does not loop.
-            Me.Size = New Size(226, 308)
-        Else
-            Me.Size = New Size(226, 308 - Me.pnlText.Height)
-        End If
+        ' Any resize snaps back to the size of the keys: 226x308 as designed with the input box,
+        ' 226x282 when the 26-pixel text panel is hidden; measured from the keys, so that it follows
+        ' the scaling to the screen's font. Setting the same size again raises no further resize,
+        ' so OnResize does not loop.
+        Dim h As Integer = btnEnter.Bottom + btnBlocNum.Top
+        If (Me.pnlText.Visible) Then h += Me.pnlText.Height
+        Me.Size = New Size(btnEnter.Right + btnBlocNum.Left, h)
     End Sub
 
 #End Region
