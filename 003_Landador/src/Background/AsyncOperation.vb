@@ -60,6 +60,12 @@ Public MustInherit Class AsyncOperation
                 Throw New AlreadyRunningException
             End If
             mIsRunning = True
+            ' The outcome of the previous run is cleared before the thread starts, so IsDone and
+            ' the waits see only this run, and a Cancel made right after Start is kept.
+            mCancelledFlag = False
+            mCompleteFlag = False
+            mCancelAcknowledgedFlag = False
+            mFailedFlag = False
         End SyncLock
 
         'Start the back thread
@@ -180,13 +186,6 @@ Public MustInherit Class AsyncOperation
     End Sub
 
     Private Sub internalStart()
-        ' The flags are reset here on the worker, so until this point IsDone still reports the
-        ' previous run's outcome.
-        mCancelledFlag = False
-        mCompleteFlag = False
-        mCancelAcknowledgedFlag = False
-        mFailedFlag = False
-
         OnStarted()
 
         'Call the derived classes code for doing the work

@@ -1359,6 +1359,9 @@ Public NotInheritable Class ClientFTP
 
         Dim localEndPoint As IPEndPoint = DirectCast(s.LocalEndPoint, IPEndPoint)
         Const portCommand As String = "PORT "
+        ' Listening before PORT is sent, since a server may connect as soon as it accepts PORT;
+        ' callers Accept on this socket after LIST, RETR or STOR is accepted.
+        s.Listen(25)
 
         ' PORT sends that address with commas instead of dots, then the port as high and low byte.
         ' Port 5001 becomes ",19,137".
@@ -1369,10 +1372,6 @@ Public NotInheritable Class ClientFTP
         If replayCode <> CodiciReply.PositiveCompletion_2xx Then
             Throw New IOException(reply)
         End If
-
-        ' The server connects only after a later LIST, RETR or STOR is accepted, and callers then
-        ' Accept on this socket.
-        s.Listen(25)
 
         Return s
 

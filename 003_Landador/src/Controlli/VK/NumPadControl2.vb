@@ -29,13 +29,11 @@ Public Class NumPadControl2
 
     Private Sub mPad_SendKey(ByVal c As Keys) Handles mPad.SendKey
         Select Case c
-            Case Keys.NumPad0 To Keys.NumPad9
+            Case Keys.NumPad0 To Keys.NumPad9, Keys.Subtract
                 If Value = "0" Then Value = ""
-                Value &= CStr(c - Keys.NumPad0)
+                Value &= If(c = Keys.Subtract, "-", CStr(c - Keys.NumPad0))
             Case Keys.Decimal
                 Value &= Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator
-            Case Keys.Subtract
-                Value &= "-"
             Case Keys.Delete
                 Value = ""
         End Select

@@ -1,0 +1,75 @@
+Imports System.Threading
+Imports Landador.Background
+
+Public Class BackgroundTests
+    ''' <summary>Counts to four on its own thread, reporting each step; fails on request.</summary>
+    Private Class Counter
+        Inherits AsyncOperation
+        Public Runs As Integer
+        Public FailWith As Exception
+        ''' <summary>Set by the Completed, Cancelled or Failed event, which follow the end of the waits.</summary>
+        Public Ended As New ManualResetEventSlim
+
+        Public Sub New()
+            AddHandler Completed, Sub(s, e) Ended.Set()
+            AddHandler Cancelled, Sub(s, e) Ended.Set()
+            AddHandler Failed, Sub(s, e) Ended.Set()
+        End Sub
+
+        Public Sub Run()
+            Ended.Reset()
+            Start()
+        End Sub
+
+        Protected Overrides Sub DoWork()
+            Thread.Sleep(100)
+            If FailWith IsNot Nothing Then Throw FailWith
+            For i = 1 To 4
+                If CancelRequested Then
+                    AcknowledgeCancel()
+                    Return
+                End If
+                OnPercent(i * 25)
+                OnProgress("step " & i)
+                Thread.Sleep(20)
+            Next
+            Runs += 1
+        End Sub
+    End Class
+
+    <Fact>
+    Public Sub RunsAndReportsEachTime()
+        Dim op As New Counter
+        Dim percents As New List(Of Integer), events As New List(Of String)
+        AddHandler op.Percent, Sub(s, e) percents.Add(e.Percent)
+        AddHandler op.Progress, Sub(s, e) events.Add(e.Message)
+        AddHandler op.Started, Sub(s, e) events.Add("started")
+        op.Run()
+        Assert.Throws(Of AlreadyRunningException)(Sub() op.Run())
+        Assert.True(op.WaitUntilDone())
+        Assert.True(op.Ended.Wait(5000))
+        Assert.Equal({25, 50, 75, 100}, percents)
+        Assert.Equal({"started", "step 1", "step 2", "step 3", "step 4"}, events)
+        op.Run()
+        Assert.True(op.WaitUntilDone())
+        Assert.Equal(2, op.Runs)
+        Assert.False(op.IsRunning)
+    End Sub
+
+    <Fact>
+    Public Sub CancelAndFailureEndTheRun()
+        Dim op As New Counter
+        Dim cancelled As Boolean, failure As Exception = Nothing
+        AddHandler op.Cancelled, Sub(s, e) cancelled = True
+        AddHandler op.Failed, Sub(s, e) failure = e.Exception
+        op.Run()
+        Assert.True(op.CancelAndWait())
+        Assert.True(op.Ended.Wait(5000) AndAlso cancelled)
+        Assert.Equal(0, op.Runs)
+        op.FailWith = New IOException("disk gone")
+        op.Run()
+        Assert.False(op.WaitUntilDone())
+        Assert.True(op.Ended.Wait(5000))
+        Assert.Same(op.FailWith, failure)
+    End Sub
+End Class

@@ -1,0 +1,84 @@
+Imports System.Windows.Forms
+Imports Landador.Controlli
+Imports Landador.Controlli.VK
+
+Public Class ControlsTests
+    ''' <summary>A mouse click on the key or button named name (check boxes toggle too).</summary>
+    Private Shared Sub Click(ByVal parent As Control, ByVal name As String)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(parent.Controls.Find(name, True)(0), {EventArgs.Empty})
+    End Sub
+
+    <Fact>
+    Public Sub KeyboardSendsItsKeys()
+        Dim kb As New KeyboardControl With {.KeyboardCulture = New Globalization.CultureInfo("it-IT")}
+        Dim sent As New List(Of Keys)
+        AddHandler kb.SendKey, Sub(c) sent.Add(c)
+        Using f As New Form
+            f.Controls.Add(kb)
+            f.Show()
+            Click(kb, "btnCode17")
+            Click(kb, "btnShift")
+            Click(kb, "btnCode17")
+            Click(kb, "btnAltGr")
+            Click(kb, "btnCode19")
+            Click(kb, "btnCode41")
+            Click(kb, "btnBkspc")
+            Click(kb, "btnEnter")
+        End Using
+        Assert.Equal("qQ€", kb.TypedText)
+        Assert.Equal(String.Join(",", New Keys() {AscW("q"c), AscW("Q"c), AscW("€"c), AscW("à"c), Keys.Back, Keys.Enter}), String.Join(",", sent))
+    End Sub
+
+    <Fact>
+    Public Sub NumPadTypesTheValue()
+        Dim pad As New NumPadControl2 With {.Value = "0"}
+        Dim sent As New List(Of Keys)
+        AddHandler pad.SendKey, Sub(c) sent.Add(c)
+        Using f As New Form
+            f.Controls.Add(pad)
+            f.Show()
+            For Each key In {"btnMinus", "btn1", "btnDecimalSeparator", "btn5", "btnEnter"}
+                Click(pad, key)
+            Next
+        End Using
+        Dim sep = Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator
+        Assert.Equal("-1" & sep & "5", pad.Value)
+        Assert.Equal("Subtract,NumPad1,Decimal,NumPad5,Enter", String.Join(",", sent))
+    End Sub
+
+    <Fact>
+    Public Sub WizardStepsThroughItsPages()
+        Dim w As New Wizard With {.Dock = DockStyle.Fill}
+        Dim pages = {New WizardPage With {.HeaderCaption = "Porta"},
+                     New WizardPage With {.HeaderCaption = "Dispositivi"},
+                     New WizardPage With {.HeaderCaption = "Fine", .IsFinishButton = True}}
+        For Each p In pages
+            w.Pages.Add(p)
+        Next
+        Dim finished As Boolean, veto As Boolean = True
+        AddHandler w.BeforeMoveNext, Sub(s, e) e.Cancel = veto
+        AddHandler w.ClickFinish, Sub(s, e) finished = True
+        Using f As New Form With {.ClientSize = New System.Drawing.Size(500, 360)}
+            f.Controls.Add(w)
+            f.Show()
+            Dim header = w.Controls.Find("lblHeaderCaption", True)(0)
+            Dim nextButton = w.Controls.Find("btnNext", True)(0)
+            Assert.Same(pages(0), w.CurrentPage)
+            Click(w, "btnNext")
+            Assert.Same(pages(0), w.CurrentPage)
+            veto = False
+            Click(w, "btnNext")
+            Assert.Equal("Dispositivi", header.Text)
+            Click(w, "btnNext")
+            Assert.Same(pages(2), w.CurrentPage)
+            Assert.True(pages(2).Visible)
+            Assert.False(pages(1).Visible)
+            Assert.Equal("&Finish", nextButton.Text)
+            Click(w, "btnPrevious")
+            Assert.Same(pages(1), w.CurrentPage)
+            Click(w, "btnNext")
+            Click(w, "btnNext")
+            Assert.True(finished)
+        End Using
+    End Sub
+End Class

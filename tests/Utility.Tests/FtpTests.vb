@@ -1,0 +1,54 @@
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Threading
+Imports Landador.FTP
+
+Public Class FtpTests
+    <Fact>
+    Public Sub ListsDownloadsAndUploads()
+        Dim root As String = Path.Combine(Path.GetTempPath(), "utiltest-" & Guid.NewGuid.ToString("N"))
+        Dim data As String = Path.Combine(root, "ftp", "data")
+        Directory.CreateDirectory(data)
+        IO.File.WriteAllText(Path.Combine(data, "fan 1.log"), "speed=1200")
+        Dim free As New TcpListener(IPAddress.Loopback, 0)
+        free.Start()
+        Dim port As Integer = CType(free.LocalEndpoint, IPEndPoint).Port
+        free.Stop()
+        Using server = Process.Start(New ProcessStartInfo("/usr/bin/python3", $"-m pyftpdlib -i 127.0.0.1 -p {port} -w -d ""{Path.Combine(root, "ftp")}""") With {.UseShellExecute = False, .RedirectStandardError = True})
+            Try
+                Dim t0 = DateTime.Now
+                Do
+                    Try
+                        Using c As New TcpClient("127.0.0.1", port)
+                        End Using
+                        Exit Do
+                    Catch ex As SocketException When (DateTime.Now - t0).TotalSeconds < 10
+                        Thread.Sleep(100)
+                    End Try
+                Loop
+                Dim ftp As New ClientFTP("127.0.0.1", "/data", "anonymous", "test", port) With {.Timeout = 5000}
+                Dim list As FileInfoFTP() = Nothing, failure As Exception = Nothing
+                AddHandler ftp.GetListCompleted, Sub(s, e) list = e.FileInfo
+                AddHandler ftp.Failed, Sub(s, e) failure = e.Exception
+                ftp.BeginGetList()
+                Assert.True(ftp.WaitUntilDone(), failure?.ToString)
+                Dim entry = Assert.Single(list)
+                Assert.Equal("fan 1.log", entry.Name)
+                Assert.Equal(10, entry.Size)
+                Assert.False(entry.IsDirectory)
+
+                ftp.PassiveMode = True
+                Dim local As String = Path.Combine(root, "copy.log")
+                ftp.DownloadFile("fan 1.log", local)
+                Assert.Equal("speed=1200", IO.File.ReadAllText(local))
+                Dim upload As String = Path.Combine(root, "fan 2.log")
+                IO.File.WriteAllText(upload, "speed=900")
+                ftp.UploadFile(upload)
+                Assert.Equal("speed=900", IO.File.ReadAllText(Path.Combine(data, "fan 2.log")))
+                ftp.Logout()
+            Finally
+                server.Kill()
+            End Try
+        End Using
+    End Sub
+End Class
