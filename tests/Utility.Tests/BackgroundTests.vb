@@ -7,13 +7,22 @@ Public Class BackgroundTests
         Inherits AsyncOperation
         Public Runs As Integer
         Public FailWith As Exception
+        Public Outcome As String, Failure As Exception
         ''' <summary>Set by the Completed, Cancelled or Failed event, which follow the end of the waits.</summary>
         Public Ended As New ManualResetEventSlim
 
         Public Sub New()
-            AddHandler Completed, Sub(s, e) Ended.Set()
-            AddHandler Cancelled, Sub(s, e) Ended.Set()
-            AddHandler Failed, Sub(s, e) Ended.Set()
+            AddHandler Completed, Sub(s, e) Finish("completed")
+            AddHandler Cancelled, Sub(s, e) Finish("cancelled")
+            AddHandler Failed, Sub(s, e)
+                                   Failure = e.Exception
+                                   Finish("failed")
+                               End Sub
+        End Sub
+
+        Private Sub Finish(ByVal how As String)
+            Outcome = how
+            Ended.Set()
         End Sub
 
         Public Sub Run()
@@ -48,6 +57,7 @@ Public Class BackgroundTests
         Assert.Throws(Of AlreadyRunningException)(Sub() op.Run())
         Assert.True(op.WaitUntilDone())
         Assert.True(op.Ended.Wait(5000))
+        Assert.Equal("completed", op.Outcome)
         Assert.Equal({25, 50, 75, 100}, percents)
         Assert.Equal({"started", "step 1", "step 2", "step 3", "step 4"}, events)
         op.Run()
@@ -59,17 +69,16 @@ Public Class BackgroundTests
     <Fact>
     Public Sub CancelAndFailureEndTheRun()
         Dim op As New Counter
-        Dim cancelled As Boolean, failure As Exception = Nothing
-        AddHandler op.Cancelled, Sub(s, e) cancelled = True
-        AddHandler op.Failed, Sub(s, e) failure = e.Exception
         op.Run()
         Assert.True(op.CancelAndWait())
-        Assert.True(op.Ended.Wait(5000) AndAlso cancelled)
+        Assert.True(op.Ended.Wait(5000))
+        Assert.Equal("cancelled", op.Outcome)
         Assert.Equal(0, op.Runs)
         op.FailWith = New IOException("disk gone")
         op.Run()
         Assert.False(op.WaitUntilDone())
         Assert.True(op.Ended.Wait(5000))
-        Assert.Same(op.FailWith, failure)
+        Assert.Equal("failed", op.Outcome)
+        Assert.Same(op.FailWith, op.Failure)
     End Sub
 End Class
