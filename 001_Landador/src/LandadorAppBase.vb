@@ -19,7 +19,7 @@ Friend MustInherit Class LandadorAppBase
     Private mIsSoftwareLicense As Boolean = True
     Private mIsHardwareLicense As Boolean = True
     Private mFormMain As frmMain
-    Private mLogger As Log
+    Private mLogger As WelroFen.Log
     Private mHTMLHelp As HTMLHelp
     Protected mSetting As Settings
     Protected mChiusura As Boolean = False
@@ -28,7 +28,7 @@ Friend MustInherit Class LandadorAppBase
     Private mLicense As License
 
     '################################################# SERVER ##########################################################
-    Private mServiceLogger As Log
+    Private mServiceLogger As WelroFen.Log
     Private mServiceSetting As ServiceSettings
     Private mLandadorService As LandadorService
     Private WithEvents mServiceHost As ServiceHost
@@ -46,9 +46,9 @@ Friend MustInherit Class LandadorAppBase
         mFormMain = New frmMain(CType(Me, LandadorApplication))
 
         If mFormMain.LogControl Is Nothing Then
-            mLogger = New Log(Configurazione.App.Descrizione & " Log", FileLog, True)
+            mLogger = New WelroFen.Log(Configurazione.App.Descrizione & " Log", FileLog, True)
         Else
-            mLogger = New Log(Configurazione.App.Descrizione & " Log", FileLog, mFormMain.LogControl)
+            mLogger = New WelroFen.Log(Configurazione.App.Descrizione & " Log", FileLog, mFormMain.LogControl)
             DirectCast(mFormMain.LogControl, Control).Dock = DockStyle.Fill
             mFormMain.LogControl.Log = mLogger
         End If
@@ -106,7 +106,7 @@ Friend MustInherit Class LandadorAppBase
         ' Any language other than Italian or English leaves mHTMLHelp unchanged. In the same
         ' case GetLicenseTermsFile returns an empty string.
         Select Case l
-            Case Languages.italian
+            Case Languages.Italiano
                 mHTMLHelp = New HTMLHelp(Configurazione.App.Assembly & ".IT.CHM")
             Case Languages.english
                 mHTMLHelp = New HTMLHelp(Configurazione.App.Assembly & ".EN.CHM")
@@ -116,7 +116,7 @@ Friend MustInherit Class LandadorAppBase
     Public Function GetLicenseTermsFile() As String
         Dim ret As String = String.Empty
         Select Case mSetting.Language
-            Case Languages.italian
+            Case Languages.Italiano
                 ret = Configurazione.App.Assembly & ".IT.RTF"
             Case Languages.english
                 ret = Configurazione.App.Assembly & ".EN.RTF"
@@ -184,11 +184,11 @@ Friend MustInherit Class LandadorAppBase
         End Get
     End Property
 
-    Public Property Logger() As Log
+    Public Property Logger() As WelroFen.Log
         Get
             Return mLogger
         End Get
-        Set(value As Log)
+        Set(value As WelroFen.Log)
             mLogger = value
         End Set
     End Property
@@ -301,7 +301,7 @@ Friend MustInherit Class LandadorAppBase
         End Get
     End Property
 
-    Public ReadOnly Property ServiceLogger() As Log
+    Public ReadOnly Property ServiceLogger() As WelroFen.Log
         Get
             Return mServiceLogger
         End Get
@@ -609,7 +609,7 @@ Friend MustInherit Class LandadorAppBase
         Dim logNameFile As String = FileLogSrv
         'StartLogService
         mServiceSetting = ServiceSettings.RestoreOrEmpty(FileImpostazioniSrv)
-        mServiceLogger = New Log(logSession, logNameFile)
+        mServiceLogger = New WelroFen.Log(logSession, logNameFile)
         If mServiceSetting.SettingsServiceLog IsNot Nothing Then
             mServiceLogger.Impostazioni = mServiceSetting.SettingsServiceLog
         Else
@@ -622,7 +622,7 @@ Friend MustInherit Class LandadorAppBase
         mServiceLogger.Flush()
         'End Log Service
 
-        mLogger = New Log("Application Log", FileLog)
+        mLogger = New WelroFen.Log("Application Log", FileLog)
         mSetting = Settings.RestoreOrEmpty(FileImpostazioniApp)
         If mSetting.SettingsLog IsNot Nothing Then
             mLogger.Impostazioni = mSetting.SettingsLog

@@ -52,7 +52,7 @@ Namespace Driver
       Protected mID As Integer
       Protected mNome As String
       Protected mIndirizzo As Byte
-      Protected mTipo As Landador.DriverProtocollo.ProtocolArea
+      Protected mTipo As Driver.DriverProtocollo.ProtocolArea
       Protected mCicli As Integer   'Numero di cicli tra 2 comandi consecutuvi del medesimo tipo
       Protected mCicloCorrente As Integer  'Contatore del ciclo corrente utilizzato come contatore per la ripetizione del comando
       Protected mValore As Byte
@@ -136,7 +136,7 @@ Namespace Driver
             Return mIndirizzo
          End Get
       End Property
-      ReadOnly Property Tipo() As Landador.DriverProtocollo.ProtocolArea
+      ReadOnly Property Tipo() As Driver.DriverProtocollo.ProtocolArea
          Get
             Return mTipo
          End Get
@@ -177,7 +177,7 @@ Namespace Driver
       Public Sub New(ByVal r As ComandiRow)
          ' CType to an enum does no range check, so an IDArea with no matching ProtocolArea member
          ' is kept as an undefined value.
-         mTipo = CType(r.IDArea, Landador.DriverProtocollo.ProtocolArea)
+         mTipo = CType(r.IDArea, Driver.DriverProtocollo.ProtocolArea)
          mIndirizzo = r.Indirizzo
          mNome = r.Nome
          mAttivo = r.Attivo

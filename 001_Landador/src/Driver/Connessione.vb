@@ -485,9 +485,8 @@ Public Class Connessione
                     ' This restarts the read countdown described in pollingDispositivo.
                     comm.CicloCorrente = comm.Cicli
                     Select Case comm.Tipo
-                        Case DriverProtocollo.ProtocolArea.Status, DriverProtocollo.ProtocolArea.EEPROM, DriverProtocollo.ProtocolArea.UnitOption
-                            ' The value is the fourth byte of the reply. ActualSpeed replies set
-                            ' no value here.
+                        Case DriverProtocollo.ProtocolArea.Status, DriverProtocollo.ProtocolArea.EEPROM, DriverProtocollo.ProtocolArea.ActualSpeed
+                            ' The value is the fourth byte of the reply.
                             comm.Valore = bytes(3)
                             comm.ImpostaStato(StatoEnum.Connesso)
                             dev.UpdateVarOPC(comm)
@@ -1012,7 +1011,7 @@ Public Class Connessione
                 .Delay = ini.LeggiChiave(chDelay, 0)
                 .BaudRate = ini.LeggiChiave(chBaudRate, CInt(BaudRateEnum.B38400))
                 .DataBits = ini.LeggiChiave(chDataBits, 8)
-                .StopBits = CType(ini.LeggiChiave(chStopBits, CInt(StopBitEnum.StopBit1)), StopBitEnum)
+                .StopBits = CType(ini.LeggiChiave(chStopBits, CInt(StopBitEnum.One)), StopBitEnum)
                 .Parity = CType(ini.LeggiChiave(chParity, CInt(ParityEnum.None)), ParityEnum)
                 .PortaCOM = ini.LeggiChiave(chCOMPort, 1)
                 ' A missing key keeps the constructor default of 30.

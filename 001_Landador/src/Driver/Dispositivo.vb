@@ -24,7 +24,7 @@ Namespace Driver
             End Get
         End Property
 
-        Private ReadOnly Property Logger As Log
+        Private ReadOnly Property Logger As WelroFen.Log
             Get
                 Return Landador.modMain.LandadorApplication.Logger
             End Get

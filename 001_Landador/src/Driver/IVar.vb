@@ -59,5 +59,12 @@ Namespace Driver
         Property Subscribed As Boolean
         Property Dynamic As Boolean
         Property Description As String
+        Property Name As String
+        ReadOnly Property ItemID As String
+        ''' <summary>OPC tag handle: 0 no tag, -1 creation failed.</summary>
+        Property Handle As Integer
+        Property Value As Object
+        Property Datatype As DriverProtocollo.ProtocolDataType
+        Property Parent As Object
     End Interface
 End Namespace

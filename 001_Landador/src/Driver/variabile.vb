@@ -108,7 +108,7 @@ Namespace Driver
             mLastReadTime = Date.Now
         End Sub
 
-        Friend ReadOnly Property ItemID As String
+        Friend ReadOnly Property ItemID As String Implements IVariable.ItemID
             Get
                 If Me.Dispositivo Is Nothing Then Return String.Empty
                 If Me.Dispositivo.Connessione Is Nothing Then Return String.Empty
@@ -125,7 +125,7 @@ Namespace Driver
             End Get
         End Property
 
-        <Xml.Serialization.XmlIgnore> Public Property Value As Object
+        <Xml.Serialization.XmlIgnore> Public Property Value As Object Implements IVariable.Value
             Get
                 Return mValore
             End Get
@@ -186,7 +186,7 @@ Namespace Driver
             End Get
         End Property
 
-        Public Property Datatype As Driver.DriverProtocollo.ProtocolDataType
+        Public Property Datatype As Driver.DriverProtocollo.ProtocolDataType Implements IVariable.Datatype
             Get
                 Return CType(mTipoDati, DriverProtocollo.ProtocolDataType)
             End Get
@@ -207,7 +207,7 @@ Namespace Driver
             End Set
         End Property
 
-        <Xml.Serialization.XmlIgnore> Public Property Parent As Object
+        <Xml.Serialization.XmlIgnore> Public Property Parent As Object Implements IVariable.Parent
             Get
                 Return mParent
 
@@ -235,7 +235,7 @@ Namespace Driver
             End Set
         End Property
 
-        Public Property Name() As String
+        Public Property Name() As String Implements IVariable.Name
             Get
                 Return mName
             End Get
@@ -253,7 +253,7 @@ Namespace Driver
             End Set
         End Property
 
-        Friend Property Handle() As Integer
+        Friend Property Handle() As Integer Implements IVariable.Handle
             Get
                 Return mHandle
             End Get
@@ -451,7 +451,7 @@ Namespace Driver
                     Case VariabiliEnum.ActualSpeed
                         Dim s As Byte = GetCmd(ComandiEnum.ActualSpeed).Valore
 
-                        Dim var As Variabile = Me.Dispositivo.GetVariabile(CStr(VariabiliEnum.MaxSpeed))
+                        Dim var As Variabile = Me.Dispositivo.GetVariabile(CStr(VariabiliEnum.nMax))
                         ' Raw speed is a fraction of 250, scaled by the MaxSpeed variable's
                         ' current value: raw 125 with MaxSpeed 1500 gives 750. MaxSpeed must
                         ' already hold a value that CShort accepts.
@@ -524,7 +524,7 @@ Namespace Driver
                             cmd.Scrivi = True
                             cmd.CicloCorrente = 1
                         End If
-                        Me.Dispositivo.GetVariabile(CStr(VariabiliEnum.Speed)).UpdateValue()
+                        Me.Dispositivo.GetVariabile(CStr(VariabiliEnum.ActualSpeed)).UpdateValue()
                     Case VariabiliEnum.ActualSpeed
                         Dim s As Double = CDbl(newVal)
                         ' Only range-checked and, in simulation, stored. Outside simulation this

@@ -484,9 +484,9 @@ Partial Friend Class frmMain
         '---------------------------------------------------------------------------
         Dim savedSettingsFinestra As ImpostazioniFinestra = Impostazioni
         If sender Is msStrumentiItaliano Then
-            setLanguage(Languages.italiano)
+            setLanguage(Languages.Italiano)
         Else
-            setLanguage(Languages.inglese)
+            setLanguage(Languages.English)
         End If
         Impostazioni = savedSettingsFinestra
     End Sub
@@ -506,7 +506,7 @@ Partial Friend Class frmMain
                 '----------------------------------------------------------------------------
                 'Forzatura CurrentUICulture: il resource manager lo legge da li
                 '----------------------------------------------------------------------------
-                If .Language = Languages.inglese Then
+                If .Language = Languages.English Then
                     Landador.Utils.CultureManager.ApplicationUICulture = New CultureInfo("en")
                     ' For English, dates and numbers on this thread are formatted with the
                     ' invariant culture; for Italian they use it-IT.
@@ -545,8 +545,8 @@ Partial Friend Class frmMain
             NI.Text = App.Descrizione & mForCitect
             SetText()
 
-            msStrumentiInglese.Checked = (.Language = Languages.inglese)
-            msStrumentiItaliano.Checked = (.Language = Languages.italiano)
+            msStrumentiInglese.Checked = (.Language = Languages.English)
+            msStrumentiItaliano.Checked = (.Language = Languages.Italiano)
         End With
 
         ' Captions, context menu texts and the menu state are refreshed after SetText, because

@@ -156,9 +156,9 @@ Friend Class frmRegistrazione
 		End With
 		lblLicenceType.Text = tipoLicenza
 		If licenzaAttiva Then 
-			lblLicenceType.ForeColor = Drawing.Color.Blue 
+			lblLicenceType.ForeColor = System.Drawing.Color.Blue 
 		Else 
-			lblLicenceType.ForeColor = Drawing.Color.Red 
+			lblLicenceType.ForeColor = System.Drawing.Color.Red 
 		End If
 		' The codes are saved after every attempt, valid or not; a save failure is only logged.
 		With mLandadorApplication.License.LicenseSetting
