@@ -154,9 +154,7 @@ Friend MustInherit Class LandadorAppBase
     'Variabile per identificare se l'aplicazione gira come service o come applicazione normale
     Public ReadOnly Property IsService() As Boolean
         Get
-            ' Any non-interactive process counts as a service, not only one started by the
-            ' service manager.
-            Return Not Environment.UserInteractive
+            Return My.MyApp.IsService
         End Get
     End Property
 

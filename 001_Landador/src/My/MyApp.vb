@@ -1,0 +1,29 @@
+Namespace My
+    ''' <summary>
+    ''' Start of the program (modMain.Main): as a service it hands over to InitService, which runs
+    ''' the service; otherwise it builds the main window with Init and runs it until it closes.
+    ''' Both licence kinds (software and dongle) are allowed, so the licence checks stay on.
+    ''' </summary>
+    Friend Class MyApp
+        ''' <summary>
+        ''' True when a service manager starts the program. On Windows the process is then not
+        ''' interactive. Mono reports every process as not interactive; there mono-service calls Main
+        ''' from a domain of its own, which has no entry assembly.
+        ''' </summary>
+        Friend Shared ReadOnly Property IsService As Boolean
+            Get
+                If Type.GetType("Mono.Runtime") Is Nothing Then Return Not Environment.UserInteractive
+                Return Reflection.Assembly.GetEntryAssembly() Is Nothing
+            End Get
+        End Property
+
+        Public Sub Run(args() As String)
+            If IsService Then
+                modMain.LandadorApplication.InitService(True, True)
+            Else
+                modMain.LandadorApplication.Init(True, True)
+                Application.Run(modMain.LandadorApplication.FormMain)
+            End If
+        End Sub
+    End Class
+End Namespace
