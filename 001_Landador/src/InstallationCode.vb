@@ -84,6 +84,26 @@ Friend Class InstallationCode
             mComputerType = CType(0, Platforms)
         End If
     End Sub
+
+    ''' <summary>
+    ''' Installation code of this computer for the application appId (first 8 characters) and the
+    ''' version major.minor: the application ID, the 8 hex digits of the CRC-32 of the computer ID
+    ''' (as LicenzaSW.Register computes it), the platform with the major version, the minor version.
+    ''' </summary>
+    Public Sub New(ByVal appId As String, ByVal major As Integer, ByVal minor As Integer)
+        Me.New(encode(appId, major, minor))
+    End Sub
+
+    Private Shared Function encode(ByVal appId As String, ByVal major As Integer, ByVal minor As Integer) As String
+        Dim platform As Platforms = Utils.HardwareInfo.GetComputerType
+        Dim computerID As String = If(platform = Platforms.Bpi_M3, Utils.HardwareInfo.GetHDSerialNumber2, Utils.HardwareInfo.GetCpuID).Trim
+        Dim crc As New Utils.CRC32
+        crc.ComputeHash(Text.Encoding.ASCII.GetBytes(computerID))
+        Dim codice As New List(Of Byte)(Base32.StringToBytes(Left(appId.PadRight(8), 8) & crc.CRC32.ToString("X8")))
+        codice.Add(CByte((CInt(platform) << 4) Or (major And 15)))
+        codice.Add(CByte(minor And 255))
+        Return Base32.InserisciSeparatore(Base32.BytesToBase32(codice.ToArray))
+    End Function
 #End Region
 #Region "Metodi"
     ''' <summary>

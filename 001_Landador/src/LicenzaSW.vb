@@ -298,7 +298,7 @@ Friend Class LicenzaSW
                 & LicConstants.REG_END
         Dim mills As String = Now.Millisecond.ToString("000")
         If UdpSend(LicConstants.REG_HOSTNAME, LicConstants.REG_REMOTE_PORT, encryptStringToBytes(str & mills)) Then
-            LandadorApplication.Setting.Save(LandadorApplication.FileImpostazioni)
+            modMain.LandadorApplication.Setting.Save(modMain.LandadorApplication.FileImpostazioni)
         End If
 
     End Sub

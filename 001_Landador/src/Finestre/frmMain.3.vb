@@ -601,7 +601,7 @@ Partial Friend Class frmMain
             .Cols("Status").Caption = Risorse.TestiCommon.Status
             .Cols("Name").Caption = Risorse.TestiComuni.Nome
             .Cols("Indirizzo").Caption = Risorse.TestiComuni.Indirizzo
-            .Cols("IndirizzoGruppo").Caption = IndirizzoGruppo
+            .Cols("IndirizzoGruppo").Caption = Risorse.TestiComuni.Gruppo
             .Cols("Retries").Caption = Risorse.TestiCommon.Retries
             .Cols("Description").Caption = Risorse.TestiComuni.Descrizione
         End With

@@ -539,7 +539,7 @@ Partial Friend Class frmMain
                             ' Connessione.ReadFromIni. The count applies to connection t only if
                             ' that call leaves its section selected.
                             For i = 0 To ini.LeggiChiave("NumDisp", 0) - 1
-                                disp = Dispositivo.ReadFromIni(ini, t, i)
+                                disp = Driver.Dispositivo.ReadFromIni(ini, t, i)
                                 conn.Dispositivi.Add(disp)
                             Next
                         Next

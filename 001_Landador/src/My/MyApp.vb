@@ -22,7 +22,7 @@ Namespace My
                 modMain.LandadorApplication.InitService(True, True)
             Else
                 modMain.LandadorApplication.Init(True, True)
-                Application.Run(modMain.LandadorApplication.FormMain)
+                System.Windows.Forms.Application.Run(modMain.LandadorApplication.FormMain)
             End If
         End Sub
     End Class

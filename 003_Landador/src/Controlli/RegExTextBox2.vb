@@ -4,7 +4,8 @@ Imports Landador.RegularExpressions
 Namespace Controlli
     ''' <summary>
     ''' Text box checked against a regular expression: Pattern (set by the designer or from
-    ''' RegExType), IsValid, and the message of RegExMsgType for an invalid text.
+    ''' RegExType) and, for numbers, MinValue/MaxValue; IsValid, and the message of RegExMsgType
+    ''' for an invalid text.
     ''' </summary>
     Public Class RegExTextBox2
         Inherits TextBox
@@ -25,9 +26,17 @@ Namespace Controlli
 
         Public Property RegExMsgType As RegExp.Patterns
 
+        ''' <summary>Lowest and highest number a valid text may hold; empty means no limit.</summary>
+        Public Property MinValue As String = String.Empty
+        Public Property MaxValue As String = String.Empty
+
         Public ReadOnly Property IsValid As Boolean
             Get
-                Return Regex.IsMatch(Text, Pattern)
+                If Not Regex.IsMatch(Text, Pattern) Then Return False
+                Dim n As Double
+                If MinValue = String.Empty AndAlso MaxValue = String.Empty Then Return True
+                If Not Double.TryParse(Text, n) Then Return False
+                Return (MinValue = String.Empty OrElse n >= Double.Parse(MinValue)) AndAlso (MaxValue = String.Empty OrElse n <= Double.Parse(MaxValue))
             End Get
         End Property
 

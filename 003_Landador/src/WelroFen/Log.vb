@@ -8,6 +8,8 @@ Namespace WelroFen
     ''' through, and to SendLogDelegate when one is set.
     ''' </summary>
     Public Class Log
+        Implements IDisposable
+
         Private ReadOnly mNome As String
         Private ReadOnly mFileName As String
         Private mLogControl As ILogControl
@@ -207,6 +209,11 @@ Namespace WelroFen
         Public Sub Flush()
             SyncLock mLock
             End SyncLock
+        End Sub
+
+        ''' <summary>Closes the log window of its own, if there is one.</summary>
+        Public Sub Dispose() Implements IDisposable.Dispose
+            mFinestra?.Dispose()
         End Sub
 
         ''' <summary>Clears the log control.</summary>
