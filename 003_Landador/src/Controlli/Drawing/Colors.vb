@@ -69,7 +69,7 @@ Namespace Controlli.Drawing
         ''' <summary>The colour percent of the way from c to target.</summary>
         Private Shared Function Blend(ByVal target As Color, ByVal c As Color, ByVal percent As Integer) As Color
             Dim p As Double = Math.Max(0, Math.Min(100, percent)) / 100
-            Return Color.FromArgb(c.A, CInt(c.R + (target.R - c.R) * p), CInt(c.G + (target.G - c.G) * p), CInt(c.B + (target.B - c.B) * p))
+            Return Color.FromArgb(c.A, CInt(c.R + (CInt(target.R) - c.R) * p), CInt(c.G + (CInt(target.G) - c.G) * p), CInt(c.B + (CInt(target.B) - c.B) * p))
         End Function
     End Class
 End Namespace
