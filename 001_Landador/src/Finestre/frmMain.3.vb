@@ -152,6 +152,8 @@ Partial Friend Class frmMain
         End If
     End Sub
     Private Sub frm_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing 'OK
+        ' Application.Exit below raises Closing again under Mono; that second call lets it close.
+        If mExiting Then Exit Sub
         ' When checkModificato returns False, closing is cancelled and nothing is saved.
         If Not checkModificato() Then
             e.Cancel = True
@@ -181,6 +183,7 @@ Partial Friend Class frmMain
             ' The application exits at once only when no OPC client is connected and the driver is
             ' stopped.
             If connectedClient = 0 AndAlso Not .DriverAvviato Then
+                mExiting = True
                 Application.Exit()
             Else
                 ' The driver is stopped through the menu item, so the same code as a user stop

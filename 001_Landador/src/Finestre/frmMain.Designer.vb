@@ -119,6 +119,7 @@ Partial Class frmMain
     Private Const NO_NAME As String = "__NO_NAME__"
     Private mLandadorApplication As Landador.LandadorApplication
     Private mClicks As Integer
+    Private mExiting As Boolean
     Private Const MAX_FILE_RECENTI As Integer = 20
     Private mLeft2 As Integer
     Private mTop2 As Integer

@@ -22,6 +22,7 @@ Namespace My
                 modMain.LandadorApplication.InitService(True, True)
             Else
                 modMain.LandadorApplication.Init(True, True)
+                modMain.LandadorApplication.Logger.WriteInfo(Risorse.TestiCommon.ApplicationStarted & " - " & App.Descrizione & " " & App.VersioneConRevisione)
                 System.Windows.Forms.Application.Run(modMain.LandadorApplication.FormMain)
             End If
         End Sub

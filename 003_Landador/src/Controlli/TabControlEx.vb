@@ -427,13 +427,10 @@ Namespace Controlli
             Dim hitIndex = Me.GetTabIndexFromPoint(e.Location)
             If hitIndex <> -1 Then
                 RaiseEvent TabMouseDown(Me, e)
+                Dim e1 As New TabControlCancelEventArgs(TabPages(hitIndex), hitIndex, False, TabControlAction.Selecting)
+                Me.OnSelectedIndexChanging(e1)
             Else
-                Try
-                    Dim e1 As New TabControlCancelEventArgs(TabPages(hitIndex), hitIndex, False, TabControlAction.Selecting)
-                    Me.OnSelectedIndexChanging(e1)
-                    MyBase.OnMouseDown(e)
-                Catch ex As Exception
-                End Try
+                MyBase.OnMouseDown(e)
             End If
         End Sub
 
