@@ -132,7 +132,7 @@ Module Base32
         ' "ABCD-EFGH". Only the length after removing hyphens is checked; a mismatch gives an
         ' empty string.
         If (str.Length + 1) Mod 5 = 0 Then
-            Dim puliti As Integer = (str.Length + 1) \ 5 * 4
+            Dim puliti As Integer = ((str.Length + 1) \ 5) * 4
             s = String.Join(String.Empty, str.Split("-"c))
             If s.Length = puliti Then
                 Return s

@@ -11,3 +11,4 @@ Imports System.Runtime.InteropServices
 <Assembly: Guid(Landador.AssemblyVersion.GUID)>
 <Assembly: ComVisible(False)>
 <Assembly: System.Reflection.AssemblyVersionAttribute(Landador.AssemblyVersion.Version)>
+<Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("OPCServer.Tests")>

@@ -539,8 +539,8 @@ Namespace Controlli
             rect = e.Bounds
             selected = (e.Index = Me.SelectedIndex)
 
-            ' default string format
-            fmt = System.Drawing.StringFormat.GenericTypographic
+            ' default string format: a copy, since Mono shares GenericTypographic (its text boxes draw with it)
+            fmt = New System.Drawing.StringFormat(System.Drawing.StringFormat.GenericTypographic)
             fmt.Trimming = System.Drawing.StringTrimming.None
             fmt.FormatFlags = System.Drawing.StringFormatFlags.NoWrap
             fmt.Alignment = System.Drawing.StringAlignment.Center
