@@ -8,12 +8,12 @@ Namespace My
         ''' <summary>
         ''' True when a service manager starts the program. On Windows the process is then not
         ''' interactive. Mono reports every process as not interactive; there mono-service calls Main
-        ''' from a domain of its own, which has no entry assembly.
+        ''' from an application domain of its own.
         ''' </summary>
         Friend Shared ReadOnly Property IsService As Boolean
             Get
                 If Type.GetType("Mono.Runtime") Is Nothing Then Return Not Environment.UserInteractive
-                Return Reflection.Assembly.GetEntryAssembly() Is Nothing
+                Return Not AppDomain.CurrentDomain.IsDefaultAppDomain
             End Get
         End Property
 
