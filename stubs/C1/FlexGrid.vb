@@ -1,8 +1,8 @@
-' Stand-in for the outside grid control (C1FlexGrid) that this machine cannot have, written from
-' its callers: 005_LandadorModbusUI (namespace C1.Win.FlexGrid, this file) and 001_Landador and
-' 002_EVLETIX (namespace C1.Win.C1FlexGrid, thin subclasses in C1FlexGrid.vb). The grid draws
-' itself: cells with fixed and frozen rows and columns, data and user data, styles, binding to a
-' list, selection, editing, column resizing, sort and unbound-value events.
+' Stand-in for the outside grid control that this machine cannot have, written from its callers:
+' 005_LandadorModbusUI (namespace C1.Win.FlexGrid, this file) and 001_Landador and 002_EVLETIX
+' (namespace C1.Win.C1FlexGrid, thin subclasses in C1FlexGrid.vb). The grid draws itself: cells with
+' fixed and frozen rows and columns, data and user data, styles, binding to a list, selection,
+' editing, column resizing, sort and unbound-value events.
 ' Two strings come from the forms' resources:
 '   ColumnInfo = "cols,fixedCols[,fixedRows][,...][Columns:Entry|Entry|...]", each Entry being
 '     "Name[=Field][:Width]". Field is the bound property; it is the Name when "=" is left out and
@@ -266,9 +266,8 @@ Namespace C1.Win.FlexGrid
 
     Public Class Column
         Friend Owner As ColumnCollection, Field As String
-        Private mWidth As Integer = 80, mVisible As Boolean = True
+        Private mWidth As Integer = 80, mVisible As Boolean = True, mCaption As String = ""
         Public Property Name As String = ""
-        Public Property Caption As String = ""
         Public Property Style As New CellStyle
         ''' <summary>Value to image; the image is drawn in the cell, with the text too when ImageAndText.</summary>
         Public Property ImageMap As IDictionary
@@ -276,6 +275,17 @@ Namespace C1.Win.FlexGrid
         Public Property ImageAlign As Global.C1.Win.C1FlexGrid.ImageAlignEnum
         ''' <summary>Value to the text shown for it.</summary>
         Public Property DataMap As IDictionary
+
+        ''' <summary>Shown in row 0 when that row is fixed and its cell holds no data.</summary>
+        Public Property Caption As String
+            Get
+                Return mCaption
+            End Get
+            Set(value As String)
+                mCaption = value
+                Owner.Grid.Changed()
+            End Set
+        End Property
 
         Public Property Width As Integer
             Get
@@ -744,11 +754,11 @@ Namespace C1.Win.FlexGrid
         Friend Sub Changed() Implements IGrid.Changed
             mRow = Clamp(mRow, Rows.Fixed, Rows.Count) : mRowSel = Clamp(mRowSel, Rows.Fixed, Rows.Count)
             mCol = Clamp(mCol, Cols.Fixed, Cols.Count) : mColSel = Clamp(mColSel, Cols.Fixed, Cols.Count)
-            Dim g = Geometry()
+            Dim g = Geometry(), width = Cols.List.Where(Function(c) c.Visible).Sum(Function(c) c.Width)
             Dim wantV = (mScrollBars And System.Windows.Forms.ScrollBars.Vertical) <> 0 AndAlso g.Y(Rows.Count) > ClientSize.Height
-            Dim wantH = (mScrollBars And System.Windows.Forms.ScrollBars.Horizontal) <> 0 AndAlso g.X(Cols.Count) > ClientSize.Width - If(wantV, mV.Width, 0)
+            Dim wantH = (mScrollBars And System.Windows.Forms.ScrollBars.Horizontal) <> 0 AndAlso width > ClientSize.Width - If(wantV, mV.Width, 0)
             FitBar(mV, wantV, g.Y(Rows.Count) - g.Y(g.FR), ClientSize.Height - If(wantH, mH.Height, 0) - g.Y(g.FR))
-            FitBar(mH, wantH, g.X(Cols.Count) - g.X(g.FC), ClientSize.Width - If(wantV, mV.Width, 0) - g.X(g.FC))
+            FitBar(mH, wantH, width - g.X(g.FC), ClientSize.Width - If(wantV, mV.Width, 0) - g.X(g.FC))
             Invalidate()
         End Sub
 
@@ -962,15 +972,11 @@ Namespace C1.Win.FlexGrid
             MyBase.OnMouseDoubleClick(e)
         End Sub
 
-        ''' <summary>BeforeSort may cancel; a list that sorts itself is sorted on the column's field.</summary>
+        ''' <summary>A header click asks BeforeSort, whose handler orders the bound list, then shows the order.</summary>
         Private Sub Sort(col As Integer)
             Dim a As New TSort With {.Col = col, .Order = If(col = mSortCol AndAlso mSortOrder = SortFlags.Ascending, SortFlags.Descending, SortFlags.Ascending)}
             RaiseEvent BeforeSort(Me, a)
             If a.Cancel Then Return
-            Dim bl = TryCast(mList, IBindingList)
-            If bl IsNot Nothing AndAlso bl.SupportsSorting AndAlso Field(col) IsNot Nothing Then
-                bl.ApplySort(Field(col), If(a.Order = SortFlags.Ascending, ListSortDirection.Ascending, ListSortDirection.Descending))
-            End If
             ShowSortAt(a.Order, col)
             RaiseEvent AfterSort(Me, a)
         End Sub
@@ -1036,7 +1042,7 @@ Namespace C1.Win.FlexGrid
             mEditor.Text = If(first, GetDataDisplay(r, c))
             mEditor.Visible = True
             mEditor.Focus()
-            mEditor.SelectionStart = mEditor.Text.Length
+            If first Is Nothing Then mEditor.SelectAll() Else mEditor.SelectionStart = 1
         End Sub
 
         Private Sub FinishEditing(commit As Boolean)
