@@ -352,7 +352,7 @@ Partial Friend Class frmMain
         mLandadorApplication.License.ShowLicenceForm(Me)
     End Sub
 
-    Private Sub msFileEsci_Click(sender As Object, e As EventArgs) Handles msFileEsci.Click
+    Private Sub msFileEsci_Click(sender As Object, e As EventArgs) Handles msFileEsci.Click, cmNiEsci.Click
         Me.Close()
     End Sub
 
