@@ -152,6 +152,8 @@ Partial Friend Class frmMain
         End If
     End Sub
     Private Sub frm_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing 'OK
+        ' Application.Exit below raises Closing again under Mono; that second call lets it close.
+        If mExiting Then Exit Sub
         ' When checkModificato returns False, closing is cancelled and nothing is saved.
         If Not checkModificato() Then
             e.Cancel = True
@@ -181,6 +183,7 @@ Partial Friend Class frmMain
             ' The application exits at once only when no OPC client is connected and the driver is
             ' stopped.
             If connectedClient = 0 AndAlso Not .DriverAvviato Then
+                mExiting = True
                 Application.Exit()
             Else
                 ' The driver is stopped through the menu item, so the same code as a user stop
@@ -484,9 +487,9 @@ Partial Friend Class frmMain
         '---------------------------------------------------------------------------
         Dim savedSettingsFinestra As ImpostazioniFinestra = Impostazioni
         If sender Is msStrumentiItaliano Then
-            setLanguage(Languages.italiano)
+            setLanguage(Languages.Italiano)
         Else
-            setLanguage(Languages.inglese)
+            setLanguage(Languages.English)
         End If
         Impostazioni = savedSettingsFinestra
     End Sub
@@ -506,7 +509,7 @@ Partial Friend Class frmMain
                 '----------------------------------------------------------------------------
                 'Forzatura CurrentUICulture: il resource manager lo legge da li
                 '----------------------------------------------------------------------------
-                If .Language = Languages.inglese Then
+                If .Language = Languages.English Then
                     Landador.Utils.CultureManager.ApplicationUICulture = New CultureInfo("en")
                     ' For English, dates and numbers on this thread are formatted with the
                     ' invariant culture; for Italian they use it-IT.
@@ -545,8 +548,8 @@ Partial Friend Class frmMain
             NI.Text = App.Descrizione & mForCitect
             SetText()
 
-            msStrumentiInglese.Checked = (.Language = Languages.inglese)
-            msStrumentiItaliano.Checked = (.Language = Languages.italiano)
+            msStrumentiInglese.Checked = (.Language = Languages.English)
+            msStrumentiItaliano.Checked = (.Language = Languages.Italiano)
         End With
 
         ' Captions, context menu texts and the menu state are refreshed after SetText, because
@@ -601,7 +604,7 @@ Partial Friend Class frmMain
             .Cols("Status").Caption = Risorse.TestiCommon.Status
             .Cols("Name").Caption = Risorse.TestiComuni.Nome
             .Cols("Indirizzo").Caption = Risorse.TestiComuni.Indirizzo
-            .Cols("IndirizzoGruppo").Caption = IndirizzoGruppo
+            .Cols("IndirizzoGruppo").Caption = Risorse.TestiComuni.Gruppo
             .Cols("Retries").Caption = Risorse.TestiCommon.Retries
             .Cols("Description").Caption = Risorse.TestiComuni.Descrizione
         End With

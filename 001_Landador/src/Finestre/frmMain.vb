@@ -352,7 +352,7 @@ Partial Friend Class frmMain
         mLandadorApplication.License.ShowLicenceForm(Me)
     End Sub
 
-    Private Sub msFileEsci_Click(sender As Object, e As EventArgs) Handles msFileEsci.Click
+    Private Sub msFileEsci_Click(sender As Object, e As EventArgs) Handles msFileEsci.Click, cmNiEsci.Click
         Me.Close()
     End Sub
 
@@ -539,7 +539,7 @@ Partial Friend Class frmMain
                             ' Connessione.ReadFromIni. The count applies to connection t only if
                             ' that call leaves its section selected.
                             For i = 0 To ini.LeggiChiave("NumDisp", 0) - 1
-                                disp = Dispositivo.ReadFromIni(ini, t, i)
+                                disp = Driver.Dispositivo.ReadFromIni(ini, t, i)
                                 conn.Dispositivi.Add(disp)
                             Next
                         Next

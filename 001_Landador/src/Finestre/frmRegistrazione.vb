@@ -103,7 +103,7 @@ Friend Class frmRegistrazione
 				Dim multiLabelIndex as Integer = 0
 				For i = 0 To 3
 					If AssemblyVersion.OptionEnabled(i) Then
-						If .IsOptionPresent(i) Then
+						If .Options(i) Then
 							mLblOpzione(multiLabelIndex).Text = Risorse.TestiComuni.Abilitato
 						Else
 							mLblOpzione(multiLabelIndex).Text = Risorse.TestiComuni.Disabilitato
@@ -156,9 +156,9 @@ Friend Class frmRegistrazione
 		End With
 		lblLicenceType.Text = tipoLicenza
 		If licenzaAttiva Then 
-			lblLicenceType.ForeColor = Drawing.Color.Blue 
+			lblLicenceType.ForeColor = System.Drawing.Color.Blue 
 		Else 
-			lblLicenceType.ForeColor = Drawing.Color.Red 
+			lblLicenceType.ForeColor = System.Drawing.Color.Red 
 		End If
 		' The codes are saved after every attempt, valid or not; a save failure is only logged.
 		With mLandadorApplication.License.LicenseSetting

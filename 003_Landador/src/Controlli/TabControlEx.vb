@@ -427,15 +427,10 @@ Namespace Controlli
             Dim hitIndex = Me.GetTabIndexFromPoint(e.Location)
             If hitIndex <> -1 Then
                 RaiseEvent TabMouseDown(Me, e)
-                ' Mono selects a tab from the base MouseDown, which is not raised over a tab.
-                If e.Button = MouseButtons.Left Then Me.SelectedIndex = hitIndex
+                Dim e1 As New TabControlCancelEventArgs(TabPages(hitIndex), hitIndex, False, TabControlAction.Selecting)
+                Me.OnSelectedIndexChanging(e1)
             Else
-                Try
-                    Dim e1 As New TabControlCancelEventArgs(TabPages(hitIndex), hitIndex, False, TabControlAction.Selecting)
-                    Me.OnSelectedIndexChanging(e1)
-                    MyBase.OnMouseDown(e)
-                Catch ex As Exception
-                End Try
+                MyBase.OnMouseDown(e)
             End If
         End Sub
 
@@ -544,8 +539,8 @@ Namespace Controlli
             rect = e.Bounds
             selected = (e.Index = Me.SelectedIndex)
 
-            ' default string format
-            fmt = System.Drawing.StringFormat.GenericTypographic
+            ' default string format: a copy, since Mono shares GenericTypographic (its text boxes draw with it)
+            fmt = New System.Drawing.StringFormat(System.Drawing.StringFormat.GenericTypographic)
             fmt.Trimming = System.Drawing.StringTrimming.None
             fmt.FormatFlags = System.Drawing.StringFormatFlags.NoWrap
             fmt.Alignment = System.Drawing.StringAlignment.Center
