@@ -86,6 +86,28 @@ Public Module Funzioni
         comando(conn, "DELETE FROM [Notes] WHERE [ID] = @p0", id).ExecuteNonQuery()
     End Sub
 
+    ''' <summary>Writes note id, or adds a new note when id is Nothing.</summary>
+    Public Sub SalvaNota(ByVal conn As SQLiteConnection, ByVal id As Long?, ByVal timeStamp As DateTime, ByVal code As String, ByVal description As String)
+        Dim ts As String = timeStamp.ToString(FormatoData, CultureInfo.InvariantCulture)
+        If id.HasValue Then
+            comando(conn, "UPDATE [Notes] SET [TimeStamp] = @p0, [Code] = @p1, [Description] = @p2 WHERE [ID] = @p3", ts, code, description, id.Value).ExecuteNonQuery()
+        Else
+            comando(conn, "INSERT INTO [Notes] ([TimeStamp], [Code], [Description]) VALUES (@p0, @p1, @p2)", ts, code, description).ExecuteNonQuery()
+        End If
+    End Sub
+
+    ''' <summary>TimeStamp, Channel and Event of the [Alarm] rows from dataStart to dataEnd, in time order; no rows when the file has no [Alarm] table.</summary>
+    Public Function GetAlarms(ByVal conn As SQLiteConnection, ByVal dataStart As DateTime, ByVal dataEnd As DateTime) As DataTable
+        Dim dt As New DataTable
+        If GetTables(conn).Contains("Alarm") Then
+            Using r = comando(conn, "SELECT [TimeStamp], [Channel], [Event] FROM [Alarm] WHERE [TimeStamp] BETWEEN @p0 AND @p1 ORDER BY [TimeStamp]",
+                              dataStart.ToString(FormatoData, CultureInfo.InvariantCulture), dataEnd.ToString(FormatoData, CultureInfo.InvariantCulture)).ExecuteReader
+                dt.Load(r)
+            End Using
+        End If
+        Return dt
+    End Function
+
     ''' <summary>Sets the value, kept within the picker's limits.</summary>
     Public Sub SetDateTimePikerValue(ByVal dtp As DateTimePicker, ByVal value As DateTime)
         If value < dtp.MinDate Then value = dtp.MinDate

@@ -72,4 +72,105 @@ Public Class TrendTests
         Assert.Equal(attesi, CType(serie.Y.CopyDataOut(GetType(Double)), Double()))
         Assert.Equal(T0.AddMinutes(30), CType(serie.X.CopyDataOut(GetType(Date)), Date())(30))
     End Sub
+    ''' <summary>Runs act on the next modal window of type T as soon as it shows.</summary>
+    Private Shared Sub Rispondi(Of T As Form)(ByVal act As Action(Of T))
+        Dim tm As New Timer With {.Interval = 50}
+        AddHandler tm.Tick, Sub()
+                                Dim f = Application.OpenForms.OfType(Of T).LastOrDefault(Function(x) x.Modal AndAlso x.Visible)
+                                If f Is Nothing Then Exit Sub
+                                tm.Dispose()
+                                act(f)
+                            End Sub
+        tm.Start()
+    End Sub
+
+    Private Const Privato = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+
+    Private Function NuovoMain() As Finestre.frmMain
+        modMain.Setting = New Settings
+        Dim frm As New Finestre.frmMain
+        frm.Show()
+        frm.FileRecenti = New List(Of String) From {mFile}
+        frm.msFileRecenti.DropDownItems(0).PerformClick()
+        Application.DoEvents()
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub SavedLayoutReopensThePensAndTheRange()
+        Dim layout = Path.ChangeExtension(mFile, ".ini")
+        Using frm = NuovoMain()
+            frm.TC.btnAddPen.PerformClick()
+            Dim penne = frm.TC.pnlPenne.Controls.Cast(Of ctlPenna).ToList
+            penne(0).SetCanale("T1")
+            penne(1).SetCanale("P1_Max")
+            penne(1).txtScale.Text = "50"
+            ' The start and end pickers (private, as is the save behind its file dialog).
+            CType(GetType(TrendControl).GetProperty("dtpDateStart", Privato).GetValue(frm.TC), DateTimePicker).Value = T0.AddMinutes(10)
+            CType(GetType(TrendControl).GetProperty("dtpDateEnd", Privato).GetValue(frm.TC), DateTimePicker).Value = T0.AddMinutes(40)
+            GetType(Finestre.frmMain).GetMethod("salvaImpostazioni", Privato).Invoke(frm, {layout})
+        End Using
+        Using frm = NuovoMain()
+            frm.FileConfigRecenti = New List(Of String) From {layout}
+            frm.msFileConfigurazioniRecenti.DropDownItems(0).PerformClick()
+            Dim penne = frm.TC.pnlPenne.Controls.Cast(Of ctlPenna).ToList
+            Assert.Equal({"T1", "P1_Max"}, penne.Select(Function(p) p.Canale))
+            Assert.Equal("50", penne(1).txtScale.Text)
+            Assert.Equal(T0.AddMinutes(10), frm.TC.DateStart)
+            Assert.Equal(T0.AddMinutes(40), frm.TC.DateEnd)
+        End Using
+        File.Delete(layout)
+    End Sub
+
+    <Fact>
+    Public Sub Export2OfAllChannelsAveragesTheRowsBeforeTheMoment()
+        modMain.Setting = New Settings
+        Using f As New frmEsporta(mTrend)
+            f.dtpMomento.Value = T0.AddMinutes(30)
+            f.nudPrima.Value = 1
+            f.nudDopo.Value = 0
+            f.chkMedia.Checked = True
+            f.chkTutti.Checked = True
+            f.Show()
+            Rispondi(Of Form)(Sub(m) m.Close())
+            f.btnEsporta.PerformClick()
+        End Using
+        ' Rows strictly between 10:29:00 and 10:30:00 are 175 to 179; T1 and its min and max are the row number, P1 is 50.
+        Dim csv = Path.Combine(Path.GetDirectoryName(mFile), Path.GetFileNameWithoutExtension(mFile) & "_2_1.csv")
+        Assert.Equal({"TimeStamp;P1;P1_Max;P1_Min;T1;T1_Max;T1_Min", T0.AddSeconds(1790).ToString & ";50;50;50;177;177;177"}, File.ReadAllLines(csv))
+        File.Delete(csv)
+    End Sub
+
+    <Fact>
+    Public Sub NoteAddedWithADescriptionIsKeptAndDeleted()
+        Dim rifiutata As Boolean
+        Using frm As New Form, note As New ctlNote
+            frm.Controls.Add(note)
+            frm.Show()
+            note.File = mFile
+            Rispondi(Of frmNote)(Sub(n)
+                                     Rispondi(Of Form)(Sub(m) m.Close())
+                                     n.btnOK.PerformClick()
+                                     rifiutata = n.DialogResult = DialogResult.None
+                                     n.txtCodice.Text = "V12"
+                                     n.txtDescrizione.Text = "Valve replaced"
+                                     n.btnOK.PerformClick()
+                                 End Sub)
+            note.btnAdd.PerformClick()
+            Assert.True(rifiutata)
+        End Using
+        Using frm As New Form, note As New ctlNote
+            frm.Controls.Add(note)
+            frm.Show()
+            note.File = mFile
+            Assert.Equal({"V12", "Valve replaced"}, {note.grd.GetData(1, 2), note.grd.GetData(1, 3)})
+            note.grd.Select(1, 1)
+            note.btnDelete.PerformClick()
+            Assert.Equal(1, note.grd.Rows.Count)
+        End Using
+        Using db As New SQLiteConnection("Data Source=" & mFile)
+            db.Open()
+            Assert.Equal(0L, New SQLiteCommand("SELECT COUNT(*) FROM [Notes]", db).ExecuteScalar())
+        End Using
+    End Sub
 End Class

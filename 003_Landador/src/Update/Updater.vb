@@ -5,7 +5,8 @@ Imports Landador.Extensions
 Namespace Update
 Friend Class Updater
 
-    Private Const BaseURL As String = "https://www.softwarevendor.example/software-version.php"
+    ''' <summary>The "UpdateURL" setting of the program's .config file (appSettings), else the maker's server.</summary>
+    Private Shared ReadOnly BaseURL As String = If(Global.System.Configuration.ConfigurationManager.AppSettings("UpdateURL"), "https://www.softwarevendor.example/software-version.php")
 
     Private ReadOnly mID As Integer
     Private mHttpClient As HttpClient
