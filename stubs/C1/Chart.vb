@@ -88,7 +88,19 @@ Namespace C1.Win.C1Chart
     End Class
 
     Public Class Style
+        Friend Owner As Control
+        Private mBackColor As Color
+
+        ''' <summary>A new colour repaints the chart that owns the style.</summary>
         Public Property BackColor As Color
+            Get
+                Return mBackColor
+            End Get
+            Set(value As Color)
+                mBackColor = value
+                Owner?.Invalidate()
+            End Set
+        End Property
         Public Property ForeColor As Color = Color.Black
         Public Property Font As Font = Control.DefaultFont
         Public ReadOnly Property Border As New Border
@@ -480,6 +492,7 @@ Namespace C1.Win.C1Chart
 
         Friend Sub New(chart As C1Chart)
             mChart = chart
+            Style.Owner = chart
             AxisX = New Axis(chart, True)
             AxisY = New Axis(chart, False)
         End Sub

@@ -31,6 +31,8 @@ Public Class TrendTests
                 exec("INSERT INTO [Channels] VALUES (@p0, '', @p1, '', 0, 100, 60)", {c, c = "D1"})
             Next
             exec("CREATE TABLE [DataTable0] ([TimeStamp] DateTime NOT NULL, ""T1"" FLOAT,""P1"" FLOAT,""T1_Min"" FLOAT,""T1_Max"" FLOAT,""P1_Min"" FLOAT,""P1_Max"" FLOAT,""D1"" FLOAT, CONSTRAINT [chiave] PRIMARY KEY ([TimeStamp]))", {})
+            exec("CREATE TABLE [Alarm] ([TimeStamp] DateTime Not NULL, [Channel] String (64) Not NULL, [Event] String (16), CONSTRAINT [chiave] PRIMARY KEY([TimeStamp], [Channel]))", {})
+            exec("INSERT INTO [Alarm] VALUES ('2024-05-01 10:05:00', 'T1', 'HIGH'), ('2024-05-01 10:20:00', 'T1', 'OK')", {})
             For i = 0 To 360
                 exec("INSERT INTO [DataTable0] VALUES (@p0, @p1, 50, @p1, @p1, 50, 50, @p2)", {T0.AddSeconds(10 * i).ToString("yyyy-MM-dd HH:mm:ss"), i, i Mod 2})
             Next
@@ -108,9 +110,13 @@ Public Class TrendTests
             ' The start and end pickers (private, as is the save behind its file dialog).
             CType(GetType(TrendControl).GetProperty("dtpDateStart", Privato).GetValue(frm.TC), DateTimePicker).Value = T0.AddMinutes(10)
             CType(GetType(TrendControl).GetProperty("dtpDateEnd", Privato).GetValue(frm.TC), DateTimePicker).Value = T0.AddMinutes(40)
+            frm.msModificaAggiungiTrendViewer.PerformClick()
+            Application.DoEvents()
+            CType(frm.TabControl.TabPages(1).Controls(0), TrendControl).pnlPenne.Controls.Cast(Of ctlPenna).First.SetCanale("T1_Min")
             GetType(Finestre.frmMain).GetMethod("salvaImpostazioni", Privato).Invoke(frm, {layout})
         End Using
         Using frm = NuovoMain()
+            frm.TabControl.SelectedTab = frm.tpAlarm
             frm.FileConfigRecenti = New List(Of String) From {layout}
             frm.msFileConfigurazioniRecenti.DropDownItems(0).PerformClick()
             Dim penne = frm.TC.pnlPenne.Controls.Cast(Of ctlPenna).ToList
@@ -118,6 +124,7 @@ Public Class TrendTests
             Assert.Equal("50", penne(1).txtScale.Text)
             Assert.Equal(T0.AddMinutes(10), frm.TC.DateStart)
             Assert.Equal(T0.AddMinutes(40), frm.TC.DateEnd)
+            Assert.Equal("T1_Min", CType(frm.TabControl.TabPages(1).Controls(0), TrendControl).PenneSelezionate.Single)
         End Using
         File.Delete(layout)
     End Sub
@@ -172,5 +179,23 @@ Public Class TrendTests
             db.Open()
             Assert.Equal(0L, New SQLiteCommand("SELECT COUNT(*) FROM [Notes]", db).ExecuteScalar())
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub ReportPrintsChartTableAndAlarmsOnThePdfPrinter()
+        Assert.NotEmpty(Drawing.Printing.PrinterSettings.InstalledPrinters)
+        Dim cartella = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Dim prima = If(Directory.Exists(cartella), Directory.GetFiles(cartella, "*.pdf"), {})
+        Using frm = NuovoMain()
+            frm.msStampaReportStampa.PerformClick()
+        End Using
+        Dim nuovi = {}
+        For i = 1 To 120
+            Threading.Thread.Sleep(500)
+            If Directory.Exists(cartella) Then nuovi = Directory.GetFiles(cartella, "*.pdf").Except(prima).ToArray
+            If nuovi.Length >= 3 Then Exit For
+        Next
+        ' One file each for the chart page, the table pages and the alarms page.
+        Assert.Equal(3, nuovi.Length)
     End Sub
 End Class

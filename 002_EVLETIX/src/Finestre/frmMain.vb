@@ -783,6 +783,9 @@ Public Class frmMain
         tc.ChartForeColor = Color.FromArgb(Setting.ChartForeColor)
         ' The name uses the insert position. With two trend tabs, the new one is "Trend Viewer 3".
         tc.txtNome.Text = "Trend Viewer " & idx + 1
+        ' A page inserted at the selected index is not shown by selecting it again (Mono), and its
+        ' trend would then take its settings before its Load.
+        Me.TabControl.SelectedIndex = -1
         Me.TabControl.SelectedTab = tp
 
         ' The new tab gets the database already open. Before any file is opened, mFile is Nothing.
