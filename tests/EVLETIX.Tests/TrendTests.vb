@@ -4,7 +4,8 @@ Imports EVLETIX
 
 ''' <summary>
 ''' A trend opens a log database made as the log importer writes it (Channels with _Min/_Max
-''' channels, DataTable0 keyed by TimeStamp text) and draws its pens from the rows.
+''' channels, DataTable0 keyed by TimeStamp text, two alarms) and draws its pens from the rows; the
+''' jobs of the main window (layouts, export, notes, report) run on the same database.
 ''' </summary>
 Public Class TrendTests
     Implements IDisposable
@@ -74,6 +75,7 @@ Public Class TrendTests
         Assert.Equal(attesi, CType(serie.Y.CopyDataOut(GetType(Double)), Double()))
         Assert.Equal(T0.AddMinutes(30), CType(serie.X.CopyDataOut(GetType(Date)), Date())(30))
     End Sub
+
     ''' <summary>Runs act on the next modal window of type T as soon as it shows.</summary>
     Private Shared Sub Rispondi(Of T As Form)(ByVal act As Action(Of T))
         Dim tm As New Timer With {.Interval = 50}
@@ -195,7 +197,7 @@ Public Class TrendTests
             If Directory.Exists(cartella) Then nuovi = Directory.GetFiles(cartella, "*.pdf").Except(prima).ToArray
             If nuovi.Length >= 3 Then Exit For
         Next
-        ' One file each for the chart page, the table pages and the alarms page.
-        Assert.Equal(3, nuovi.Length)
+        ' One file each for the chart page, the table pages and the alarms page (other jobs of the machine may add more).
+        Assert.True(nuovi.Length >= 3)
     End Sub
 End Class
