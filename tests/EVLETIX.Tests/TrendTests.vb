@@ -4,7 +4,8 @@ Imports EVLETIX
 
 ''' <summary>
 ''' A trend opens a log database made as the log importer writes it (Channels with _Min/_Max
-''' channels, DataTable0 keyed by TimeStamp text) and draws its pens from the rows.
+''' channels, DataTable0 keyed by TimeStamp text, two alarms) and draws its pens from the rows; the
+''' jobs of the main window (layouts, export, notes, report) run on the same database.
 ''' </summary>
 Public Class TrendTests
     Implements IDisposable
@@ -31,6 +32,8 @@ Public Class TrendTests
                 exec("INSERT INTO [Channels] VALUES (@p0, '', @p1, '', 0, 100, 60)", {c, c = "D1"})
             Next
             exec("CREATE TABLE [DataTable0] ([TimeStamp] DateTime NOT NULL, ""T1"" FLOAT,""P1"" FLOAT,""T1_Min"" FLOAT,""T1_Max"" FLOAT,""P1_Min"" FLOAT,""P1_Max"" FLOAT,""D1"" FLOAT, CONSTRAINT [chiave] PRIMARY KEY ([TimeStamp]))", {})
+            exec("CREATE TABLE [Alarm] ([TimeStamp] DateTime Not NULL, [Channel] String (64) Not NULL, [Event] String (16), CONSTRAINT [chiave] PRIMARY KEY([TimeStamp], [Channel]))", {})
+            exec("INSERT INTO [Alarm] VALUES ('2024-05-01 10:05:00', 'T1', 'HIGH'), ('2024-05-01 10:20:00', 'T1', 'OK')", {})
             For i = 0 To 360
                 exec("INSERT INTO [DataTable0] VALUES (@p0, @p1, 50, @p1, @p1, 50, 50, @p2)", {T0.AddSeconds(10 * i).ToString("yyyy-MM-dd HH:mm:ss"), i, i Mod 2})
             Next
@@ -71,5 +74,130 @@ Public Class TrendTests
         Dim attesi = {0.0}.Concat(Enumerable.Range(1, 60).Select(Function(k) 6.0 * k - 2.5))
         Assert.Equal(attesi, CType(serie.Y.CopyDataOut(GetType(Double)), Double()))
         Assert.Equal(T0.AddMinutes(30), CType(serie.X.CopyDataOut(GetType(Date)), Date())(30))
+    End Sub
+
+    ''' <summary>Runs act on the next modal window of type T as soon as it shows.</summary>
+    Private Shared Sub Rispondi(Of T As Form)(ByVal act As Action(Of T))
+        Dim tm As New Timer With {.Interval = 50}
+        AddHandler tm.Tick, Sub()
+                                Dim f = Application.OpenForms.OfType(Of T).LastOrDefault(Function(x) x.Modal AndAlso x.Visible)
+                                If f Is Nothing Then Exit Sub
+                                tm.Dispose()
+                                act(f)
+                            End Sub
+        tm.Start()
+    End Sub
+
+    Private Const Privato = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+
+    Private Function NuovoMain() As Finestre.frmMain
+        modMain.Setting = New Settings
+        Dim frm As New Finestre.frmMain
+        frm.Show()
+        frm.FileRecenti = New List(Of String) From {mFile}
+        frm.msFileRecenti.DropDownItems(0).PerformClick()
+        Application.DoEvents()
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub SavedLayoutReopensThePensAndTheRange()
+        Dim layout = Path.ChangeExtension(mFile, ".ini")
+        Using frm = NuovoMain()
+            frm.TC.btnAddPen.PerformClick()
+            Dim penne = frm.TC.pnlPenne.Controls.Cast(Of ctlPenna).ToList
+            penne(0).SetCanale("T1")
+            penne(1).SetCanale("P1_Max")
+            penne(1).txtScale.Text = "50"
+            ' The start and end pickers (private, as is the save behind its file dialog).
+            CType(GetType(TrendControl).GetProperty("dtpDateStart", Privato).GetValue(frm.TC), DateTimePicker).Value = T0.AddMinutes(10)
+            CType(GetType(TrendControl).GetProperty("dtpDateEnd", Privato).GetValue(frm.TC), DateTimePicker).Value = T0.AddMinutes(40)
+            frm.msModificaAggiungiTrendViewer.PerformClick()
+            Application.DoEvents()
+            CType(frm.TabControl.TabPages(1).Controls(0), TrendControl).pnlPenne.Controls.Cast(Of ctlPenna).First.SetCanale("T1_Min")
+            GetType(Finestre.frmMain).GetMethod("salvaImpostazioni", Privato).Invoke(frm, {layout})
+        End Using
+        Using frm = NuovoMain()
+            frm.TabControl.SelectedTab = frm.tpAlarm
+            frm.FileConfigRecenti = New List(Of String) From {layout}
+            frm.msFileConfigurazioniRecenti.DropDownItems(0).PerformClick()
+            Dim penne = frm.TC.pnlPenne.Controls.Cast(Of ctlPenna).ToList
+            Assert.Equal({"T1", "P1_Max"}, penne.Select(Function(p) p.Canale))
+            Assert.Equal("50", penne(1).txtScale.Text)
+            Assert.Equal(T0.AddMinutes(10), frm.TC.DateStart)
+            Assert.Equal(T0.AddMinutes(40), frm.TC.DateEnd)
+            Assert.Equal("T1_Min", CType(frm.TabControl.TabPages(1).Controls(0), TrendControl).PenneSelezionate.Single)
+        End Using
+        File.Delete(layout)
+    End Sub
+
+    <Fact>
+    Public Sub Export2OfAllChannelsAveragesTheRowsBeforeTheMoment()
+        modMain.Setting = New Settings
+        Using f As New frmEsporta(mTrend)
+            f.dtpMomento.Value = T0.AddMinutes(30)
+            f.nudPrima.Value = 1
+            f.nudDopo.Value = 0
+            f.chkMedia.Checked = True
+            f.chkTutti.Checked = True
+            f.Show()
+            Rispondi(Of Form)(Sub(m) m.Close())
+            f.btnEsporta.PerformClick()
+        End Using
+        ' Rows strictly between 10:29:00 and 10:30:00 are 175 to 179; T1 and its min and max are the row number, P1 is 50.
+        Dim csv = Path.Combine(Path.GetDirectoryName(mFile), Path.GetFileNameWithoutExtension(mFile) & "_2_1.csv")
+        Assert.Equal({"TimeStamp;P1;P1_Max;P1_Min;T1;T1_Max;T1_Min", T0.AddSeconds(1790).ToString & ";50;50;50;177;177;177"}, File.ReadAllLines(csv))
+        File.Delete(csv)
+    End Sub
+
+    <Fact>
+    Public Sub NoteAddedWithADescriptionIsKeptAndDeleted()
+        Dim rifiutata As Boolean
+        Using frm As New Form, note As New ctlNote
+            frm.Controls.Add(note)
+            frm.Show()
+            note.File = mFile
+            Rispondi(Of frmNote)(Sub(n)
+                                     Rispondi(Of Form)(Sub(m) m.Close())
+                                     n.btnOK.PerformClick()
+                                     rifiutata = n.DialogResult = DialogResult.None
+                                     n.txtCodice.Text = "V12"
+                                     n.txtDescrizione.Text = "Valve replaced"
+                                     n.btnOK.PerformClick()
+                                 End Sub)
+            note.btnAdd.PerformClick()
+            Assert.True(rifiutata)
+        End Using
+        Using frm As New Form, note As New ctlNote
+            frm.Controls.Add(note)
+            frm.Show()
+            note.File = mFile
+            Assert.Equal({"V12", "Valve replaced"}, {note.grd.GetData(1, 2), note.grd.GetData(1, 3)})
+            note.grd.Select(1, 1)
+            note.btnDelete.PerformClick()
+            Assert.Equal(1, note.grd.Rows.Count)
+        End Using
+        Using db As New SQLiteConnection("Data Source=" & mFile)
+            db.Open()
+            Assert.Equal(0L, New SQLiteCommand("SELECT COUNT(*) FROM [Notes]", db).ExecuteScalar())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ReportPrintsChartTableAndAlarmsOnThePdfPrinter()
+        Assert.NotEmpty(Drawing.Printing.PrinterSettings.InstalledPrinters)
+        Dim cartella = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Dim prima = If(Directory.Exists(cartella), Directory.GetFiles(cartella, "*.pdf"), {})
+        Using frm = NuovoMain()
+            frm.msStampaReportStampa.PerformClick()
+        End Using
+        Dim nuovi = {}
+        For i = 1 To 120
+            Threading.Thread.Sleep(500)
+            If Directory.Exists(cartella) Then nuovi = Directory.GetFiles(cartella, "*.pdf").Except(prima).ToArray
+            If nuovi.Length >= 3 Then Exit For
+        Next
+        ' One file each for the chart page, the table pages and the alarms page (other jobs of the machine may add more).
+        Assert.True(nuovi.Length >= 3)
     End Sub
 End Class
