@@ -202,7 +202,9 @@ Public MustInherit Class AsyncOperation
 
         SyncLock Me
             'Se non mi conclude lo faccio ora
-            If (Not mCancelAcknowledgedFlag AndAlso Not mFailedFlag) Then completeOperation()
+            ' A run that ended by cancel or failure has let go of mBackThread, so its thread cannot
+            ' complete the next run, whose Start has already cleared the flags.
+            If mBackThread Is Thread.CurrentThread AndAlso Not mCancelAcknowledgedFlag AndAlso Not mFailedFlag Then completeOperation()
         End SyncLock
     End Sub
 
