@@ -174,13 +174,13 @@ Public Class ModbusSlaveControl
                 .Rows.Count = mMemoryArea.Length + 1
                 Dim addRif As String = String.Empty
                 Select Case mMemoryArea.Type
-                    Case DataModel.HoldingRegisterAreas
+                    Case DataModel.HoldingRegisters
                         addRif = "4x"
-                    Case DataModel.InputRegisterAreas
+                    Case DataModel.InputRegisters
                         addRif = "3x"
-                    Case DataModel.DiscreteInputAreas
+                    Case DataModel.InputCoils
                         addRif = "1x"
-                    Case DataModel.CoilAreas
+                    Case DataModel.OutputCoils
                         addRif = "0x"
                 End Select
                 Dim i As Integer
@@ -207,7 +207,7 @@ Public Class ModbusSlaveControl
             End If
             Dim row As Integer = getRowFromVar(var)
 
-            If mMemoryArea.IsRegisterArea AndAlso var.DataType = ModbusSlaveDataType.Bit Then
+            If mMemoryArea.IsRegisterArea AndAlso var.DataType = ModbusSlaveDataType.TYPE_BOOLEAN Then
                 'Variabili boolean nelle aree holding e input registers
                 'buido la struttura se necessario
                 If grd.GetUserData(row, 1) Is Nothing Then
@@ -380,7 +380,7 @@ Public Class ModbusSlaveControl
                 selVars.Add(var)
                 ' Bit variables pack 16 to a register, so every 16th one adds one register to the
                 ' span. For example, 20 bits from bit 0 span 1 register and leave bit at 4.
-                If mMemoryArea.IsRegisterArea AndAlso var.DataType = ModbusSlaveDataType.Bit Then
+                If mMemoryArea.IsRegisterArea AndAlso var.DataType = ModbusSlaveDataType.TYPE_BOOLEAN Then
                     bit += 1
                     If bit = 16 Then
                         bit = 0
@@ -427,13 +427,13 @@ Public Class ModbusSlaveControl
                 Dim numElements As Integer = var.NumElements
                 ' A non-bit variable never shares a register with the bits before it, so it starts
                 ' at the next register.
-                If blkBitStarted AndAlso dataType <> ModbusSlaveDataType.Bit Then
+                If blkBitStarted AndAlso dataType <> ModbusSlaveDataType.TYPE_BOOLEAN Then
                     bit = 0
                     addressBase += 1US
                 End If
             With var
                 .AddressBase1 = addressBase
-                If mMemoryArea.IsRegisterArea AndAlso dataType = ModbusSlaveDataType.Bit Then
+                If mMemoryArea.IsRegisterArea AndAlso dataType = ModbusSlaveDataType.TYPE_BOOLEAN Then
                     'Variabili analogichr nelle aree holding e input divise in bit
                     .Bit = bit
                     bit += 1

@@ -181,13 +181,13 @@ Public Class ctlMemoryArea
             .Cols.Count = 0
 
             Select Case mMemoryArea.Type
-                Case DataModel.HoldingRegister
+                Case DataModel.HoldingRegisters
                     prefisso = "4x"
-                Case DataModel.InputRegister
+                Case DataModel.InputRegisters
                     prefisso = "3x"
-                Case DataModel.Coil
+                Case DataModel.InputCoils
                     prefisso = "1x"
-                Case DataModel.DiscreteInput
+                Case DataModel.OutputCoils
                     prefisso = "0x"
             End Select
             .ScrollBars = ScrollBars.Vertical
@@ -270,13 +270,13 @@ Public Class ctlMemoryArea
             Dim prefisso As String = String.Empty
 
             Select Case mMemoryArea.Type
-                Case DataModel.HoldingRegister
+                Case DataModel.HoldingRegisters
                     prefisso = "4x"
-                Case DataModel.InputRegister
+                Case DataModel.InputRegisters
                     prefisso = "3x"
-                Case DataModel.Coil
+                Case DataModel.InputCoils
                     prefisso = "1x"
-                Case DataModel.DiscreteInput
+                Case DataModel.OutputCoils
                     prefisso = "0x"
             End Select
 

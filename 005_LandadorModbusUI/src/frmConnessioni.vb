@@ -442,9 +442,9 @@ Public Class frmConnessioni
         Select Case type
             Case NavigationBar.PerformScrollType.First
                 doScroll(0)
-            Case NavigationBar.PerformScrollType.Successor
+            Case NavigationBar.PerformScrollType.Next
                 doScroll(elementIndex + 1)
-            Case NavigationBar.PerformScrollType.Predecessor
+            Case NavigationBar.PerformScrollType.Prev
                 doScroll(elementIndex - 1)
             Case NavigationBar.PerformScrollType.Last
                 doScroll(elementsCount - 1)

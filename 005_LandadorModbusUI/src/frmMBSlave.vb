@@ -303,7 +303,7 @@ Public Class frmMBSlave
         End If
     End Sub
 #End Region
-    Public Sub AggiornaGrids(Optional forceUpdate As Boolean = False)
+    Public Sub AggiornaGrids(Optional forceUpdate As Boolean = False) Implements IModbusSlaveForm.AggiornaGrids
         Dim nodo As TreeNode = TV.SelectedNode
         bsVariable.DataSource = mVariables
         If IsNodoMemoryArea(nodo) Then
@@ -351,11 +351,11 @@ Public Class frmMBSlave
         Dim vc As VariableComparer = VariableComparer.Default
         Select Case CType(e.Col, grdVariabiliCols)
             Case grdVariabiliCols.Indirizzo
-                vc.SortBy(VariableComparer.ComparerType.Indirizzo)
+                vc.SortBy(VariableComparer.ComparerType.Address)
             Case grdVariabiliCols.TipoDati
-                vc.SortBy(VariableComparer.ComparerType.TipoDato)
+                vc.SortBy(VariableComparer.ComparerType.DataType)
             Case grdVariabiliCols.Valore
-                vc.SortBy(VariableComparer.ComparerType.Valore)
+                vc.SortBy(VariableComparer.ComparerType.Value)
             Case grdVariabiliCols.Name
             Case Else
                 'altre colonne, ad es. quelli mostrati con setunboundvalue

@@ -342,8 +342,8 @@ Public Class frmMemoryArea
   Private Sub performScroll(ByVal type As Controlli.NavigationBar.PerformScrollType)
     Select Case type
       Case Controlli.NavigationBar.PerformScrollType.First : doScroll(0)
-      Case Controlli.NavigationBar.PerformScrollType.Increment : doScroll(elementIndex + 1)
-      Case Controlli.NavigationBar.PerformScrollType.Decrement : doScroll(elementIndex - 1)
+      Case Controlli.NavigationBar.PerformScrollType.Next : doScroll(elementIndex + 1)
+      Case Controlli.NavigationBar.PerformScrollType.Prev : doScroll(elementIndex - 1)
       Case Controlli.NavigationBar.PerformScrollType.Last : doScroll(elementsCount - 1)
     End Select
   End Sub

@@ -106,7 +106,7 @@ Public Class frmRegisterEdit
     Private Sub rendering()
         ' Owner must be set, which ShowEditForm ensures by passing its owner to ShowDialog. The
         ' dialog copies the owner's colour only when it differs from the system default.
-        If Owner.BackColor = Drawing.SystemColors.Control Then
+        If Owner.BackColor = SystemColors.Control Then
         Else
             Me.BackColor = Owner.BackColor
         End If
