@@ -545,7 +545,7 @@ Namespace Controlli
             selected = (e.Index = Me.SelectedIndex)
 
             ' default string format
-            fmt = System.Drawing.StringFormat.GenericTypographic
+            fmt = New System.Drawing.StringFormat(System.Drawing.StringFormat.GenericTypographic)
             fmt.Trimming = System.Drawing.StringTrimming.None
             fmt.FormatFlags = System.Drawing.StringFormatFlags.NoWrap
             fmt.Alignment = System.Drawing.StringAlignment.Center
