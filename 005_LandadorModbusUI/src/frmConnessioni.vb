@@ -274,6 +274,7 @@ Public Class frmConnessioni
         End If
 
         With mModbusSlave
+            mModbusSlaveApplication.Project.Slaves.ChangeKey(mModbusSlave, txtNome.Text)
             .Name = txtNome.Text
             .Active = chkActive.Checked
             ' Both this cast and the parity cast need the combo order to match the enum order.

@@ -29,7 +29,7 @@ Public Class frmRegisterEditBool
         Next
 
         ' Writes the whole register, so changes made elsewhere since load are overwritten.
-        mDisp.Int16(mReg) = mValue
+        mDisp.UInt16(mReg) = CUShort(mValue And &HFFFF)
     End Sub
 
     'Botton OK
