@@ -274,6 +274,7 @@ Public Class frmConnessioni
         End If
 
         With mModbusSlave
+            mModbusSlaveApplication.Project.Slaves.ChangeKey(mModbusSlave, txtNome.Text)
             .Name = txtNome.Text
             .Active = chkActive.Checked
             ' Both this cast and the parity cast need the combo order to match the enum order.
@@ -442,9 +443,9 @@ Public Class frmConnessioni
         Select Case type
             Case NavigationBar.PerformScrollType.First
                 doScroll(0)
-            Case NavigationBar.PerformScrollType.Successor
+            Case NavigationBar.PerformScrollType.Next
                 doScroll(elementIndex + 1)
-            Case NavigationBar.PerformScrollType.Predecessor
+            Case NavigationBar.PerformScrollType.Prev
                 doScroll(elementIndex - 1)
             Case NavigationBar.PerformScrollType.Last
                 doScroll(elementsCount - 1)
