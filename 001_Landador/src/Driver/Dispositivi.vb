@@ -39,7 +39,7 @@ Namespace Driver
          MyBase.Add(item)
          item.Connessione = mConnessione
          'Gestione del logger
-         item.AddTags()
+         If mConnessione.Parent IsNot Nothing Then item.AddTags() ' a copy outside the project has no tags; Connessioni.Add adds them
 
       End Sub
 

@@ -103,6 +103,8 @@ Partial Friend Class frmMain
         Dim d As Dispositivo = nodoDisp.Dispositivo
         d.Connessione.Dispositivi.Remove(d)
         Dim cp As TreeNode = nodoDisp.Parent
+        ' The connection takes the selection, so the grids show what is left (Mono selects nothing).
+        If nodoDisp.IsSelected Then cp.TreeView.SelectedNode = cp
         cp.Nodes.Remove(nodoDisp)
     End Sub
 
