@@ -26,7 +26,6 @@ Namespace RegularExpressions
                 Case Patterns.AddressTCPIP : p = IPV4
                 Case Patterns.IPAddress : p = "((" & IPV4 & ")|(\\\\[a-zA-Z]\w*\\[a-zA-Z]\w*|[a-zA-Z]\w*))"
                 Case Patterns.numero : p = "(-?[0-9]+)"
-                Case Patterns.UserName : p = ".{1,32}"
                 Case Patterns.RE_NOME_VARIABILE : p = "\w{1,32}"
                 Case Else : p = "(\w{1,32})"
             End Select
@@ -39,7 +38,6 @@ Namespace RegularExpressions
                 Case Patterns.AddressTCPIP : Return "Indirizzo IP non valido (es. 192.168.0.1)"
                 Case Patterns.IPAddress : Return "Indirizzo IP o nome host non valido"
                 Case Patterns.numero : Return "Inserire un numero intero"
-                Case Patterns.UserName : Return "Da 1 a 32 caratteri"
                 Case Else : Return "Da 1 a 32 lettere, cifre o _, senza spazi"
             End Select
         End Function
