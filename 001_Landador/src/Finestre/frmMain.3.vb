@@ -411,14 +411,13 @@ Partial Friend Class frmMain
         '---------------------------------------------------------------------------
         Try
             Dim sel As Boolean
-            ' The selection state depends on which control has focus. The variables grid always
-            ' gives False, so cut, copy, delete and properties are never enabled from it.
+            ' The selection state depends on which control has focus.
             If Me.ActiveControl Is TV Then
                 sel = TV.SelectedNode IsNot Nothing
             ElseIf Me.ActiveControl Is grdConnessioni Then
                 sel = grdConnessioni.Selection.IsValid
             ElseIf Me.ActiveControl Is grdVariabili Then
-                sel = False
+                sel = grdVariabili.Selection.IsValid
             ElseIf Me.ActiveControl Is grdDisp Then
                 sel = grdDisp.Selection.IsValid
             Else
@@ -474,7 +473,7 @@ Partial Friend Class frmMain
             'editor.
         End Try
     End Sub
-    Private Sub eventiRicalcolaMenuEdit(ByVal sender As Object, ByVal e As EventArgs) Handles TV.Enter, TV.Leave
+    Private Sub eventiRicalcolaMenuEdit(ByVal sender As Object, ByVal e As EventArgs) Handles TV.Enter, TV.Leave, grdConnessioni.Enter, grdDisp.Enter, grdVariabili.Enter
         '---------------------------------------------------------------------------
         'aggiorno propietà menu Elimina,Taglia,Copia,Incolla
         '---------------------------------------------------------------------------
