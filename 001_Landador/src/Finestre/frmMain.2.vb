@@ -103,6 +103,8 @@ Partial Friend Class frmMain
         Dim d As Dispositivo = nodoDisp.Dispositivo
         d.Connessione.Dispositivi.Remove(d)
         Dim cp As TreeNode = nodoDisp.Parent
+        ' The connection takes the selection, so the grids show what is left (Mono selects nothing).
+        If nodoDisp.IsSelected Then cp.TreeView.SelectedNode = cp
         cp.Nodes.Remove(nodoDisp)
     End Sub
 
@@ -268,6 +270,7 @@ Partial Friend Class frmMain
                 Next
             Next
             .EndUpdate()
+            mClicks = 0 ' a double-click on a device left 2 here, which would cancel this expansion
             .ExpandAll()
             If .Nodes.Count > 0 Then .SelectedNode = .Nodes(0)
         End With
