@@ -8,7 +8,8 @@
 ' Checksum: the XOR of all other bytes, complemented. Codes and their data:
 '   0 GetStatus (status index)  1 GetActualSpeed ()  2 SetTargetSpeed (speed 0..255)
 '   3 SoftwareReset ()  6 Write (EEPROM address, value)  7 Read (EEPROM address)
-' Reply: &H35, address byte and group echoed, one value byte, checksum. The value is the byte read,
+' Reply, 20 ms after the request as on a 9600 baud bus (about 11 bytes there and back, and the fan's
+' turn-around): &H35, address byte and group echoed, one value byte, checksum. The value is the byte read,
 ' the actual speed (0..250 = nMax), or the byte written. A bad checksum, an unknown code or an
 ' address/group pair no fan holds gets no answer.
 Imports System.Net
@@ -117,7 +118,7 @@ Module FanSim
             SyncLock Gate
                 reply = Answer(frame, via)
             End SyncLock
-            If reply IsNot Nothing Then send(reply)
+            If reply IsNot Nothing Then Thread.Sleep(20) : send(reply)
         End While
     End Sub
 

@@ -233,6 +233,7 @@ Partial Friend Class frmMain
 
     Private Sub msStrumentiSimulation_Click(sender As Object, e As EventArgs) Handles msStrumentiSimulation.Click
         msStrumentiSimulation.Checked = Not msStrumentiSimulation.Checked
+        mLandadorApplication.Setting.Simulation = msStrumentiSimulation.Checked
     End Sub
 
     Private Sub msStrumentiTopMost_Click(sender As Object, e As EventArgs) Handles msStrumentiTopMost.Click

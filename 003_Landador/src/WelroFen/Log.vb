@@ -19,7 +19,8 @@ Namespace WelroFen
         Private ReadOnly mLock As New Object
 
         Public Property DateTimeFormat As String = "dd/MM/yyyy HH:mm:ss.fff"
-        Public Property MaxControlItem As Integer = 1000
+        ''' <summary>Rows the log control keeps. Mono's ListView lays out every row at each new entry, so a running driver that logs each frame needs a short list.</summary>
+        Public Property MaxControlItem As Integer = 100
         Public Property SendLogDelegate As SendLogDelegate
 
         ''' <summary>Logger that writes only its file.</summary>
