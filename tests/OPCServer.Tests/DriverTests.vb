@@ -123,7 +123,7 @@ Public Class DriverTests
     <Fact>
     Public Sub SilentFanTimesOutAndIsPolledAgain()
         Dim d = Start(TipiConnessione.ConnTCP, mBus.Port, 9)
-        d.Timeout = 200 : d.Retries = 1 : d.WatchTime = 1
+        d.Timeout = 200 : d.Retries = 1 : d.WatchTime = 1 ' before the first request, which waits for the window's messages
         Try
             Assert.True(WaitFor(Function() d.CounterReadErrors = 1UI AndAlso d.Status = StatoEnum.Errore), "no timeout")
             Assert.Contains(Risorse.TestiCommon.ConnessioneTimeOut2, modMain.LandadorApplication.Logger.LogControlText)
