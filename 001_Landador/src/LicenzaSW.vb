@@ -101,6 +101,11 @@ Friend Class LicenzaSW
         End Get
     End Property
 
+    ''' <summary>True when the registered key grants option i (its bit in the key's option byte).</summary>
+    Public Function IsOptionPresent(ByVal i As Integer) As Boolean
+        Return Options(i)
+    End Function
+
     Public ReadOnly Property LicenzaTemporanea As Boolean
         Get
             Return mPunti < 0

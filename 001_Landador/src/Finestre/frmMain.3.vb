@@ -104,6 +104,8 @@ Partial Friend Class frmMain
             msStrumentiUltimoProgetto.Checked = .CaricaUltimaConf
             msStrumentiRidotto.Checked = .AvviaRidotto
             msStrumentiSimulation.Checked = .Simulation
+            msStrumentiTopMost.Checked = .TopMost
+            TopMost = .TopMost
         End With
 
         '----------------------------------------------------------------------------
@@ -173,6 +175,7 @@ Partial Friend Class frmMain
             .CaricaUltimaConf = msStrumentiUltimoProgetto.Checked
             .AvviaRidotto = msStrumentiRidotto.Checked
             .Simulation = msStrumentiSimulation.Checked
+            .TopMost = msStrumentiTopMost.Checked
 
             .Save(mLandadorApplication.FileImpostazioni)
         End With
@@ -544,7 +547,7 @@ Partial Friend Class frmMain
             End If
 
             slVer.Text = App.VersioneFormattata
-            msAiutoAbout.Text &= App.Descrizione & " ..."
+            msAiutoAbout.Text = New System.ComponentModel.ComponentResourceManager(GetType(frmMain)).GetString("msAiutoAbout.Text") & App.Descrizione & " ..."
             NI.Text = App.Descrizione & mForCitect
             SetText()
 

@@ -103,7 +103,7 @@ Friend Class frmRegistrazione
 				Dim multiLabelIndex as Integer = 0
 				For i = 0 To 3
 					If AssemblyVersion.OptionEnabled(i) Then
-						If .Options(i) Then
+						If .IsOptionPresent(i) Then
 							mLblOpzione(multiLabelIndex).Text = Risorse.TestiComuni.Abilitato
 						Else
 							mLblOpzione(multiLabelIndex).Text = Risorse.TestiComuni.Disabilitato

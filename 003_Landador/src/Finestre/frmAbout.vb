@@ -64,7 +64,7 @@ Namespace Finestre
                 Return lblVersion.Text
             End Get
             Set(ByVal value As String)
-                lblVersion.Text = "Version " & value
+                lblVersion.Text = value
             End Set
         End Property
 
