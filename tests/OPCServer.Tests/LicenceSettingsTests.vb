@@ -70,6 +70,7 @@ Public Class LicenceSettingsTests
             Assert.True(f.msStrumentiTopMost.Checked AndAlso f.TopMost)
             Assert.False(f.msStrumentiAvvio.Checked OrElse f.msStrumentiInglese.Checked)
             Assert.Equal("it-IT", Threading.Thread.CurrentThread.CurrentUICulture.Name)
+            Assert.Equal("S&trumenti", f.msStrumenti.Text)
         Finally
             f.msStrumentiInglese.PerformClick()
             f.Close()
