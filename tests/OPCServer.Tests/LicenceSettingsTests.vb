@@ -49,7 +49,7 @@ Public Class LicenceSettingsTests
         End Try
     End Sub
 
-    ''' <summary>Tools menu toggles and the language, saved when the window closes, come back in the next start's window.</summary>
+    ''' <summary>Tools menu toggles, the language and the date format (Tools > Options), saved when the window closes, come back in the next start's window.</summary>
     <Fact>
     Public Sub MenuSettingsSurviveARestart()
         Dim app = modMain.LandadorApplication
@@ -60,6 +60,8 @@ Public Class LicenceSettingsTests
         For Each item In {f.msStrumentiExitWithNoClient, f.msStrumentiTopMost, f.msStrumentiSimulation, f.msStrumentiItaliano}
             item.PerformClick()
         Next
+        app.Progetto.OpzioniProgetto.DateTimeFormat.Index = 2
+        DirectCast(f, ILandadorFormMain).UpdateDateTimeFormat()
         f.Close()
 
         app.Init(True, True)
@@ -71,6 +73,7 @@ Public Class LicenceSettingsTests
             Assert.False(f.msStrumentiAvvio.Checked OrElse f.msStrumentiInglese.Checked)
             Assert.Equal("it-IT", Threading.Thread.CurrentThread.CurrentUICulture.Name)
             Assert.Equal("S&trumenti", f.msStrumenti.Text)
+            Assert.Equal("yyyy-MM-dd", app.Progetto.OpzioniProgetto.DateTimeFormat.Date)
         Finally
             f.msStrumentiInglese.PerformClick()
             f.Close()

@@ -445,6 +445,7 @@ Partial Friend Class frmMain
                 TV.Nodes.Clear()
                 AggiornaGrids()
                 .Progetto = New Project()
+                .Progetto.OpzioniProgetto.DateTimeFormat.Index = .Setting.DateTimeFormat.Index
                 .Modificato = False
                 updateTV()
             End If
