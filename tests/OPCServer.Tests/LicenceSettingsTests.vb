@@ -49,7 +49,7 @@ Public Class LicenceSettingsTests
         End Try
     End Sub
 
-    ''' <summary>Tools menu toggles, the language and the date format (Tools > Options), saved when the window closes, come back in the next start's window.</summary>
+    ''' <summary>Tools menu toggles, the language, the date format (Tools > Options) and the log options, saved when the window closes, come back in the next start's window.</summary>
     <Fact>
     Public Sub MenuSettingsSurviveARestart()
         Dim app = modMain.LandadorApplication
@@ -60,6 +60,7 @@ Public Class LicenceSettingsTests
         For Each item In {f.msStrumentiExitWithNoClient, f.msStrumentiTopMost, f.msStrumentiSimulation, f.msStrumentiItaliano}
             item.PerformClick()
         Next
+        app.Logger.Impostazioni.OpzioniLogFile.Trace = False
         app.Progetto.OpzioniProgetto.DateTimeFormat.Index = 2
         DirectCast(f, ILandadorFormMain).UpdateDateTimeFormat()
         f.Close()
@@ -74,6 +75,7 @@ Public Class LicenceSettingsTests
             Assert.Equal("it-IT", Threading.Thread.CurrentThread.CurrentUICulture.Name)
             Assert.Equal("S&trumenti", f.msStrumenti.Text)
             Assert.Equal("yyyy-MM-dd", app.Progetto.OpzioniProgetto.DateTimeFormat.Date)
+            Assert.False(app.Logger.Impostazioni.OpzioniLogFile.Trace)
         Finally
             f.msStrumentiInglese.PerformClick()
             f.Close()
