@@ -3,7 +3,6 @@ Imports Landador
 Imports Landador.Finestre
 
 ' The tests share modMain.LandadorApplication, so they must not run side by side.
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 Public Class LicenceSettingsTests
     ''' <summary>Help > Registration: the dialog shows this computer's installation code and refuses a key made for none.</summary>

@@ -3,8 +3,6 @@ Imports Landador.Driver
 Imports Landador.DriverIO
 Imports Landador.Finestre
 
-' The tests share the one application of modMain.
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>Project files, connections, devices and the edit commands, run from the main window.</summary>
 Public Class ProjectTests
