@@ -616,12 +616,14 @@ Friend MustInherit Class LandadorAppBase
             SaveServiceSetting()
         End If
         setLanguageService()
+        mConfig.Load()
         mServiceLogger.WriteInfo(Risorse.TestiCommon.InitCompleated, True)
         mServiceLogger.Flush()
         'End Log Service
 
         mLogger = New WelroFen.Log("Application Log", FileLog)
         mSetting = Settings.RestoreOrEmpty(FileImpostazioniApp)
+        mProgetto = New Project
         If mSetting.SettingsLog IsNot Nothing Then
             mLogger.Impostazioni = mSetting.SettingsLog
         End If
@@ -695,7 +697,7 @@ Friend MustInherit Class LandadorApplicationOpc
     ''' </summary>
     Private Sub mServerOPC_Disconnect(sender As Object, e As EventArgs) Handles mServerOPC.Disconnect
         'Procedura utilizzata per la terminazione del programma
-        If Environment.UserInteractive Then
+        If Not IsService Then
             If mSetting.ExitWithNoClient AndAlso mServerOPC.ClientConnections = 0 Then
                 FormMain.Close()
                 Return

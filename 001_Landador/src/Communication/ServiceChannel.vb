@@ -49,7 +49,7 @@ Namespace Communication
 
         Sub Connect() Implements IServiceChannel.Connect
             LandadorApplication.ServiceLogger.WriteInfo(Risorse.TestiCommon.ConnectInit, True)
-            mCallback = OperationContext.Current.GetCallbackChannel(Of IServiceChannelCallback)()
+            mCallback = New OneAtATime(OperationContext.Current.GetCallbackChannel(Of IServiceChannelCallback)())
             mContextChannel = OperationContext.Current.Channel
             ServiceChannel.msServiceChannels.Add(Me)
             LandadorApplication.ServiceLogger.WriteInfo(Risorse.TestiCommon.ConnectEnd.FormatWith(mContextChannel.SessionId), True)
@@ -122,6 +122,35 @@ Namespace Communication
             ServiceChannel.msServiceChannels.Remove(Me)
             mCallback = Nothing
         End Sub
+
+        ''' <summary>
+        ''' The client's callbacks, sent one at a time: the driver logs from several threads, and
+        ''' Mono's net.tcp channel mixes up messages sent at the same time.
+        ''' </summary>
+        Private Class OneAtATime
+            Implements IServiceChannelCallback
+            Private ReadOnly mCallback As IServiceChannelCallback
+
+            Sub New(callback As IServiceChannelCallback)
+                mCallback = callback
+            End Sub
+
+            Sub ShutdownRequest() Implements IServiceChannelCallback.ShutdownRequest
+                SyncLock Me : mCallback.ShutdownRequest() : End SyncLock
+            End Sub
+
+            Sub ApplicationStatusChange(isStarted As Boolean, impLog As WelroFen.ImpostazioniLog) Implements IServiceChannelCallback.ApplicationStatusChange
+                SyncLock Me : mCallback.ApplicationStatusChange(isStarted, impLog) : End SyncLock
+            End Sub
+
+            Sub SendSettings(serviceSetting As ServiceSettings) Implements IServiceChannelCallback.SendSettings
+                SyncLock Me : mCallback.SendSettings(serviceSetting) : End SyncLock
+            End Sub
+
+            Sub SendLog(str As String, tipo As WelroFen.TipoLog) Implements IServiceChannelCallback.SendLog
+                SyncLock Me : mCallback.SendLog(str, tipo) : End SyncLock
+            End Sub
+        End Class
 
 #Region "Eventi ContextChannel"
         Private Sub mContextChannel_Closed(sender As Object, e As System.EventArgs) Handles mContextChannel.Closed

@@ -7,13 +7,13 @@ Namespace My
     Friend Class MyApp
         ''' <summary>
         ''' True when a service manager starts the program. On Windows the process is then not
-        ''' interactive. Mono reports every process as not interactive; there mono-service calls Main
-        ''' from an application domain of its own.
+        ''' interactive. Mono reports every process as not interactive, and test runners too call
+        ''' code from domains of their own; there the process is mono-service's.
         ''' </summary>
         Friend Shared ReadOnly Property IsService As Boolean
             Get
                 If Type.GetType("Mono.Runtime") Is Nothing Then Return Not Environment.UserInteractive
-                Return Not AppDomain.CurrentDomain.IsDefaultAppDomain
+                Return IO.Path.GetFileName(Environment.GetCommandLineArgs()(0)) = "mono-service.exe"
             End Get
         End Property
 

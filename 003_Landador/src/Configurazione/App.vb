@@ -88,7 +88,7 @@ Public NotInheritable Class App
   'Ritorna la descrizione estratta dalle proprietà del file esequibile relativi al prodotto in uso
   Public Shared ReadOnly Property Descrizione() As String
     Get
-      Descrizione = System.Diagnostics.FileVersionInfo.GetVersionInfo(Windows.Forms.Application.ExecutablePath).Comments
+      Descrizione = System.Diagnostics.FileVersionInfo.GetVersionInfo(Path).Comments
     End Get
   End Property
 
@@ -96,35 +96,36 @@ Public NotInheritable Class App
   Public Shared ReadOnly Property Directory() As String
     Get
       ' Ends with a separator so file names can be appended directly.
-      Directory = IO.Path.GetDirectoryName(Windows.Forms.Application.ExecutablePath) & System.IO.Path.DirectorySeparatorChar
+      Directory = IO.Path.GetDirectoryName(Path) & System.IO.Path.DirectorySeparatorChar
     End Get
   End Property
 
   'Ritorna il path dell'eseguibile comprensivo di directory, nome file e estensione .exe relativo al prodotto in uso
+  ''' <remarks>The entry assembly: under mono-service the process's own executable is mono-service.exe.</remarks>
   Public Shared ReadOnly Property Path() As String
     Get
-      Return Windows.Forms.Application.ExecutablePath
+      Return If(System.Reflection.Assembly.GetEntryAssembly()?.Location, Windows.Forms.Application.ExecutablePath)
     End Get
   End Property
 
   'Ritorna il nome dell'eseguibile senza estensione relativo al prodotto in uso
   Public Shared ReadOnly Property Assembly() As String
     Get
-      Return IO.Path.GetFileNameWithoutExtension(Windows.Forms.Application.ExecutablePath)
+      Return IO.Path.GetFileNameWithoutExtension(Path)
     End Get
   End Property
 
   'Ritorna il copyright estratto dalle proprietà del file esequibile relativi al prodotto in uso
   Public Shared ReadOnly Property Copyright() As String
     Get
-      Copyright = System.Diagnostics.FileVersionInfo.GetVersionInfo(Windows.Forms.Application.ExecutablePath).LegalCopyright
+      Copyright = System.Diagnostics.FileVersionInfo.GetVersionInfo(Path).LegalCopyright
     End Get
   End Property
 
   'Ritorna la ragione sociale estratta dalle proprietà del file esequibile relativi al prodotto in uso
   Public Shared ReadOnly Property Azienda() As String
     Get
-      Azienda = System.Diagnostics.FileVersionInfo.GetVersionInfo(Windows.Forms.Application.ExecutablePath).CompanyName
+      Azienda = System.Diagnostics.FileVersionInfo.GetVersionInfo(Path).CompanyName
     End Get
   End Property
 

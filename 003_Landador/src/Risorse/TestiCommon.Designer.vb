@@ -1040,7 +1040,7 @@ Namespace Risorse
         End Property
         
         '''<summary>
-        '''  Cerca una stringa localizzata simile a Runtime: carico file di progetto ID = ({0}_{1}).
+        '''  Cerca una stringa localizzata simile a Runtime: carico file di progetto ({0}).
         '''</summary>
         Public Shared ReadOnly Property ProjectLoad() As String
             Get
