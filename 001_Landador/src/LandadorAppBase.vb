@@ -887,7 +887,7 @@ Friend MustInherit Class LandadorApplicationOpc
 
 #Region " Proprietà Variabili di Sistema "
 
-    Public Overloads Property DriverAvviato() As Boolean
+    Public Overrides Property DriverAvviato() As Boolean
         Get
             Return MyBase.DriverAvviato
         End Get

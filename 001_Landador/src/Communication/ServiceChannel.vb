@@ -29,7 +29,9 @@ Namespace Communication
 
         Public Shared ReadOnly Property ServiceChannels As List(Of ServiceChannel)
             Get
-                Return msServiceChannels
+                SyncLock msServiceChannels ' a copy: the driver's threads go through it while clients come and go
+                    Return msServiceChannels.ToList()
+                End SyncLock
             End Get
         End Property
 
@@ -51,7 +53,6 @@ Namespace Communication
             LandadorApplication.ServiceLogger.WriteInfo(Risorse.TestiCommon.ConnectInit, True)
             mCallback = New OneAtATime(OperationContext.Current.GetCallbackChannel(Of IServiceChannelCallback)())
             mContextChannel = OperationContext.Current.Channel
-            ServiceChannel.msServiceChannels.Add(Me)
             LandadorApplication.ServiceLogger.WriteInfo(Risorse.TestiCommon.ConnectEnd.FormatWith(mContextChannel.SessionId), True)
         End Sub
 
@@ -60,6 +61,7 @@ Namespace Communication
         End Sub
 
         Sub SetSettings(serviceSetting As ServiceSettings) Implements IServiceChannel.SetSettings
+            listen()
             LandadorApplication.ServiceLogger.WriteInfo(Risorse.TestiCommon.SetSettings.FormatWith(mContextChannel.SessionId), True)
 
             With serviceSetting
@@ -81,10 +83,12 @@ Namespace Communication
         End Sub
 
         Sub GetSettings() Implements IServiceChannel.GetSettings
+            listen()
             mCallback.SendSettings(LandadorApplication.ServiceSetting)
         End Sub
 
         Sub StartApplication() Implements IServiceChannel.StartApplication
+            listen()
             With LandadorApplication
                 If Not .ApplicationIsStarted Then
                     .ServiceLogger.WriteInfo(Risorse.TestiCommon.StartApplication.FormatWith(mContextChannel.SessionId), True)
@@ -94,6 +98,7 @@ Namespace Communication
         End Sub
 
         Sub StopApplication() Implements IServiceChannel.StopApplication
+            listen()
             With LandadorApplication
                 If .ApplicationIsStarted Then
                     .ServiceLogger.WriteInfo(Risorse.TestiCommon.StopApplication.FormatWith(mContextChannel.SessionId), True)
@@ -103,6 +108,7 @@ Namespace Communication
         End Sub
 
         Sub RefreshApplication() Implements IServiceChannel.RefreshApplication
+            listen()
             Dim impLog As WelroFen.ImpostazioniLog = Nothing
             If Not Logger Is Nothing Then
                 impLog = Logger.Impostazioni
@@ -111,15 +117,29 @@ Namespace Communication
         End Sub
 
         Sub SetAppSettings(impLog As WelroFen.ImpostazioniLog) Implements IServiceChannel.SetAppSettings
+            listen()
             LandadorApplication.ServiceLogger.WriteInfo(Risorse.TestiCommon.SetAppSettings.FormatWith(mContextChannel.SessionId), True)
             Logger.Impostazioni = impLog
             LandadorApplication.SaveApplicationSetting()
         End Sub
 
+        ''' <summary>
+        ''' From the client's first call after Connect on, it gets the application's status and log.
+        ''' Not from Connect: its reply goes out after it returns, and Mono's channel mixes up
+        ''' messages sent at the same time.
+        ''' </summary>
+        Private Sub listen()
+            SyncLock msServiceChannels
+                If Not msServiceChannels.Contains(Me) Then msServiceChannels.Add(Me)
+            End SyncLock
+        End Sub
+
         Private Sub privateDisconnect()
             LandadorApplication.ServiceLogger.WriteInfo(Risorse.TestiCommon.Disconnect.FormatWith(mContextChannel.SessionId), True)
+            SyncLock msServiceChannels
+                msServiceChannels.Remove(Me)
+            End SyncLock
             mContextChannel = Nothing
-            ServiceChannel.msServiceChannels.Remove(Me)
             mCallback = Nothing
         End Sub
 
