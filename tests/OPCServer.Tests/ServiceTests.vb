@@ -94,9 +94,10 @@ Public Class ServiceTests
 
     ''' <summary>
     ''' Under mono-service the program polls the fan of the project named in its service settings
-    ''' and publishes IsRunning to OPC clients; a client of the configured endpoint reads the settings, stops and starts the driver and gets
-    ''' its log; SIGTERM stops the service, whose log says so. The connection waits 200 ms between
-    ''' requests: Mono's net.tcp client takes at most 20 callbacks a second (see README).
+    ''' and publishes IsRunning to OPC clients; a client of the configured endpoint reads the
+    ''' settings, stops and starts the driver and gets its log; SIGTERM stops the service, whose log
+    ''' says so. The connection waits 200 ms between requests: Mono's net.tcp client takes at most
+    ''' 20 callbacks a second (see README).
     ''' </summary>
     <Fact>
     Public Sub ServiceRunsTheProjectAndAnswersItsChannel()
