@@ -137,7 +137,7 @@ Public Class ServiceTests
             channel.Disconnect()
             CType(channel, IClientChannel).Abort() ' Mono's duplex client does not close
         Finally
-            Process.Start("kill", service.Id.ToString).WaitForExit()
+            Process.Start("sh", $"-c ""kill {service.Id}""").WaitForExit() ' SIGTERM stops a mono-service
             Assert.True(service.WaitForExit(30000), "service still running")
         End Try
         Using s = IO.File.Open(ServiceLog, FileMode.Open, FileAccess.Read, FileShare.ReadWrite), r As New StreamReader(s)
