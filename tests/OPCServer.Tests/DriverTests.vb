@@ -21,13 +21,13 @@ Public Class FanBus
         Dim dir = Path.Combine(Path.GetTempPath(), "fanbus-" & System.Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(dir)
         mSocat = Process.Start(New ProcessStartInfo("socat", $"pty,raw,echo=0,link={dir}/sim pty,raw,echo=0,link={dir}/app") With {.UseShellExecute = False})
-        While Not File.Exists($"{dir}/app") : Thread.Sleep(50) : End While
+        While Not File.Exists($"{dir}/app") AndAlso Not mSocat.HasExited : Thread.Sleep(50) : End While
         Thread.Sleep(500) ' socat makes the ptys raw just after it links them
         Environment.SetEnvironmentVariable("COM47", $"{dir}/app")
         mSim = Process.Start(New ProcessStartInfo("mono", $"""{Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "FanSim.exe")}"" --tcp {Port} --udp {Port} --serial {dir}/sim --fans 1,2,3") With {.UseShellExecute = False, .RedirectStandardOutput = True})
         AddHandler mSim.OutputDataReceived, Sub(s, e) If e.Data IsNot Nothing Then Lines.Enqueue(e.Data)
         mSim.BeginOutputReadLine()
-        While Lines.IsEmpty : Thread.Sleep(50) : End While ' listening
+        While Lines.IsEmpty AndAlso Not mSim.HasExited : Thread.Sleep(50) : End While ' listening
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

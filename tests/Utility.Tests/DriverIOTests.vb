@@ -73,30 +73,33 @@ Public Class DriverIOTests
                 Thread.Sleep(50)
             End While
             Thread.Sleep(500) ' socat makes the ptys raw just after it links them
-            Environment.SetEnvironmentVariable("COM41", a)
-            Dim com As New COM2(Nothing)
-            com.SetTimeout(2000)
-            com.ConnectSync("", 0, 41, 9600, 8, StopBitEnum.One, ParityEnum.None)
-            Using other As New FileStream(b, FileMode.Open, FileAccess.Read, FileShare.ReadWrite, 1),
-                  otherOut As New FileStream(b, FileMode.Open, FileAccess.Write, FileShare.ReadWrite, 1)
-                com.SendSync(New Byte() {&H15, &H21, 1})
-                Dim buf(2) As Byte
-                Dim n As Integer = 0
-                While n < 3
-                    n += other.Read(buf, n, 3 - n)
-                End While
-                Assert.Equal(New Byte() {&H15, &H21, 1}, buf)
-                otherOut.Write(New Byte() {&H35, 2}, 0, 2)
-                otherOut.Flush()
-                Assert.Equal(New Byte() {&H35, 2}, com.ReceiveSync())
-            End Using
-            com.DisconnectSync()
-            Assert.Throws(Of IOTimeoutException)(Sub()
-                                                     com.ConnectSync("", 0, 41, 9600, 8, StopBitEnum.One, ParityEnum.None)
-                                                     com.ReceiveSync()
-                                                 End Sub)
-            com.DisconnectSync()
-            socat.Kill()
+            Try
+                Environment.SetEnvironmentVariable("COM41", a)
+                Dim com As New COM2(Nothing)
+                com.SetTimeout(2000)
+                com.ConnectSync("", 0, 41, 9600, 8, StopBitEnum.One, ParityEnum.None)
+                Using other As New FileStream(b, FileMode.Open, FileAccess.Read, FileShare.ReadWrite, 1),
+                      otherOut As New FileStream(b, FileMode.Open, FileAccess.Write, FileShare.ReadWrite, 1)
+                    com.SendSync(New Byte() {&H15, &H21, 1})
+                    Dim buf(2) As Byte
+                    Dim n As Integer = 0
+                    While n < 3
+                        n += other.Read(buf, n, 3 - n)
+                    End While
+                    Assert.Equal(New Byte() {&H15, &H21, 1}, buf)
+                    otherOut.Write(New Byte() {&H35, 2}, 0, 2)
+                    otherOut.Flush()
+                    Assert.Equal(New Byte() {&H35, 2}, com.ReceiveSync())
+                End Using
+                com.DisconnectSync()
+                Assert.Throws(Of IOTimeoutException)(Sub()
+                                                         com.ConnectSync("", 0, 41, 9600, 8, StopBitEnum.One, ParityEnum.None)
+                                                         com.ReceiveSync()
+                                                     End Sub)
+                com.DisconnectSync()
+            Finally
+                socat.Kill()
+            End Try
         End Using
     End Sub
 End Class
