@@ -694,8 +694,9 @@ Friend MustInherit Class LandadorApplicationOpc
     ''' service setting ExitWithNoClient stops it.
     ''' </summary>
     Private Sub mServerOPC_Disconnect(sender As Object, e As EventArgs) Handles mServerOPC.Disconnect
+        If FormMain IsNot Nothing AndAlso FormMain.InvokeRequired Then FormMain.BeginInvoke(New EventHandler(AddressOf mServerOPC_Disconnect), sender, e) : Return ' the OPC server calls back on its own thread
         'Procedura utilizzata per la terminazione del programma
-        If Environment.UserInteractive Then
+        If FormMain IsNot Nothing Then
             If mSetting.ExitWithNoClient AndAlso mServerOPC.ClientConnections = 0 Then
                 FormMain.Close()
                 Return

@@ -39,7 +39,7 @@ Friend Class RegistryOPC
     Public Sub AggiungiRegistrazioni(isService As Boolean)
 
         'Creo i riferimenti agli hive di windows
-        Dim hiveCLSID As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(CLSID, True)
+        Dim hiveCLSID As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.ClassesRoot.CreateSubKey(CLSID)
         Dim keyCLSID As Microsoft.Win32.RegistryKey = hiveCLSID.CreateSubKey(mGUID)
         hiveCLSID.Close()
 
@@ -95,7 +95,7 @@ Friend Class RegistryOPC
 
         keyversionIndependentProgID.Close()
 
-        Dim hiveAppID As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(APP_ID, True)
+        Dim hiveAppID As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.ClassesRoot.CreateSubKey(APP_ID)
         keyCLSID = hiveAppID.CreateSubKey(mName)
         hiveAppID.Close()
 
@@ -103,7 +103,7 @@ Friend Class RegistryOPC
         keyCLSID.SetValue(APP_ID, mGUID, Microsoft.Win32.RegistryValueKind.String)
         keyCLSID.Close()
 
-        hiveAppID = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(APP_ID, True)
+        hiveAppID = Microsoft.Win32.Registry.ClassesRoot.CreateSubKey(APP_ID)
         keyCLSID = hiveAppID.CreateSubKey(mGUID)
         hiveAppID.Close()
 
@@ -127,7 +127,7 @@ Friend Class RegistryOPC
     ''' <remarks>Dovrebbe essere Friend, ma non posso accedere dal progetto setup</remarks>
     Public Sub EliminaRegistrazioni()
 
-        Dim hiveCLSID As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(CLSID, True)
+        Dim hiveCLSID As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.ClassesRoot.CreateSubKey(CLSID)
         If containsSubKey(hiveCLSID, mGUID) Then
             hiveCLSID.DeleteSubKeyTree(mGUID)
         End If
@@ -137,13 +137,13 @@ Friend Class RegistryOPC
             Microsoft.Win32.Registry.ClassesRoot.DeleteSubKeyTree(mOPCName)
         End If
 
-        Dim hiveAppID As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(APP_ID, True)
+        Dim hiveAppID As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.ClassesRoot.CreateSubKey(APP_ID)
         If containsSubKey(hiveAppID, mName) Then
             hiveAppID.DeleteSubKeyTree(mName)
         End If
         hiveAppID.Close()
 
-        hiveAppID = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(APP_ID, True)
+        hiveAppID = Microsoft.Win32.Registry.ClassesRoot.CreateSubKey(APP_ID)
         If containsSubKey(hiveAppID, mGUID) Then
             hiveAppID.DeleteSubKeyTree(mGUID)
         End If
@@ -154,7 +154,7 @@ Friend Class RegistryOPC
     Private Function containsSubKey(reg As Microsoft.Win32.RegistryKey, subKeyName As String) As Boolean
         Dim list As New List(Of String)
         list.AddRange(reg.GetSubKeyNames)
-        Return list.Contains(subKeyName)
+        Return list.Contains(subKeyName, StringComparer.OrdinalIgnoreCase) ' key names ignore case (Mono keeps them in lower case)
     End Function
 
 End Class

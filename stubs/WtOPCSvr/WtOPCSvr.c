@@ -3,8 +3,10 @@
  * ReadTagWithTimeStamp. It keeps the tags in memory and serves them to line clients on
  * 127.0.0.1:$WTOPCSVR_PORT (default 48400), one command a line, one reply line each
  * (LIST also sends one line per tag before its reply):
- *   LIST | READ name | WRITE name value | REMOVE name | STATUS
+ *   LIST | READ name | WRITE name value | REMOVE name | STATUS (state, clients, server rate, vendor)
  * A name ends at the first tab or space in WRITE. Each connection counts as a client.
+ * RequestDisconnect sends each client the line SHUTDOWN (the OPC shutdown request); a client
+ * leaves by closing its connection, or stays. UninitWTOPCsvr closes every connection.
  * READ or WRITE of a tag that is missing or suspended first calls the unknown-item callback;
  * when no client uses a tag any more (REMOVE, disconnect) the removed-item callback runs.
  * Deactivate30MinTimer accepts no code, so clients are served for 30 minutes after InitWTOPCsvr.
@@ -35,7 +37,7 @@ typedef struct { char *name; VARIANT val; short quality; int64_t time; int writa
 
 static pthread_mutex_t mx = PTHREAD_MUTEX_INITIALIZER;
 static Tag *tags;
-static int ntags, nclients, state, listener = -1, fds[MAXCLIENTS];
+static int ntags, nclients, state, srvrate, listener = -1, fds[MAXCLIENTS];
 static char *vendor;
 static time_t started;
 static pthread_t acceptor;
@@ -178,7 +180,7 @@ static void command(int c, int fd, char *cmd) {
         pthread_mutex_unlock(&mx);
         say(fd, "OK %d", n);
     } else if (!strcasecmp(cmd, "STATUS")) {
-        say(fd, "OK %d %d %s", state, nclients, vendor ? vendor : "");
+        say(fd, "OK %d %d %d %s", state, nclients, srvrate, vendor ? vendor : "");
     } else if (!strcasecmp(cmd, "REMOVE")) {
         pthread_mutex_lock(&mx);
         int h = find(arg);
@@ -269,22 +271,24 @@ int InitWTOPCsvr(const uint8_t *clsid, int rate) {
         for (int c = 0; c < MAXCLIENTS; c++) fds[c] = -1;
     }
     listener = fd;
+    srvrate = rate;
     pthread_create(&acceptor, NULL, accepting, NULL);
     return 1;
 }
-void RequestDisconnect(void) {
+static void toClients(int shut) {
     pthread_mutex_lock(&mx);
     for (int c = 0; c < MAXCLIENTS; c++)
-        if (fds[c] >= 0) shutdown(fds[c], SHUT_RDWR);
+        if (fds[c] >= 0) { if (shut) shutdown(fds[c], SHUT_RDWR); else say(fds[c], "SHUTDOWN"); }
     pthread_mutex_unlock(&mx);
 }
+void RequestDisconnect(void) { toClients(0); }
 int UninitWTOPCsvr(void) {
     if (listener < 0) return 0;
     shutdown(listener, SHUT_RDWR);
     pthread_join(acceptor, NULL);
     close(listener);
     listener = -1;
-    RequestDisconnect();
+    toClients(1);
     return 1;
 }
 int Deactivate30MinTimer(const char *code) { return 0; }

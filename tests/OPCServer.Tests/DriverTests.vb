@@ -46,7 +46,7 @@ Public Class DriverTests
     End Sub
 
     ''' <summary>Pumps the window's messages until done holds or seconds pass.</summary>
-    Private Shared Function WaitFor(done As Func(Of Boolean), Optional seconds As Double = 10) As Boolean
+    Friend Shared Function WaitFor(done As Func(Of Boolean), Optional seconds As Double = 10) As Boolean
         Dim t0 = DateTime.Now
         While Not done() AndAlso (DateTime.Now - t0).TotalSeconds < seconds
             Application.DoEvents()
@@ -55,7 +55,7 @@ Public Class DriverTests
         Return done()
     End Function
 
-    Private Shared Function MainWindow() As frmMain
+    Friend Shared Function MainWindow() As frmMain
         Dim app = modMain.LandadorApplication
         If app.FormMain Is Nothing Then app.Init(True, True)
         app.FormMain.Show()
@@ -63,7 +63,7 @@ Public Class DriverTests
     End Function
 
     ''' <summary>Puts a project of one connection with the fan address:1 in the main window, shows the fan's variables and starts the driver.</summary>
-    Private Shared Function Start(kind As TipiConnessione, port As Integer, address As Integer) As Dispositivo
+    Friend Shared Function Start(kind As TipiConnessione, port As Integer, address As Integer) As Dispositivo
         Dim f = MainWindow()
         Dim conn As New Connessione With {.Name = kind.ToString, .TipoConnessione = kind, .HostRemoto = "127.0.0.1", .PortaRemota = port,
                                           .PortaCOM = 47, .BaudRate = 9600, .DataBits = 8, .WatchTime = 1}
@@ -79,7 +79,7 @@ Public Class DriverTests
     End Function
 
     ''' <summary>Stop in the main window; the connection leaves the project.</summary>
-    Private Shared Sub [Stop](d As Dispositivo)
+    Friend Shared Sub [Stop](d As Dispositivo)
         Dim f = modMain.LandadorApplication.FormMain
         f.msStop.PerformClick()
         modMain.LandadorApplication.Progetto.Connessioni.Remove(d.Connessione)

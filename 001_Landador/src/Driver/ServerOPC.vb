@@ -337,7 +337,7 @@ Public Class ServerOPC
                 Return
             End If
 
-            Me.mLogger.WriteTrace(TestiCommon.ScritturaOpcItem.FormatWith(item.ItemID, Converter.AllToString(newValue)), True)
+            Me.mLogger.WriteTrace(TestiCommon.ScritturaOpcItem.FormatWith(item.ItemID, item.Name, item.TipoDatiToString, Converter.AllToString(item.Value), Converter.AllToString(newValue)), True)
         End If
     End Sub
 

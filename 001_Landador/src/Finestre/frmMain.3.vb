@@ -211,12 +211,14 @@ Partial Friend Class frmMain
             ' the application exits without asking.
             If .Chiusura AndAlso Not .Progetto.OpzioniProgetto.CloseWithClientConnected Then
                 If MessageBox.Show(Me, Risorse.TestiCommon.strOPC1, Risorse.TestiCommon.strOPCServer3, MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation) = Windows.Forms.DialogResult.Yes Then
+                    mExiting = True
                     Application.Exit()
                 End If
                 ' If the user answers No, the form stays open and the next close starts the
                 ' sequence again.
                 .Chiusura = False
             Else
+                mExiting = True
                 Application.Exit()
             End If
         End With
