@@ -13,6 +13,7 @@
  * Mono passes Object as a VARIANT (with MarshalAs Struct) and frees BSTRs as Mono 6.8 on Linux
  * allocates them: malloc'd block, 4-byte byte length, then the UTF-16 text. */
 #include <arpa/inet.h>
+#include <errno.h>
 #include <iconv.h>
 #include <pthread.h>
 #include <stdarg.h>
@@ -228,17 +229,20 @@ static void *client(void *p) {
     char *line = NULL;
     size_t size = 0;
     if (cbMsg) cbMsg("client connected");
-    while (getline(&line, &size, in) > 0) {
+    while ((errno = 0, getline(&line, &size, in)) > 0) {
         line[strcspn(line, "\r\n")] = 0;
         command(c, fd, line);
     }
+    /* Mono interrupts the threads that called into it when it exits: no calls back then. */
+    int exiting = errno == EINTR;
     free(line);
-    for (int h = 1; h <= ntags; h++) release(c, h);
+    for (int h = 1; h <= ntags && !exiting; h++) release(c, h);
     pthread_mutex_lock(&mx);
     fds[c] = -1;
     int n = --nclients;
     fclose(in);
     pthread_mutex_unlock(&mx);
+    if (exiting) return NULL;
     if (cbMsg) cbMsg("client disconnected");
     if (cbDisconnect) cbDisconnect(n);
     return NULL;
