@@ -57,7 +57,7 @@ Public Class OpcTests
                              tags.Where(Function(t) t.StartsWith("ConnTCP.")).Take(11))
                 Assert.Equal(d.Variabili.Select(Function(v) "ConnTCP.Fan1." & v.Name), tags.Where(Function(t) t.StartsWith("ConnTCP.")).Skip(11))
                 Assert.True(DriverTests.WaitFor(Function() c.Read("ConnTCP.Fan1.nMax") = "1500" AndAlso c.Read("ConnTCP.Fan1.SerialNumber") = "210001"), "no values of the fan")
-                ' (The root tags keep the values of the first window of the test run: the native server keeps a name once made.)
+                ' The root tags hold the values of the run's first window (the native server keeps a name once made), so the count is read from the server's variable.
                 Assert.True(DriverTests.WaitFor(Function() CInt(modMain.LandadorApplication.ServerOPC.VariableClientConnected.Value) = 1), "client not counted")
             End Using
         Finally
@@ -65,7 +65,7 @@ Public Class OpcTests
         End Try
     End Sub
 
-    ''' <summary>A client's write to a variable tag is refused while the driver is stopped; started, it goes to the fan, whose speed the client then reads.</summary>
+    ''' <summary>While the driver runs, a client's write to a variable tag goes to the fan, whose speed the client then reads; stopped, the write is refused.</summary>
     <Fact>
     Public Sub ClientWriteReachesTheFan()
         Dim d = DriverTests.Start(TipiConnessione.ConnTCP, mBus.Port, 2)
