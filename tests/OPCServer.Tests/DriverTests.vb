@@ -57,7 +57,7 @@ Public Class DriverTests
 
     Friend Shared Function MainWindow() As frmMain
         Dim app = modMain.LandadorApplication
-        If app.FormMain Is Nothing Then app.Init(True, True)
+        If app.FormMain Is Nothing OrElse app.FormMain.IsDisposed Then InitAlone()
         app.Modificato = False ' else a window not shown yet asks to save an earlier test's project when it loads
         app.FormMain.Show()
         Return app.FormMain

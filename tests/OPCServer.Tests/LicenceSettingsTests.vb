@@ -9,7 +9,7 @@ Public Class LicenceSettingsTests
     <Fact>
     Public Sub RegistrationRefusesAWrongKey()
         Dim app = modMain.LandadorApplication
-        app.Init(True, True)
+        InitAlone()
         Using f As New frmRegistrazione(app, False)
             f.Show(app.FormMain)
             Assert.Equal(New InstallationCode("", 0, 0).HardwareID, New InstallationCode(f.txtCodiceInstallazione.Text).HardwareID)
@@ -25,7 +25,7 @@ Public Class LicenceSettingsTests
     <Fact>
     Public Sub UnlicensedDriverStopsAtTheDemoLimit()
         Dim app = modMain.LandadorApplication
-        app.Init(True, True)
+        InitAlone()
         app.InitTags()
         Dim tick = GetType(License).GetMethod("mTimerLicenza_Elapsed", BindingFlags.NonPublic Or BindingFlags.Instance)
         Dim conn As New Driver.Connessione
@@ -53,7 +53,7 @@ Public Class LicenceSettingsTests
     Public Sub MenuSettingsSurviveARestart()
         Dim app = modMain.LandadorApplication
         IO.File.Delete(app.FileImpostazioni)
-        app.Init(True, True)
+        InitAlone()
         Dim f = app.FormMain
         f.Show()
         For Each item In {f.msStrumentiExitWithNoClient, f.msStrumentiTopMost, f.msStrumentiSimulation, f.msStrumentiItaliano}
@@ -64,7 +64,7 @@ Public Class LicenceSettingsTests
         DirectCast(f, ILandadorFormMain).UpdateDateTimeFormat()
         f.Close()
 
-        app.Init(True, True)
+        InitAlone()
         f = app.FormMain
         f.Show()
         Try

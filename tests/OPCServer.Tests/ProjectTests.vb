@@ -11,7 +11,7 @@ Public Class ProjectTests
 
     ''' <summary>A main window shown on an empty project (no last project, no start).</summary>
     Public Sub New()
-        mApp.Init(True, True)
+        InitAlone()
         mApp.Setting.CaricaUltimaConf = False
         mApp.Setting.Avviato = False
         mApp.Setting.AvviaRidotto = False

@@ -1,12 +1,25 @@
 Imports Landador
 Imports Landador.Driver
 
+Friend Module TestWindows
+    ''' <summary>
+    ''' The window start (LandadorApplication.Init) with the windows of earlier tests gone: they are
+    ''' disposed, not closed, so none of them saves its menu states when a later window exits.
+    ''' </summary>
+    Friend Sub InitAlone()
+        For Each f In Application.OpenForms.Cast(Of Form).ToList()
+            f.Dispose()
+        Next
+        modMain.LandadorApplication.Init(True, True)
+    End Sub
+End Module
+
 Public Class StartTests
     ''' <summary>The start of the window (LandadorApplication.Init) builds the main window with its texts and its log.</summary>
     <Fact>
     Public Sub InitBuildsTheMainWindow()
         Dim app = modMain.LandadorApplication
-        app.Init(True, True)
+        InitAlone()
         Dim f = app.FormMain
         Assert.Equal({"&File", "&Edit", "&Add", "&Tools", "&Start", "S&top", "&Help"}, f.mnuStrip.Items.Cast(Of ToolStripItem).Select(Function(i) i.Text))
         Assert.Equal("E&xit", f.msFileEsci.Text)
