@@ -4,13 +4,15 @@ Imports Landador.Driver
 Friend Module TestWindows
     ''' <summary>
     ''' The window start (LandadorApplication.Init) with the windows of earlier tests gone: they are
-    ''' disposed, not closed, so none of them saves its menu states when a later window exits.
+    ''' disposed, not closed, so none of them saves its menu states when a later window exits; and
+    ''' the new window, when it loads, does not ask to save an earlier test's project.
     ''' </summary>
     Friend Sub InitAlone()
         For Each f In Application.OpenForms.Cast(Of Form).ToList()
             f.Dispose()
         Next
         modMain.LandadorApplication.Init(True, True)
+        modMain.LandadorApplication.Modificato = False
     End Sub
 End Module
 
