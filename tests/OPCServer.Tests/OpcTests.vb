@@ -87,7 +87,6 @@ Public Class OpcTests
     <Fact>
     Public Sub ClosingWithAClientConnectedAsks()
         Dim f = DriverTests.MainWindow(), app = modMain.LandadorApplication
-        app.Modificato = False
         app.Progetto.OpzioniProgetto.CloseWithClientConnected = False
         Using c As New OpcClient
             c.Ask("STATUS")

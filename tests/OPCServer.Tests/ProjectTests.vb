@@ -15,7 +15,6 @@ Public Class ProjectTests
         mApp.Setting.CaricaUltimaConf = False
         mApp.Setting.Avviato = False
         mApp.Setting.AvviaRidotto = False
-        mApp.Modificato = False
         mMain = mApp.FormMain
         mMain.Show()
         Application.DoEvents()

@@ -79,23 +79,11 @@ Namespace Risorse
         End Class
 
         Public Class ComandiRow
-            Inherits DataRow
+            Inherits NomeRow
 
             Public Sub New(builder As DataRowBuilder)
                 MyBase.New(builder)
             End Sub
-
-            Public ReadOnly Property ID As Integer
-                Get
-                    Return CInt(Me("ID"))
-                End Get
-            End Property
-
-            Public ReadOnly Property Nome As String
-                Get
-                    Return CStr(Me("Nome"))
-                End Get
-            End Property
 
             ''' <summary>DriverProtocollo.ProtocolArea the command reads.</summary>
             Public ReadOnly Property IDArea As Integer
@@ -131,23 +119,11 @@ Namespace Risorse
         End Class
 
         Public Class VariabiliRow
-            Inherits DataRow
+            Inherits NomeRow
 
             Public Sub New(builder As DataRowBuilder)
                 MyBase.New(builder)
             End Sub
-
-            Public ReadOnly Property ID As Integer
-                Get
-                    Return CInt(Me("ID"))
-                End Get
-            End Property
-
-            Public ReadOnly Property Nome As String
-                Get
-                    Return CStr(Me("Nome"))
-                End Get
-            End Property
 
             Public ReadOnly Property IDTipoDati As Integer
                 Get

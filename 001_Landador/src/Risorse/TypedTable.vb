@@ -36,7 +36,7 @@ Namespace Risorse
         End Function
     End Class
 
-    ''' <summary>Row of a table of names by ID (baud rates, parities, connection kinds, views).</summary>
+    ''' <summary>Row of a table of names by ID (baud rates, parities, connection kinds, views, commands, variables).</summary>
     Public Class NomeRow
         Inherits DataRow
 
