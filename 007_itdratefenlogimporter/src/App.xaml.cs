@@ -16,7 +16,7 @@ namespace it.dratefen.logimporter
     }
 
     /// <summary>
-    /// The start without WPF: the project file or a new configuration, the Logger, the Processor looping on its own thread, the updater.
+    /// The start without WPF: the project file or a new configuration, the Logger, the Processor looping on its own thread, the updater and its quiet check.
     /// </summary>
     public static class Launcher
     {
@@ -28,6 +28,7 @@ namespace it.dratefen.logimporter
             processor.Start();
             new Thread(processor.Loop) { IsBackground = true }.Start();
             UpdateManager.Init();
+            UpdateManager.Check(false);
             return processor;
         }
     }

@@ -2,6 +2,7 @@ using it.dratefen.logimporter.csv;
 using it.dratefen.updater;
 using it.dratefen.utility;
 using System;
+using System.Configuration;
 using System.Reflection;
 
 namespace it.dratefen.logimporter
@@ -12,7 +13,7 @@ namespace it.dratefen.logimporter
 
         public static void Init()
         {
-            updater = new Updater("http://updates.example/Software/LOG-IMPORTER/li_ver.xml", "/li/version", "/li/url", "li_setup.exe");
+            updater = new Updater(ConfigurationManager.AppSettings["UpdateURL"] ?? "http://updates.example/Software/LOG-IMPORTER/li_ver.xml", "/li/version", "/li/url", "li_setup.exe");
             updater.OnUpdateAvailable += OnUpdateAvailableHandler;
             updater.OnUpdateDownloaded += OnUpdateDownloaded;
         }

@@ -122,11 +122,12 @@ public class ImporterTests : IDisposable
         Assert.Empty(Directory.GetFiles(destination, "*.sqlite"));
     }
 
+    // The start checks the UpdateURL of App.config quietly and logs the answer; a newer version's setup downloads.
     [Fact]
-    public void UpdaterReportsNewerVersionAndDownloadsSetup()
+    public void StartChecksForUpdatesAndUpdaterDownloadsSetup()
     {
-        int port = FreePort();
-        string url = string.Format("http://127.0.0.1:{0}/", port);
+        string url = "http://127.0.0.1:16420/";
+        string served = "1.0.0.0";
         HttpListener http = new HttpListener();
         http.Prefixes.Add(url);
         http.Start();
@@ -135,13 +136,26 @@ public class ImporterTests : IDisposable
             while (true)
             {
                 HttpListenerContext call = http.GetContext();
-                byte[] body = Encoding.UTF8.GetBytes(call.Request.Url.AbsolutePath == "/li_ver.xml" ? "<li><version>2.1.0.0</version><url>" + url + "li_setup.exe</url></li>" : "SETUP");
+                bool setup = call.Request.Url.AbsolutePath == "/li_setup.exe";
+                if (served == null && !setup)
+                    call.Response.StatusCode = 404;
+                byte[] body = Encoding.UTF8.GetBytes(setup ? "SETUP" : "<li><version>" + served + "</version><url>" + url + "li_setup.exe</url></li>");
                 call.Response.OutputStream.Write(body, 0, body.Length);
                 call.Response.Close();
             }
         }) { IsBackground = true }.Start();
+        ConcurrentQueue<string> log = new ConcurrentQueue<string>();
+        EventHandler<it.dratefen.logimporter.csv.LogEventArgs> logged = (s, e) => log.Enqueue(e.Message);
+        Logger.LogEvent += logged;
         try
         {
+            Start(new Source { Type = ConfigurationSource.DIRCTORY, Path = Directory.CreateDirectory(Path.Combine(root, "in")).FullName });
+            WaitFor(() => log.Contains("NO UPDATE AVAILABLE"));
+            served = null;
+            UpdateManager.Check(false);
+            WaitFor(() => log.Any(m => m.Contains("404")));
+
+            served = "2.1.0.0";
             Updater updater = new Updater(url + "li_ver.xml", "/li/version", "/li/url", "li_test_setup.exe");
             BlockingCollection<OnUpdateAvailableHandlerEventArgs> checks = new BlockingCollection<OnUpdateAvailableHandlerEventArgs>();
             BlockingCollection<OnUpdateDownloadCompleteHandlerEventArgs> downloads = new BlockingCollection<OnUpdateDownloadCompleteHandlerEventArgs>();
@@ -153,10 +167,6 @@ public class ImporterTests : IDisposable
             Assert.True(newer.Available);
             Assert.Equal(new Version(2, 1, 0, 0), newer.Version);
 
-            updater.Check(true, new Version(2, 1, 0, 0));
-            Assert.True(checks.TryTake(out OnUpdateAvailableHandlerEventArgs same, 20000));
-            Assert.False(same.Available);
-
             updater.Download();
             Assert.True(downloads.TryTake(out OnUpdateDownloadCompleteHandlerEventArgs setup, 20000));
             Assert.False(setup.Error);
@@ -164,6 +174,7 @@ public class ImporterTests : IDisposable
         }
         finally
         {
+            Logger.LogEvent -= logged;
             http.Stop();
         }
     }

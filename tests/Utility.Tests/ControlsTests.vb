@@ -52,18 +52,21 @@ Public Class ControlsTests
         Dim pages = {New WizardPage With {.HeaderCaption = "Porta"},
                      New WizardPage With {.HeaderCaption = "Dispositivi"},
                      New WizardPage With {.HeaderCaption = "Fine", .IsFinishButton = True}}
-        For Each p In pages
-            w.Pages.Add(p)
-        Next
         Dim finished As Boolean, veto As Boolean = True
         AddHandler w.BeforeMoveNext, Sub(s, e) e.Cancel = veto
         AddHandler w.ClickFinish, Sub(s, e) finished = True
         Using f As New Form With {.ClientSize = New System.Drawing.Size(500, 360)}
+            ' Pages added to a wizard already on its form, as a designer does.
             f.Controls.Add(w)
+            For Each p In pages
+                w.Pages.Add(p)
+            Next
             f.Show()
             Dim header = w.Controls.Find("lblHeaderCaption", True)(0)
             Dim nextButton = w.Controls.Find("btnNext", True)(0)
             Assert.Same(pages(0), w.CurrentPage)
+            ' Back stands left of Next, not on it.
+            Assert.Equal(nextButton.Left, w.Controls.Find("btnPrevious", True)(0).Right)
             Click(w, "btnNext")
             Assert.Same(pages(0), w.CurrentPage)
             veto = False

@@ -38,13 +38,15 @@ Public Class FtpTests
                 Assert.False(entry.IsDirectory)
 
                 ftp.PassiveMode = True
+                Dim upload As String = Path.Combine(root, "fan 2.log")
+                Dim bytes As Byte() = {1, 13, 10, 200, 13, 10, 0, 255}
+                IO.File.WriteAllBytes(upload, bytes)
+                ftp.UploadFile(upload)
+                Assert.Equal(bytes, IO.File.ReadAllBytes(Path.Combine(data, "fan 2.log")))
+                Assert.Equal(bytes.Length, ftp.GetFileSize("fan 2.log"))
                 Dim local As String = Path.Combine(root, "copy.log")
                 ftp.DownloadFile("fan 1.log", local)
                 Assert.Equal("speed=1200", IO.File.ReadAllText(local))
-                Dim upload As String = Path.Combine(root, "fan 2.log")
-                IO.File.WriteAllText(upload, "speed=900")
-                ftp.UploadFile(upload)
-                Assert.Equal("speed=900", IO.File.ReadAllText(Path.Combine(data, "fan 2.log")))
                 ftp.Logout()
             Finally
                 server.Kill()

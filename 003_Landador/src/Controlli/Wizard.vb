@@ -589,7 +589,7 @@ Public Class Wizard
                     ' Back sits directly left of Next, or takes Next's slot when Next is hidden.
                     ' For example, with Next.Left 400 and a Back width of 75, Back.Left becomes
                     ' 325.
-                    If btnNext.Visible Then
+                    If oPage.HasNextButton Then
                         btnPrevious.Left = btnNext.Left - btnPrevious.Width
                     Else
                         btnPrevious.Left = btnNext.Left

@@ -750,6 +750,9 @@ Public NotInheritable Class ClientFTP
                 If cancellazione() Then Exit Sub
             End If
 
+            Me.SetBinaryMode(True)
+            If cancellazione() Then Exit Sub
+
             Try
 
                 If (mPassiveMode) Then
