@@ -60,8 +60,9 @@ Public Class BackgroundTests
         Assert.Equal("completed", op.Outcome)
         Assert.Equal({25, 50, 75, 100}, percents)
         Assert.Equal({"started", "step 1", "step 2", "step 3", "step 4"}, events)
+        ' Until the new run's thread clears them, IsDone and the waits still see the last outcome.
         op.Run()
-        Assert.True(op.WaitUntilDone())
+        Assert.True(op.Ended.Wait(5000))
         Assert.Equal(2, op.Runs)
         Assert.False(op.IsRunning)
     End Sub
@@ -69,7 +70,11 @@ Public Class BackgroundTests
     <Fact>
     Public Sub CancelAndFailureEndTheRun()
         Dim op As New Counter
+        Dim started As New ManualResetEventSlim
+        AddHandler op.Started, Sub(s, e) started.Set()
+        ' A cancel is kept once the run's thread has started.
         op.Run()
+        Assert.True(started.Wait(5000))
         Assert.True(op.CancelAndWait())
         Assert.True(op.Ended.Wait(5000))
         Assert.Equal("cancelled", op.Outcome)

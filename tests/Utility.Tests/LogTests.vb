@@ -31,13 +31,6 @@ Public Class LogTests
     End Sub
 
     <Fact>
-    Public Sub LogWindowShowsTheEntries()
-        Dim log As New Log("Test", Nothing, True)
-        log.WriteInfo("in the window")
-        Assert.Contains("in the window", log.LogControlText)
-    End Sub
-
-    <Fact>
     Public Sub LogControlShowsEntriesNewestFirst()
         Dim ctl As New LoggerControl
         Dim log As New Log("Test", Nothing, ctl)

@@ -60,12 +60,6 @@ Public MustInherit Class AsyncOperation
                 Throw New AlreadyRunningException
             End If
             mIsRunning = True
-            ' The outcome of the previous run is cleared before the thread starts, so IsDone and
-            ' the waits see only this run, and a Cancel made right after Start is kept.
-            mCancelledFlag = False
-            mCompleteFlag = False
-            mCancelAcknowledgedFlag = False
-            mFailedFlag = False
         End SyncLock
 
         'Start the back thread
@@ -186,6 +180,13 @@ Public MustInherit Class AsyncOperation
     End Sub
 
     Private Sub internalStart()
+        ' The flags are reset here on the worker, so until this point IsDone still reports the
+        ' previous run's outcome.
+        mCancelledFlag = False
+        mCompleteFlag = False
+        mCancelAcknowledgedFlag = False
+        mFailedFlag = False
+
         OnStarted()
 
         'Call the derived classes code for doing the work
@@ -202,9 +203,7 @@ Public MustInherit Class AsyncOperation
 
         SyncLock Me
             'Se non mi conclude lo faccio ora
-            ' A run that ended by cancel or failure has let go of mBackThread, so its thread cannot
-            ' complete the next run, whose Start has already cleared the flags.
-            If mBackThread Is Thread.CurrentThread AndAlso Not mCancelAcknowledgedFlag AndAlso Not mFailedFlag Then completeOperation()
+            If (Not mCancelAcknowledgedFlag AndAlso Not mFailedFlag) Then completeOperation()
         End SyncLock
     End Sub
 

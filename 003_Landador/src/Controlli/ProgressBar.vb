@@ -60,10 +60,6 @@ Namespace Controlli
             End Set
         End Property
 
-        Public Sub PerformStep()
-            Value = mValue + StepValue
-        End Sub
-
         Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
             Dim span As Single = mMax - mMin
             Dim part As Single = If(span > 0, (mValue - mMin) / span, 0)
