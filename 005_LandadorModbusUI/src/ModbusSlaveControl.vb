@@ -88,7 +88,7 @@ Public Class ModbusSlaveControl
             End If
 
             row += 1
-        Loop Until CShort(grd.GetUserData(row, 0)) >= startAddressBase + numeroElementi
+        Loop Until row = grd.Rows.Count OrElse CShort(grd.GetUserData(row, 0)) >= startAddressBase + numeroElementi
     End Sub
 
     ''' <summary>
@@ -406,7 +406,7 @@ Public Class ModbusSlaveControl
             pastRow -= CInt(grd.GetUserData(pastRow, 1))
         End If
         ' Deletes every variable in the target span except the ones being moved, until the address
-        ' reaches addressBase + offset. The body runs at least once.
+        ' reaches addressBase + offset or the grid ends. The body runs at least once.
         Do
             'Pulizia vecchia memoria
             Dim objVar As Object = grd.Rows(pastRow).UserData
@@ -418,7 +418,7 @@ Public Class ModbusSlaveControl
             End If
 
             pastRow += 1
-        Loop Until CShort(grd.GetUserData(pastRow, 0)) >= addressBase + offset
+        Loop Until pastRow = grd.Rows.Count OrElse CShort(grd.GetUserData(pastRow, 0)) >= addressBase + offset
 
         'Applicazione spostamento
         For Each var As Variable In selVars

@@ -260,7 +260,7 @@ Public Class frmConnessioni
 
             ' This rounds down to an even count, for example 251 becomes 250. The value is written
             ' back so the field shows what gets stored.
-            txtMaxByteData.Value = txtMaxByteData.IntegerValue \ 2 * 2
+            txtMaxByteData.Value = (txtMaxByteData.IntegerValue \ 2) * 2
             .MaxByteData = txtMaxByteData.IntegerValue
         End With
     End Sub
@@ -289,7 +289,7 @@ Public Class frmConnessioni
             .ReadIntervalTimeout = txtReadIntervalTimeout.IntegerValue()
             .Description = txtDescrizione.Text
 
-            txtMaxByteData.Value = txtMaxByteData.IntegerValue \ 2 * 2
+            txtMaxByteData.Value = (txtMaxByteData.IntegerValue \ 2) * 2
             .MaxByteData = txtMaxByteData.IntegerValue
         End With
         mNodoSlave.UpdateName()
@@ -344,7 +344,7 @@ Public Class frmConnessioni
             .Description = txtDescrizione.Text
             .ReadIntervalTimeout = 5
             ' Rounds down to an even count in the same way as frmToConn, for example 7 becomes 6.
-            txtMaxByteData.Value = CDec(Decimal.ToInt32(txtMaxByteData.Value) \ 2 * 2)
+            txtMaxByteData.Value = CDec((Decimal.ToInt32(txtMaxByteData.Value) \ 2) * 2)
             .MaxByteData = Decimal.ToInt32(txtMaxByteData.Value)
         End With
         Return oNewModbusSlave

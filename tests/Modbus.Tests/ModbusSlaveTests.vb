@@ -133,6 +133,11 @@ Public Class ModbusSlaveTests
         mSlave.IsWritePermitted = Function(a, start, n, b) start <> 50
         Assert.Equal(New Byte() {1, &H90, 2}, mMaster.Request(1, 16, 0, 50, 0, 1, 2, 0, 9))
         Assert.Equal(0S, hr.Int16(50))
+
+        ' 100 registers, 200 data bytes, in one request each way.
+        Dim words = Enumerable.Range(0, 100).SelectMany(Function(i) New Byte() {0, CByte(i)}).ToArray()
+        Assert.Equal(New Byte() {1, 16, 0, 0, 0, 100}, mMaster.Request(New Byte() {1, 16, 0, 0, 0, 100, 200}.Concat(words).ToArray()))
+        Assert.Equal(New Byte() {1, 3, 200}.Concat(words), mMaster.Request(1, 3, 0, 0, 0, 100))
     End Sub
 
     <Fact>
@@ -154,7 +159,7 @@ Public Class ModbusSlaveTests
     End Sub
 
     <Fact>
-    Public Sub AnswersOverRtuAndIgnoresBadCrc()
+    Public Sub AnswersOverRtuAlsoAfterReopenAndIgnoresBadCrc()
         Start(ConnectionType.Serial)
         Area(DataModel.HoldingRegisters).Int16(0) = 5
 
@@ -168,6 +173,11 @@ Public Class ModbusSlaveTests
         SyncLock mLog
             Assert.Contains("Slave S1: Error: CRCError", mLog)
         End SyncLock
+
+        ' Stopped and started again, the link answers its first request.
+        mSlaves.DisconnectAll()
+        mSlaves.ConnectAll()
+        Assert.Equal(New Byte() {1, 3, 2, 0, 5}, mMaster.Request(1, 3, 0, 0, 0, 1))
     End Sub
 
     <Fact>

@@ -64,10 +64,12 @@ Public Class DialogTests
                           Ctl(Of TextBox)(frm, "txtNome").Text = "S2"
                           Ctl(Of ComboBox)(frm, "cmbTipoConnessione").SelectedIndex = ConnectionType.Serial
                           Ctl(Of ComboBox)(frm, "cmbDataBits").SelectedItem = "7"
+                          Ctl(Of NumericUpDown)(frm, "txtMaxByteData").Value = 101
                       End Sub)
         Assert.Equal("S2", Nodo.Text)
         Assert.Equal(ConnectionType.Serial, mSlave.ConnectionType)
         Assert.Equal(7, mSlave.DataBits)
+        Assert.Equal(100, mSlave.MaxByteData)
         Assert.True(Modificato)
         Assert.True(Project.Slaves.Remove("S2"))
     End Sub

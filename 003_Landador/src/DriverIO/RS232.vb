@@ -49,6 +49,16 @@ Namespace DriverIO
             Return "/dev/ttyS" & (port - 1)
         End Function
 
+        <Runtime.InteropServices.DllImport("libc")>
+        Private Shared Function realpath(ByVal path As String, ByVal resolved As Text.StringBuilder) As IntPtr
+        End Function
+
+        ''' <summary>True for a path that leads to a pseudo terminal (/dev/pts/n), such as a socat link.</summary>
+        Private Shared Function IsPseudoTerminal(ByVal name As String) As Boolean
+            Dim resolved As New Text.StringBuilder(4096)
+            Return name.StartsWith("/") AndAlso realpath(name, resolved) <> IntPtr.Zero AndAlso resolved.ToString().StartsWith("/dev/pts/")
+        End Function
+
         Public Shared Function IsPortAvailable(ByVal port As Integer) As Boolean
             Dim name As String = PortName(port)
             Return SerialPort.GetPortNames().Contains(name) OrElse (name.StartsWith("/") AndAlso File.Exists(name))
@@ -77,21 +87,20 @@ Namespace DriverIO
         Public Sub Open()
             Close()
             Dim name As String = PortName(Port)
-            mSerial = New SerialPort(name)
-            SetPortSettings()
-            SetTimeouts()
-            Try
+            If IsPseudoTerminal(name) Then
+                ' A pseudo terminal refuses the modem-line calls of SerialPort.Open, and Mono keeps
+                ' the handle of that failed open. One stream a direction: Mono's FileStream would
+                ' write back what it read.
+                mStream = New FileStream(name, FileMode.Open, FileAccess.Write, FileShare.ReadWrite, 1)
+                mInStream = New FileStream(name, FileMode.Open, FileAccess.Read, FileShare.ReadWrite, 1)
+            Else
+                mSerial = New SerialPort(name)
+                SetPortSettings()
+                SetTimeouts()
                 mSerial.Open()
                 mStream = mSerial.BaseStream
                 mInStream = mStream
-            Catch ex As IOException When name.StartsWith("/")
-                ' A pseudo terminal refuses the modem-line calls of SerialPort.Open. One stream
-                ' a direction: Mono's FileStream would write back what it read.
-                mSerial.Dispose()
-                mSerial = Nothing
-                mStream = New FileStream(name, FileMode.Open, FileAccess.Write, FileShare.ReadWrite, 1)
-                mInStream = New FileStream(name, FileMode.Open, FileAccess.Read, FileShare.ReadWrite, 1)
-            End Try
+            End If
             mReader = New Threading.Thread(AddressOf readLoop) With {.IsBackground = True}
             mReader.Start(mInStream)
         End Sub
@@ -118,6 +127,10 @@ Namespace DriverIO
                 mStream.Dispose()
                 mInStream.Dispose()
                 mStream = Nothing
+                ' A read blocked on a pseudo terminal outlives its stream and would take the bytes
+                ' meant for the next Open: the reader is ended.
+                mReader.Abort()
+                mReader.Join()
             End If
             If mSerial IsNot Nothing Then
                 mSerial.Dispose()
