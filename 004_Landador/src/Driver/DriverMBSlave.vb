@@ -74,7 +74,8 @@ Module DriverMBSlave
             If bytes(5) <> bytes.Length - 6 Then Return ErrorsEnum.TCPError
         End If
 
-        If Not [Enum].IsDefined(GetType(FunctionCode), bytes(dataIndex + 1)) OrElse bytes(dataIndex + 1) = FunctionCode.Errore Then 'function code valido?
+        ' Errore (255) is defined, so it passes this check.
+        If Not [Enum].IsDefined(GetType(FunctionCode), bytes(dataIndex + 1)) Then 'function code valido?
             Return ErrorsEnum.IllegalFunction
         ElseIf bytes(dataIndex + 1) = CInt(FunctionCode.Diagnostics) Then
             ' Diagnostics is accepted only with both sub-function bytes zero.

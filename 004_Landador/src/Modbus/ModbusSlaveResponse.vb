@@ -12,6 +12,8 @@ Partial Public Class ModbusSlave
   Private Function getResponse(ByVal memoryArea As MemoryArea, ByVal b As Byte(), ByVal fc As FunctionCode,
                                ByVal startingAddress As UInt16, ByVal elementsNumber As UInt16,
                                ByVal dataIndex As Integer, ByVal fileNumber As UInt16) As Byte()
+    ' Errore (255) passes the command check but has no reply of its own: it is refused.
+    If fc = FunctionCode.Errore Then Return DriverMBSlave.GetErrorResponse(mConnectionType, b, DriverMBSlave.ErrorsEnum.IllegalFunction)
     Dim d As Integer = dataIndex
     Dim response(DriverMBSlave.GetResponseLength(mConnectionType, fc, elementsNumber) - 1) As Byte
     If d > 0 Then
