@@ -93,7 +93,7 @@ Public Class DriverTests
         g.SetData(Enumerable.Range(1, g.Rows.Count - 1).First(Function(r) g.Rows(r).DataSource Is v), 4, text)
     End Sub
 
-    ''' <summary>Started from the main window, one connection polls a fan of the stand-in; a speed written in the variables grid reaches the fan and reads back, the counters count; Stop ends polling.</summary>
+    ''' <summary>Started from the main window, one connection polls a fan of the stand-in; a speed written in the variables grid reaches the fan and reads back, the counters count; after Stop no frame reaches the fan.</summary>
     <Theory>
     <InlineData(TipiConnessione.ConnTCP, 1)>
     <InlineData(TipiConnessione.ConnUDP, 2)>
@@ -114,9 +114,10 @@ Public Class DriverTests
         Finally
             [Stop](d)
         End Try
-        Dim reads = d.CounterReadRequests
-        WaitFor(Function() False, 0.5)
-        Assert.Equal(reads, d.CounterReadRequests)
+        WaitFor(Function() False, 0.2) ' a reply on its way
+        Dim frames = mBus.Lines.Count
+        WaitFor(Function() False, 1.5) ' past the connection's WatchTime
+        Assert.Equal(frames, mBus.Lines.Count)
         Assert.Equal(StatoEnum.Disconnesso, d.Status)
     End Sub
 

@@ -404,6 +404,9 @@ Public Class Connessione
     End Sub
 
     Private Sub mConn_Error(ByVal sender As Object, ByVal e As MsgEventArgs) Handles mConn.Error
+        ' Stop closes the link with a read pending, and its error can come in after the driver
+        ' has stopped: that link is not reconnected.
+        If Not LandadorApplication.DriverAvviato Then Exit Sub
         ' Order matters here. Disconnetti sets Disconnesso on every device, and Errore then
         ' overrides that with Indefinito.
         Disconnetti()

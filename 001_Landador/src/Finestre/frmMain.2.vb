@@ -52,7 +52,7 @@ Partial Friend Class frmMain
                             connSel.Connessione.RemoveTags()
                             mLandadorApplication.Progetto.Connessioni.Remove(connSel.Connessione)
                             .Nodes.Remove(connSel)
-                            If .Nodes.Count = 0 Then AggiornaGrids()
+                            AggiornaGrids()
                         Else
                             eliminaDispositivo(DirectCast(cnt, NodoDispositivo))
                         End If
@@ -155,8 +155,8 @@ Partial Friend Class frmMain
             ' cursor reset.
             .License.LicenseControl(True)
             Try
-                ' The flag is set before ConnectAll. If ConnectAll throws, only the message is
-                ' shown, and the menus and grids are not refreshed.
+                ' The flag is set before ConnectAll. If ConnectAll throws, the message is shown
+                ' and the flag is cleared again; the menus and grids are not refreshed.
                 .DriverAvviato = True
                 ' Simulation is taken from the menu check at the moment of starting. Toggling the
                 ' menu later does not reconnect.
@@ -164,6 +164,7 @@ Partial Friend Class frmMain
                 aggiornaMenu()
                 AggiornaGrids()
             Catch ex As Exception
+                .DriverAvviato = False
                 MsgBox(ex.Message, MsgBoxStyle.Information)
             End Try
         End With
@@ -437,7 +438,13 @@ Partial Friend Class frmMain
         ' AfterSelect, which rebuilds the grids.
         If grid IsNot Nothing AndAlso grid.Row > -1 Then
             If grid Is grdDisp Then
-                TV.SelectedNode = GetNodoDispositivo(DirectCast(grdDisp.Rows(grdDisp.Row).DataSource, Dispositivo))
+                ' AfterSelect binds the devices again, which puts the grid on its first row, so the
+                ' rows clicked are selected again.
+                Dim row As Integer = grdDisp.Row
+                Dim rowSel As Integer = grdDisp.RowSel
+                TV.SelectedNode = GetNodoDispositivo(DirectCast(grdDisp.Rows(row).DataSource, Dispositivo))
+                grdDisp.Row = row
+                grdDisp.RowSel = rowSel
             End If
             If grid Is grdConnessioni Then
                 TV.SelectedNode = GetNodoConnessione(DirectCast(grdConnessioni.Rows(grdConnessioni.Row).DataSource, Connessione))

@@ -24,6 +24,9 @@ Namespace My
                 modMain.LandadorApplication.Init(True, True)
                 modMain.LandadorApplication.Logger.WriteInfo(Risorse.TestiCommon.ApplicationStarted & " - " & App.Descrizione & " " & App.VersioneConRevisione)
                 System.Windows.Forms.Application.Run(modMain.LandadorApplication.FormMain)
+                ' Every exit of the window ends here. Mono leaves the tray icon to a finalizer,
+                ' which fails once the window system is gone, so it is hidden now.
+                modMain.LandadorApplication.FormMain.NI.Visible = False
             End If
         End Sub
     End Class
