@@ -107,9 +107,6 @@ Public Class Settings
         End Set
     End Property
 
-    ''' <summary>Main window kept above the others (Tools > Always on top).</summary>
-    Public Property TopMost As Boolean
-
     Private mLanguage As Languages = Languages.English
     Public Property Language As Languages
         Get

@@ -59,8 +59,6 @@ Module FanSim
 
     Private ReadOnly Fans As New List(Of Fan)
     Private ReadOnly Gate As New Object
-    Private Answered As Integer
-    Private NoAnswerAfter As Integer = Integer.MaxValue
 
     Function Checksum(frame() As Byte, count As Integer) As Byte
         Dim x As Byte = 255
@@ -88,7 +86,6 @@ Module FanSim
         Dim code = frame(1) >> 5, address = frame(1) And &H1F
         Dim fan = Fans.Find(Function(f) f.Address = address AndAlso f.Group = frame(2))
         If DataCount(code) <> n - 4 OrElse fan Is Nothing Then Console.WriteLine($"{via} => {hex}  no fan {address}/{frame(2)} or unknown code {code}, no answer") : Return Nothing
-        If Answered >= NoAnswerAfter Then Console.WriteLine($"{via} => {hex}  silent (--no-answer-after)") : Return Nothing
         fan.ActualSpeed() ' brings the speed up to now before a write changes its course
         Dim value As Byte, what As String
         Select Case code
@@ -101,7 +98,6 @@ Module FanSim
         End Select
         Dim reply() As Byte = {&H35, frame(1), frame(2), value, 0}
         reply(4) = Checksum(reply, 4)
-        Answered += 1
         Console.WriteLine($"{via} => {hex}  <= {BitConverter.ToString(reply)}  fan {address}/{frame(2)} {what} = {value}")
         Return reply
     End Function
@@ -177,8 +173,7 @@ Module FanSim
                 Case "--udp" : udpPort = PortOf(args(i + 1))
                 Case "--serial" : serial = args(i + 1)
                 Case "--fans" : fanList = args(i + 1)
-                Case "--no-answer-after" : NoAnswerAfter = CInt(args(i + 1))
-                Case Else : Console.Error.WriteLine("usage: FanSim.exe [--tcp [127.0.0.1:]PORT] [--udp [127.0.0.1:]PORT] [--serial /dev/pts/N] [--fans ADDR[:GROUP],...] [--no-answer-after N]") : Environment.Exit(2)
+                Case Else : Console.Error.WriteLine("usage: FanSim.exe [--tcp [127.0.0.1:]PORT] [--udp [127.0.0.1:]PORT] [--serial /dev/pts/N] [--fans ADDR[:GROUP],...]") : Environment.Exit(2)
             End Select
         Next
         For Each item In fanList.Split(","c) ' group 1 unless given

@@ -1,8 +1,7 @@
 /* Stands in for the OPC server toolkit WtOPCSvr.dll that 001_Landador/src/Driver/ServerOPC.vb
- * declares. Written from those calls: only the members ServerOPC calls, plus ReadTag and
- * ReadTagWithTimeStamp. It keeps the tags in memory and serves them to line clients on
- * 127.0.0.1:$WTOPCSVR_PORT (default 48400), one command a line, one reply line each
- * (LIST also sends one line per tag before its reply):
+ * declares. Written from those calls: only the members ServerOPC calls. It keeps the tags in
+ * memory and serves them to line clients on 127.0.0.1:$WTOPCSVR_PORT (default 48400), one
+ * command a line, one reply line each (LIST also sends one line per tag before its reply):
  *   LIST | READ name | WRITE name value | REMOVE name | STATUS (state, clients, server rate, vendor)
  * A name ends at the first tab or space in WRITE. Each connection counts as a client.
  * RequestDisconnect sends each client the line SHUTDOWN (the OPC shutdown request); a client
@@ -340,19 +339,6 @@ int UpdateTagWithTimeStamp(int h, VARIANT value, short quality, int64_t time) {
 int UpdateTag(int h, VARIANT value, short quality) {
     return UpdateTagWithTimeStamp(h, value, quality, now());
 }
-int ReadTagWithTimeStamp(int h, VARIANT *value, short *quality, int64_t *time) {
-    pthread_mutex_lock(&mx);
-    Tag *t = tag(h);
-    if (t) {
-        vclear(value);
-        vcopy(value, &t->val);
-        if (quality) *quality = t->quality;
-        if (time) memcpy(time, &t->time, sizeof t->time);
-    }
-    pthread_mutex_unlock(&mx);
-    return t != NULL;
-}
-int ReadTag(int h, VARIANT *value) { return ReadTagWithTimeStamp(h, value, NULL, NULL); }
 int SuspendTagUpdates(int h, int on) {
     pthread_mutex_lock(&mx);
     Tag *t = tag(h);

@@ -56,7 +56,7 @@ Public Class LicenceSettingsTests
         InitAlone()
         Dim f = app.FormMain
         f.Show()
-        For Each item In {f.msStrumentiExitWithNoClient, f.msStrumentiTopMost, f.msStrumentiSimulation, f.msStrumentiItaliano}
+        For Each item In {f.msStrumentiExitWithNoClient, f.msStrumentiSimulation, f.msStrumentiItaliano}
             item.PerformClick()
         Next
         app.Logger.Impostazioni.OpzioniLogFile.Trace = False
@@ -69,7 +69,6 @@ Public Class LicenceSettingsTests
         f.Show()
         Try
             Assert.True(f.msStrumentiExitWithNoClient.Checked AndAlso f.msStrumentiSimulation.Checked AndAlso f.msStrumentiItaliano.Checked)
-            Assert.True(f.msStrumentiTopMost.Checked AndAlso f.TopMost)
             Assert.False(f.msStrumentiAvvio.Checked OrElse f.msStrumentiInglese.Checked)
             Assert.Equal("it-IT", Threading.Thread.CurrentThread.CurrentUICulture.Name)
             Assert.Equal("S&trumenti", f.msStrumenti.Text)

@@ -169,22 +169,4 @@ Public Class ProjectTests
         Assert.Equal(2, mMain.grdDisp.Rows.Count)
         Assert.Equal(1 + 16, mMain.grdVariabili.Rows.Count)
     End Sub
-
-    <Fact>
-    Public Sub VariableIsCutFromTheGrid()
-        mApp.Progetto.Connessioni.Add(New Connessione With {.Name = "Bus"})
-        mApp.Progetto.Connessioni(0).Dispositivi.Add(New Dispositivo With {.Name = "F1"})
-        ApriDaRecenti(SalvaProgetto())
-        mMain.TV.SelectedNode = mMain.TV.Nodes(0).Nodes(0)
-        mMain.ActiveControl = mMain.grdVariabili
-        mMain.grdVariabili.Row = 4
-
-        mMain.msEditTaglia.PerformClick()
-
-        Dim d = mApp.Progetto.Connessioni(0).Dispositivi(0)
-        Assert.Equal(15, d.Variabili.Count)
-        Assert.Null(d.GetVariabile(CStr(VariabiliEnum.nMax)))
-        Assert.Equal(1 + 15, mMain.grdVariabili.Rows.Count)
-        Assert.EndsWith("*", mMain.Text)
-    End Sub
 End Class

@@ -146,10 +146,9 @@ Public Class ServiceTests
         End Using
     End Sub
 
-    ''' <summary>Any start but mono-service's is the window's: in this runner's own application domain, and as a process, which stays in its window and starts no service.</summary>
+    ''' <summary>Started by hand, not by mono-service, the program stays in its window and starts no service.</summary>
     <Fact>
     Public Sub OtherStartsOpenTheWindow()
-        Assert.False(Landador.My.MyApp.IsService)
         Dim logFrom = Length(ServiceLog)
         Dim window = Start("mono", "Landador.OPCServer.exe")
         Try

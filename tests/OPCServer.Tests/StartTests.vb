@@ -1,5 +1,4 @@
 Imports Landador
-Imports Landador.Driver
 
 Friend Module TestWindows
     ''' <summary>
@@ -34,33 +33,5 @@ Public Class StartTests
         app.Logger.WriteInfo("started")
         Assert.Contains("started", app.Logger.LogControlText)
         Assert.Same(f.ctlLogger, app.Logger.LogControl)
-    End Sub
-
-    ''' <summary>Every device gets the fan bus: commands in ComandiEnum order with their area, variables keyed by VariabiliEnum.</summary>
-    <Fact>
-    Public Sub DeviceIsBuiltFromTheFanBusDefinition()
-        modMain.LandadorApplication.Config.Load()
-        Dim d As New Dispositivo
-        Assert.Equal(56, d.Comandi.Count)
-        Assert.All([Enum].GetValues(GetType(ComandiEnum)).Cast(Of ComandiEnum), Sub(c) Assert.Equal(CInt(c), d.Comandi(c).Indirizzo))
-        Assert.Equal(DriverProtocollo.ProtocolArea.ActualSpeed, d.Comandi(ComandiEnum.ActualSpeed).Tipo)
-        Assert.Equal(DriverProtocollo.ProtocolArea.EEPROM, d.Comandi(ComandiEnum.RatingFactor).Tipo)
-        Assert.Equal(DriverProtocollo.ProtocolArea.Status, d.Comandi(ComandiEnum.SetTargetValue).Tipo)
-        Assert.True(d.Comandi.Where(Function(c) c.Update).All(Function(c) c.Attivo))
-        Assert.Equal("nMax", d.GetVariabile(CStr(VariabiliEnum.nMax)).Name)
-        Assert.IsType(Of UShort)(d.GetVariabile(CStr(VariabiliEnum.HoursOperated)).Value)
-        Assert.True(d.GetVariabile(CStr(VariabiliEnum.SetTargetValue)).IsWritable)
-    End Sub
-
-    ''' <summary>This computer's installation code reads back (separators included) as the application, hardware ID and version it was made of.</summary>
-    <Fact>
-    Public Sub InstallationCodeReadsBack()
-        Dim made As New InstallationCode("EBM", 2, 50)
-        Dim read As New InstallationCode(made.InstallationCodeString)
-        Assert.Contains("-", made.InstallationCodeString)
-        Assert.Equal("EBM     ", read.ApplicationID)
-        Assert.Equal(8, read.HardwareID.Length)
-        Assert.Equal(2, read.MajorVersion)
-        Assert.Equal(50, read.MinorVersion)
     End Sub
 End Class

@@ -10,13 +10,4 @@ Namespace Driver
         B57600 = 57600
         B115200 = 115200
     End Enum
-
-    Public Module DriverCommon
-        Private mLastID As Integer
-
-        ''' <summary>A number not handed out before in this process, as text: the suffix of default names.</summary>
-        Public Function GetID() As String
-            Return Threading.Interlocked.Increment(mLastID).ToString
-        End Function
-    End Module
 End Namespace

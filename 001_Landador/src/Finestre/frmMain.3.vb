@@ -104,8 +104,6 @@ Partial Friend Class frmMain
             msStrumentiUltimoProgetto.Checked = .CaricaUltimaConf
             msStrumentiRidotto.Checked = .AvviaRidotto
             msStrumentiSimulation.Checked = .Simulation
-            msStrumentiTopMost.Checked = .TopMost
-            TopMost = .TopMost
         End With
 
         '----------------------------------------------------------------------------
@@ -175,7 +173,6 @@ Partial Friend Class frmMain
             .CaricaUltimaConf = msStrumentiUltimoProgetto.Checked
             .AvviaRidotto = msStrumentiRidotto.Checked
             .Simulation = msStrumentiSimulation.Checked
-            .TopMost = msStrumentiTopMost.Checked
 
             .Save(mLandadorApplication.FileImpostazioni)
         End With
@@ -416,13 +413,14 @@ Partial Friend Class frmMain
         '---------------------------------------------------------------------------
         Try
             Dim sel As Boolean
-            ' The selection state depends on which control has focus.
+            ' The selection state depends on which control has focus. The variables grid always
+            ' gives False, so cut, copy, delete and properties are never enabled from it.
             If Me.ActiveControl Is TV Then
                 sel = TV.SelectedNode IsNot Nothing
             ElseIf Me.ActiveControl Is grdConnessioni Then
                 sel = grdConnessioni.Selection.IsValid
             ElseIf Me.ActiveControl Is grdVariabili Then
-                sel = grdVariabili.Selection.IsValid
+                sel = False
             ElseIf Me.ActiveControl Is grdDisp Then
                 sel = grdDisp.Selection.IsValid
             Else
@@ -478,7 +476,7 @@ Partial Friend Class frmMain
             'editor.
         End Try
     End Sub
-    Private Sub eventiRicalcolaMenuEdit(ByVal sender As Object, ByVal e As EventArgs) Handles TV.Enter, TV.Leave, grdConnessioni.Enter, grdDisp.Enter, grdVariabili.Enter
+    Private Sub eventiRicalcolaMenuEdit(ByVal sender As Object, ByVal e As EventArgs) Handles TV.Enter, TV.Leave, grdConnessioni.Enter, grdDisp.Enter
         '---------------------------------------------------------------------------
         'aggiorno propietà menu Elimina,Taglia,Copia,Incolla
         '---------------------------------------------------------------------------
