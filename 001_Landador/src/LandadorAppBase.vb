@@ -696,7 +696,11 @@ Friend MustInherit Class LandadorApplicationOpc
     ''' service setting ExitWithNoClient stops it.
     ''' </summary>
     Private Sub mServerOPC_Disconnect(sender As Object, e As EventArgs) Handles mServerOPC.Disconnect
-        If FormMain IsNot Nothing AndAlso FormMain.InvokeRequired Then FormMain.BeginInvoke(New EventHandler(AddressOf mServerOPC_Disconnect), sender, e) : Return ' the OPC server calls back on its own thread
+        ' The OPC server calls back on its own thread: this runs again on the window's thread.
+        If FormMain IsNot Nothing AndAlso FormMain.InvokeRequired Then
+            FormMain.BeginInvoke(New EventHandler(AddressOf mServerOPC_Disconnect), sender, e)
+            Return
+        End If
         'Procedura utilizzata per la terminazione del programma
         If Not IsService Then
             If mSetting.ExitWithNoClient AndAlso mServerOPC.ClientConnections = 0 Then

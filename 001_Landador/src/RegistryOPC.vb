@@ -154,7 +154,8 @@ Friend Class RegistryOPC
     Private Function containsSubKey(reg As Microsoft.Win32.RegistryKey, subKeyName As String) As Boolean
         Dim list As New List(Of String)
         list.AddRange(reg.GetSubKeyNames)
-        Return list.Contains(subKeyName, StringComparer.OrdinalIgnoreCase) ' key names ignore case (Mono keeps them in lower case)
+        ' Key names ignore case (Mono keeps them in lower case).
+        Return list.Contains(subKeyName, StringComparer.OrdinalIgnoreCase)
     End Function
 
 End Class

@@ -29,7 +29,8 @@ Namespace Communication
 
         Public Shared ReadOnly Property ServiceChannels As List(Of ServiceChannel)
             Get
-                SyncLock msServiceChannels ' a copy: the driver's threads go through it while clients come and go
+                ' A copy: the driver's threads go through it while clients come and go.
+                SyncLock msServiceChannels
                     Return msServiceChannels.ToList()
                 End SyncLock
             End Get
@@ -156,19 +157,27 @@ Namespace Communication
             End Sub
 
             Sub ShutdownRequest() Implements IServiceChannelCallback.ShutdownRequest
-                SyncLock Me : mCallback.ShutdownRequest() : End SyncLock
+                SyncLock Me
+                    mCallback.ShutdownRequest()
+                End SyncLock
             End Sub
 
             Sub ApplicationStatusChange(isStarted As Boolean, impLog As WelroFen.ImpostazioniLog) Implements IServiceChannelCallback.ApplicationStatusChange
-                SyncLock Me : mCallback.ApplicationStatusChange(isStarted, impLog) : End SyncLock
+                SyncLock Me
+                    mCallback.ApplicationStatusChange(isStarted, impLog)
+                End SyncLock
             End Sub
 
             Sub SendSettings(serviceSetting As ServiceSettings) Implements IServiceChannelCallback.SendSettings
-                SyncLock Me : mCallback.SendSettings(serviceSetting) : End SyncLock
+                SyncLock Me
+                    mCallback.SendSettings(serviceSetting)
+                End SyncLock
             End Sub
 
             Sub SendLog(str As String, tipo As WelroFen.TipoLog) Implements IServiceChannelCallback.SendLog
-                SyncLock Me : mCallback.SendLog(str, tipo) : End SyncLock
+                SyncLock Me
+                    mCallback.SendLog(str, tipo)
+                End SyncLock
             End Sub
         End Class
 

@@ -812,7 +812,9 @@ Public Class Connessione
         LandadorApplicationOpc.AddTag(mVariableSendCommand, Quality.Good)
         LandadorApplicationOpc.AddTag(mVariableSetValue, Quality.Good)
         LandadorApplicationOpc.AddTag(mVariableStatusON, Quality.Good)
-        For Each d In mDispositivi : d.AddTags() : Next
+        For Each d In mDispositivi
+            d.AddTags()
+        Next
     End Sub
 
     Friend Sub RemoveTags()
@@ -821,7 +823,9 @@ Public Class Connessione
         LandadorApplicationOpc.RemoveTag(mVariableSendCommand, Quality.Good)
         LandadorApplicationOpc.RemoveTag(mVariableSetValue, Quality.Good)
         LandadorApplicationOpc.RemoveTag(mVariableStatusON, Quality.Good)
-        For Each d In mDispositivi : d.RemoveTags() : Next
+        For Each d In mDispositivi
+            d.RemoveTags()
+        Next
     End Sub
 
     '====================================================================================================

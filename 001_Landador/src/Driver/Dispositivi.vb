@@ -39,7 +39,8 @@ Namespace Driver
          MyBase.Add(item)
          item.Connessione = mConnessione
          'Gestione del logger
-         If mConnessione.Parent IsNot Nothing Then item.AddTags() ' a copy outside the project has no tags; Connessioni.Add adds them
+         ' A copy outside the project has no tags; Connessioni.Add adds them.
+         If mConnessione.Parent IsNot Nothing Then item.AddTags()
 
       End Sub
 

@@ -272,7 +272,8 @@ Partial Friend Class frmMain
                 Next
             Next
             .EndUpdate()
-            mClicks = 0 ' a double-click on a device left 2 here, which would cancel this expansion
+            ' A double-click on a device left 2 here, which would cancel this expansion.
+            mClicks = 0
             .ExpandAll()
             If .Nodes.Count > 0 Then .SelectedNode = .Nodes(0)
         End With
