@@ -404,6 +404,9 @@ Public Class Connessione
     End Sub
 
     Private Sub mConn_Error(ByVal sender As Object, ByVal e As MsgEventArgs) Handles mConn.Error
+        ' Stop closes the link with a read pending, and its error can come in after the driver
+        ' has stopped: that link is not reconnected.
+        If Not LandadorApplication.DriverAvviato Then Exit Sub
         ' Order matters here. Disconnetti sets Disconnesso on every device, and Errore then
         ' overrides that with Indefinito.
         Disconnetti()
@@ -809,7 +812,9 @@ Public Class Connessione
         LandadorApplicationOpc.AddTag(mVariableSendCommand, Quality.Good)
         LandadorApplicationOpc.AddTag(mVariableSetValue, Quality.Good)
         LandadorApplicationOpc.AddTag(mVariableStatusON, Quality.Good)
-        For Each d In mDispositivi : d.AddTags() : Next
+        For Each d In mDispositivi
+            d.AddTags()
+        Next
     End Sub
 
     Friend Sub RemoveTags()
@@ -818,7 +823,9 @@ Public Class Connessione
         LandadorApplicationOpc.RemoveTag(mVariableSendCommand, Quality.Good)
         LandadorApplicationOpc.RemoveTag(mVariableSetValue, Quality.Good)
         LandadorApplicationOpc.RemoveTag(mVariableStatusON, Quality.Good)
-        For Each d In mDispositivi : d.RemoveTags() : Next
+        For Each d In mDispositivi
+            d.RemoveTags()
+        Next
     End Sub
 
     '====================================================================================================
