@@ -42,7 +42,8 @@ Public Class TrendControl
     Private mSampling As Integer
     Private mValueLabel As ValueLabel
     ' Variabili per lo zoom con mouse
-    Private mStartPoint, mEndPoint As PointF
+    ' X is an OLE date: a Single holds it only to 337.5 s, so the points are Double.
+    Private mStartPoint, mEndPoint As (X As Double, Y As Double)
     Private mZoom As Integer
     Private mMousePosition As Point
     Private mRectSize As Size
@@ -2087,7 +2088,7 @@ Public Class TrendControl
                 ' Memorizza il nuovo intervallo
                 cmbIntervallo.SelectedIndex = 0
                 Dim p As Point = Chart.PointToClient(Cursor.Position)
-                If Math.Abs(p.X - mMousePosition.X) > 50 AndAlso Math.Abs(p.Y - mMousePosition.Y) > 50 Then
+                If Math.Abs(Cursor.Position.X - mMousePosition.X) > 50 AndAlso Math.Abs(Cursor.Position.Y - mMousePosition.Y) > 50 Then
                     Chart.ChartGroups(0).CoordToDataCoord(p.X, p.Y, _
                                                           mEndPoint.X, mEndPoint.Y)
                     ' Non permettere di zoommare in modo da vedere date precedenti alla Min Date o successive alla Max Date

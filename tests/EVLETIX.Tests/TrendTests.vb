@@ -76,6 +76,34 @@ Public Class TrendTests
         Assert.Equal(T0.AddMinutes(30), CType(serie.X.CopyDataOut(GetType(Date)), Date())(30))
     End Sub
 
+    ''' <summary>The chart as the mouse reaches it, at a point on the screen.</summary>
+    Private Sub Mouse(ByVal evento As String, ByVal tasto As MouseButtons, ByVal schermo As Drawing.Point)
+        Cursor.Position = schermo
+        Dim p = mTrend.Chart.PointToClient(schermo)
+        GetType(Control).GetMethod("On" & evento, Privato).Invoke(mTrend.Chart, {New MouseEventArgs(tasto, 1, p.X, p.Y, 0)})
+    End Sub
+
+    <Fact>
+    Public Sub DragZoomsToTheDraggedTimesAndRightClickUndoesIt()
+        Penna.SetCanale("T1")
+        mForm.SetBounds(0, 0, 1000, 900)
+        mTrend.Dock = DockStyle.Fill
+        mTrend.Chart.Refresh()
+        Dim plot = mTrend.Chart.ChartArea.PlotArea
+        Dim inizio = mTrend.Chart.PointToScreen(New Drawing.Point(plot.Left + 100, plot.Top + 10))
+        ' As tall as the chart is far from the screen's top: measured against client coordinates, no drag at all.
+        Dim fine = inizio + New Drawing.Size(120, mTrend.Chart.PointToScreen(Drawing.Point.Empty).Y)
+        Mouse("MouseDown", MouseButtons.Left, inizio)
+        Mouse("MouseMove", MouseButtons.Left, fine)
+        Mouse("MouseUp", MouseButtons.Left, fine)
+        ' The hour shown spans the plot's width; each end within a pixel's time of where it was dragged.
+        Dim pixel = 3600 / plot.Width
+        Assert.InRange((mTrend.DateStart - T0).TotalSeconds, 99 * pixel, 101 * pixel)
+        Assert.InRange((mTrend.DateEnd - T0).TotalSeconds, 219 * pixel, 221 * pixel)
+        Mouse("MouseDown", MouseButtons.Right, inizio)
+        Assert.Equal({T0, T0.AddHours(1)}, {mTrend.DateStart, mTrend.DateEnd})
+    End Sub
+
     ''' <summary>Runs act on the next modal window of type T as soon as it shows.</summary>
     Private Shared Sub Rispondi(Of T As Form)(ByVal act As Action(Of T))
         Dim tm As New Timer With {.Interval = 50}
@@ -114,6 +142,8 @@ Public Class TrendTests
             CType(GetType(TrendControl).GetProperty("dtpDateEnd", Privato).GetValue(frm.TC), DateTimePicker).Value = T0.AddMinutes(40)
             frm.msModificaAggiungiTrendViewer.PerformClick()
             Application.DoEvents()
+            ' The added tab's page is the one shown.
+            Assert.Equal({False, True}, {frm.TabControl.TabPages(0).Visible, frm.TabControl.TabPages(1).Visible})
             CType(frm.TabControl.TabPages(1).Controls(0), TrendControl).pnlPenne.Controls.Cast(Of ctlPenna).First.SetCanale("T1_Min")
             GetType(Finestre.frmMain).GetMethod("salvaImpostazioni", Privato).Invoke(frm, {layout})
         End Using
@@ -121,6 +151,7 @@ Public Class TrendTests
             frm.TabControl.SelectedTab = frm.tpAlarm
             frm.FileConfigRecenti = New List(Of String) From {layout}
             frm.msFileConfigurazioniRecenti.DropDownItems(0).PerformClick()
+            Assert.Equal({True, False}, {frm.TabControl.TabPages(1).Visible, frm.tpAlarm.Visible})
             Dim penne = frm.TC.pnlPenne.Controls.Cast(Of ctlPenna).ToList
             Assert.Equal({"T1", "P1_Max"}, penne.Select(Function(p) p.Canale))
             Assert.Equal("50", penne(1).txtScale.Text)

@@ -773,7 +773,11 @@ Public Class frmMain
         ' indices 0 to numeroTrendControl - 1, which every loop over TabPages relies on.
         Dim idx As Integer = Me.numeroTrendControl
         Dim tp As New TabPage
+        ' Mono keeps the selected index, not the selected page, when a page is inserted at or before
+        ' it: the page shown is selected again, so that selecting tp below hides it.
+        Dim shown As TabPage = Me.TabControl.SelectedTab
         Me.TabControl.TabPages.Insert(idx, tp)
+        Me.TabControl.SelectedTab = shown
         Dim tc As New TrendControl
         tp.Controls.Add(tc)
         tc.Dock = DockStyle.Fill
@@ -783,9 +787,6 @@ Public Class frmMain
         tc.ChartForeColor = Color.FromArgb(Setting.ChartForeColor)
         ' The name uses the insert position. With two trend tabs, the new one is "Trend Viewer 3".
         tc.txtNome.Text = "Trend Viewer " & idx + 1
-        ' A page inserted at the selected index is not shown by selecting it again (Mono), and its
-        ' trend would then take its settings before its Load.
-        Me.TabControl.SelectedIndex = -1
         Me.TabControl.SelectedTab = tp
 
         ' The new tab gets the database already open. Before any file is opened, mFile is Nothing.
