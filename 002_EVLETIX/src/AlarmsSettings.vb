@@ -1,4 +1,3 @@
-''' <summary>Settings of the alarms tab in a layout file: the widths of the list's columns.</summary>
+''' <summary>Settings of the alarms tab in a layout file.</summary>
 Public Class AlarmsSettings
-    Public Property ColumnsWidths As New List(Of Integer)
 End Class

@@ -217,7 +217,6 @@ Public Class TrendControl
                     For ctr As Integer = 0 To mPenData.Count - 1
                         mPenData(ctr).Control.cmbPenna.SelectedValue = mSetting.Pens(ctr).CanaleSelezionato
                     Next
-                    mostraIntervallo(mSetting)
                 End If
                 btnRipristina.Enabled = True
             End If
@@ -291,8 +290,6 @@ Public Class TrendControl
                 .LineaContinua = rbLineaCont.Checked
                 .Normalizzazione = cmbNormalizzazione.SelectedIndex
                 .ValoriAnalogici = rbAnalog.Checked
-                .DataIniziale = mDataStart
-                .DataFinale = mDataEnd
                 .Pens.Clear()
                 For ctr As Integer = 0 To mPenData.Count - 1
                     .Pens.Add(mPenData(ctr).Control.Setting)
@@ -342,20 +339,9 @@ Public Class TrendControl
                 Next
             End With
             mUpdateCtl = False
-            If Not String.IsNullOrEmpty(mFile) Then mostraIntervallo(value)
             aggiornaGrafico(rbLineaCont.Checked)
         End Set
     End Property
-
-    ''' <summary>Shows the range kept in s, cut to the file's dates, when the two overlap.</summary>
-    Private Sub mostraIntervallo(ByVal s As TrendSettings)
-        Dim da As DateTime = If(s.DataIniziale < mMinDate, mMinDate, s.DataIniziale)
-        Dim a As DateTime = If(s.DataFinale > mMaxDate, mMaxDate, s.DataFinale)
-        If a <= da Then Exit Sub
-        mDataStart = da
-        mDataEnd = a
-        doUpdateCtl()
-    End Sub
 
     ''' <summary>
     ''' Reads the newest timestamp again and widens the picker limits when it moved. The shown end

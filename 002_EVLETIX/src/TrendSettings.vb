@@ -6,9 +6,6 @@ Public Class TrendSettings
     Public Property LineaContinua As Boolean
     Public Property Normalizzazione As Integer
     Public Property ValoriAnalogici As Boolean
-    ''' <summary>The range shown.</summary>
-    Public Property DataIniziale As DateTime
-    Public Property DataFinale As DateTime
     Public Property Pens As New List(Of PenSettings)
 End Class
 

@@ -129,7 +129,7 @@ Public Class TrendTests
     End Function
 
     <Fact>
-    Public Sub SavedLayoutReopensThePensAndTheRange()
+    Public Sub SavedLayoutReopensThePensOfEachTab()
         Dim layout = Path.ChangeExtension(mFile, ".ini")
         Using frm = NuovoMain()
             frm.TC.btnAddPen.PerformClick()
@@ -137,14 +137,12 @@ Public Class TrendTests
             penne(0).SetCanale("T1")
             penne(1).SetCanale("P1_Max")
             penne(1).txtScale.Text = "50"
-            ' The start and end pickers (private, as is the save behind its file dialog).
-            CType(GetType(TrendControl).GetProperty("dtpDateStart", Privato).GetValue(frm.TC), DateTimePicker).Value = T0.AddMinutes(10)
-            CType(GetType(TrendControl).GetProperty("dtpDateEnd", Privato).GetValue(frm.TC), DateTimePicker).Value = T0.AddMinutes(40)
             frm.msModificaAggiungiTrendViewer.PerformClick()
             Application.DoEvents()
             ' The added tab's page is the one shown.
             Assert.Equal({False, True}, {frm.TabControl.TabPages(0).Visible, frm.TabControl.TabPages(1).Visible})
             CType(frm.TabControl.TabPages(1).Controls(0), TrendControl).pnlPenne.Controls.Cast(Of ctlPenna).First.SetCanale("T1_Min")
+            ' The save behind its file dialog (private).
             GetType(Finestre.frmMain).GetMethod("salvaImpostazioni", Privato).Invoke(frm, {layout})
         End Using
         Using frm = NuovoMain()
@@ -155,8 +153,6 @@ Public Class TrendTests
             Dim penne = frm.TC.pnlPenne.Controls.Cast(Of ctlPenna).ToList
             Assert.Equal({"T1", "P1_Max"}, penne.Select(Function(p) p.Canale))
             Assert.Equal("50", penne(1).txtScale.Text)
-            Assert.Equal(T0.AddMinutes(10), frm.TC.DateStart)
-            Assert.Equal(T0.AddMinutes(40), frm.TC.DateEnd)
             Assert.Equal("T1_Min", CType(frm.TabControl.TabPages(1).Controls(0), TrendControl).PenneSelezionate.Single)
         End Using
         File.Delete(layout)

@@ -22,6 +22,7 @@ Namespace Finestre
         Public Property DataStart As DateTime
         Public Property DataEnd As DateTime
         Public Property SetReport As ReportSettings
+        Public Property Setting As AlarmsSettings
 
         Public Property File As String
             Get
@@ -35,17 +36,6 @@ Namespace Finestre
                     DataStart = CDate(dt.Rows(0)(0))
                     DataEnd = CDate(dt.Rows(dt.Rows.Count - 1)(0))
                 End If
-            End Set
-        End Property
-
-        Public Property Setting As AlarmsSettings
-            Get
-                Return New AlarmsSettings With {.ColumnsWidths = Enumerable.Range(0, grd.Cols.Count).Select(Function(i) grd.Cols(i).Width).ToList}
-            End Get
-            Set(ByVal value As AlarmsSettings)
-                For i As Integer = 0 To Math.Min(grd.Cols.Count, value.ColumnsWidths.Count) - 1
-                    grd.Cols(i).Width = value.ColumnsWidths(i)
-                Next
             End Set
         End Property
 
