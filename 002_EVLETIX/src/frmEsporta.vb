@@ -4,26 +4,12 @@
 ''' Its choices are kept in the program's settings.
 ''' </summary>
 Public Class frmEsporta
-    Inherits Form
 
     Private ReadOnly mTrend As TrendControl
-    Friend ReadOnly dtpMomento As New DateTimePicker With {.Format = DateTimePickerFormat.Custom, .CustomFormat = "dd/MM/yyyy HH:mm:ss", .Bounds = New Rectangle(130, 10, 170, 20)}
-    Friend ReadOnly nudPrima As New NumericUpDown With {.Maximum = 100000, .Bounds = New Rectangle(130, 38, 80, 20)}
-    Friend ReadOnly nudDopo As New NumericUpDown With {.Maximum = 100000, .Bounds = New Rectangle(130, 66, 80, 20)}
-    Friend ReadOnly chkMedia As New CheckBox With {.Text = "Average of the rows", .Bounds = New Rectangle(12, 94, 290, 20)}
-    Friend ReadOnly chkTutti As New CheckBox With {.Text = "All channels, not only the pens", .Bounds = New Rectangle(12, 118, 290, 20)}
-    Friend WithEvents btnEsporta As New Button With {.Text = "Export", .Bounds = New Rectangle(134, 148, 80, 24)}
-    Private WithEvents btnChiudi As New Button With {.Text = "Close", .Bounds = New Rectangle(220, 148, 80, 24)}
 
     Public Sub New(ByVal trend As TrendControl)
+        InitializeComponent()
         mTrend = trend
-        Text = "Export samplings"
-        FormBorderStyle = FormBorderStyle.FixedToolWindow
-        ClientSize = New Size(312, 182)
-        Controls.AddRange(New Control() {New Label With {.Text = "Moment", .Bounds = New Rectangle(12, 12, 115, 20)}, dtpMomento,
-                                         New Label With {.Text = "Samplings before", .Bounds = New Rectangle(12, 40, 115, 20)}, nudPrima,
-                                         New Label With {.Text = "Samplings after", .Bounds = New Rectangle(12, 68, 115, 20)}, nudDopo,
-                                         chkMedia, chkTutti, btnEsporta, btnChiudi})
         dtpMomento.Value = Now
         nudPrima.Value = Setting.ExportSamplingBefore
         nudDopo.Value = Setting.ExportSamplingAfter

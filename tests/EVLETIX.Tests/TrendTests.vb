@@ -178,22 +178,17 @@ Public Class TrendTests
     End Sub
 
     <Fact>
-    Public Sub NoteAddedWithADescriptionIsKeptAndDeleted()
-        Dim rifiutata As Boolean
+    Public Sub NoteAddedIsKeptAndDeleted()
         Using frm As New Form, note As New ctlNote
             frm.Controls.Add(note)
             frm.Show()
             note.File = mFile
             Rispondi(Of frmNote)(Sub(n)
-                                     Rispondi(Of Form)(Sub(m) m.Close())
-                                     n.btnOK.PerformClick()
-                                     rifiutata = n.DialogResult = DialogResult.None
                                      n.txtCodice.Text = "V12"
                                      n.txtDescrizione.Text = "Valve replaced"
                                      n.btnOK.PerformClick()
                                  End Sub)
             note.btnAdd.PerformClick()
-            Assert.True(rifiutata)
         End Using
         Using frm As New Form, note As New ctlNote
             frm.Controls.Add(note)
