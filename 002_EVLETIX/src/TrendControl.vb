@@ -42,7 +42,8 @@ Public Class TrendControl
     Private mSampling As Integer
     Private mValueLabel As ValueLabel
     ' Variabili per lo zoom con mouse
-    Private mStartPoint, mEndPoint As PointF
+    ' X is an OLE date: a Single holds it only to 337.5 s, so the points are Double.
+    Private mStartPoint, mEndPoint As (X As Double, Y As Double)
     Private mZoom As Integer
     Private mMousePosition As Point
     Private mRectSize As Size
@@ -216,7 +217,6 @@ Public Class TrendControl
                     For ctr As Integer = 0 To mPenData.Count - 1
                         mPenData(ctr).Control.cmbPenna.SelectedValue = mSetting.Pens(ctr).CanaleSelezionato
                     Next
-                    mostraIntervallo(mSetting)
                 End If
                 btnRipristina.Enabled = True
             End If
@@ -290,8 +290,6 @@ Public Class TrendControl
                 .LineaContinua = rbLineaCont.Checked
                 .Normalizzazione = cmbNormalizzazione.SelectedIndex
                 .ValoriAnalogici = rbAnalog.Checked
-                .DataIniziale = mDataStart
-                .DataFinale = mDataEnd
                 .Pens.Clear()
                 For ctr As Integer = 0 To mPenData.Count - 1
                     .Pens.Add(mPenData(ctr).Control.Setting)
@@ -341,20 +339,9 @@ Public Class TrendControl
                 Next
             End With
             mUpdateCtl = False
-            If Not String.IsNullOrEmpty(mFile) Then mostraIntervallo(value)
             aggiornaGrafico(rbLineaCont.Checked)
         End Set
     End Property
-
-    ''' <summary>Shows the range kept in s, cut to the file's dates, when the two overlap.</summary>
-    Private Sub mostraIntervallo(ByVal s As TrendSettings)
-        Dim da As DateTime = If(s.DataIniziale < mMinDate, mMinDate, s.DataIniziale)
-        Dim a As DateTime = If(s.DataFinale > mMaxDate, mMaxDate, s.DataFinale)
-        If a <= da Then Exit Sub
-        mDataStart = da
-        mDataEnd = a
-        doUpdateCtl()
-    End Sub
 
     ''' <summary>
     ''' Reads the newest timestamp again and widens the picker limits when it moved. The shown end
@@ -2087,7 +2074,7 @@ Public Class TrendControl
                 ' Memorizza il nuovo intervallo
                 cmbIntervallo.SelectedIndex = 0
                 Dim p As Point = Chart.PointToClient(Cursor.Position)
-                If Math.Abs(p.X - mMousePosition.X) > 50 AndAlso Math.Abs(p.Y - mMousePosition.Y) > 50 Then
+                If Math.Abs(Cursor.Position.X - mMousePosition.X) > 50 AndAlso Math.Abs(Cursor.Position.Y - mMousePosition.Y) > 50 Then
                     Chart.ChartGroups(0).CoordToDataCoord(p.X, p.Y, _
                                                           mEndPoint.X, mEndPoint.Y)
                     ' Non permettere di zoommare in modo da vedere date precedenti alla Min Date o successive alla Max Date
