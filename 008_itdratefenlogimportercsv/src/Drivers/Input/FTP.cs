@@ -108,9 +108,9 @@ namespace it.dratefen.logimporter.csv.Drivers.Input
                     string[] fp = file.Split(new char[] { '/' });
                     string filename = fp[fp.Length - 1];
 
-                    // OpenOrCreate does not truncate, so a shorter new file leaves the old bytes
-                    // of a same-named file at the end.
-                    using (var fileStream = new FileStream(Path.Combine(tmp_path, filename), FileMode.OpenOrCreate))
+                    // Create truncates any existing same-named file before writing.
+                    using (st)
+                    using (var fileStream = new FileStream(Path.Combine(tmp_path, filename), FileMode.Create))
                     {
                         st.CopyTo(fileStream);
                     }
