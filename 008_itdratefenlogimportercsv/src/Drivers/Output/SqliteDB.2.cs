@@ -84,12 +84,16 @@ namespace it.dratefen.logimporter.csv.Drivers.Output
             Logger.Debug(String.Format("NEW DB WITH FIELDS: {0}", String.Join(", ", headers.ToArray())));
             string fields = "";
             List<string> channels = new List<string>();
-            // Leaving early when the status is not RUN also skips creating DataTable0, so the file
-            // is left without a data table and Create will only open it next time.
+            // Leaving early when the status is not RUN removes the partly built file, so Create
+            // builds it anew next time.
             foreach (string header in headers)
             {
                 if(config.Status!= ConfigurationStatus.RUN)
+                {
+                    CloseDB();
+                    File.Delete(filename);
                     return;
+                }
                 if (!IsExcluded(header))
                 {
                     string ins = String.Format("INSERT INTO [Channels] (Name,Description,isDigital,UdM,BeginningScale,EndScale,SamplingTime) values (@name,'',0,'',0,10000,{0})", 60);
@@ -180,6 +184,11 @@ namespace it.dratefen.logimporter.csv.Drivers.Output
         /// </summary>
         public void Insert(DateTime ts, Dictionary<string, double> fields)
         {
+            // A file that a status change left unbuilt is built now.
+            if (db == null)
+            {
+                Create();
+            }
             string columns = "";
             string values = "";
             // Fixed "yyyy-MM-dd HH:mm:ss" text without milliseconds, so two samples in the same
@@ -213,12 +222,15 @@ namespace it.dratefen.logimporter.csv.Drivers.Output
             SQLiteDataReader reader;
             reader = cmdSelect.ExecuteReader();
             int samplingTime = 60;
-            // The first row is read without checking that it exists, so an empty DataTable0 fails
-            // on the cast below.
-            reader.Read();
+            // An empty DataTable0 returns 0 before any row is read.
+            if (!reader.Read())
+            {
+                reader.Close();
+                Logger.Debug("NEED 2 ROWS TO CALCULATE SMP");
+                return 0;
+            }
             DateTime ts1 = (DateTime)reader[0];
-            reader.Read();
-            if (reader.HasRows)
+            if (reader.Read())
             {
                 DateTime ts2 = (DateTime)reader[0];
                 reader.Close();
