@@ -33,7 +33,8 @@ namespace it.dratefen.logimporter.csv.Drivers.Output
                     // LAVORAZIONI STATICHE
                     this.SaveRowToFile(name, headers, new List<Dictionary<string, string>> { row });
 
-                    if (this.config.Status == ConfigurationStatus.STOP)
+                    // A row left unwritten by a pause or stop keeps the source for the next run.
+                    if (name == null || this.config.Status != ConfigurationStatus.RUN)
                     {
                         return false;
                     }
@@ -69,14 +70,18 @@ namespace it.dratefen.logimporter.csv.Drivers.Output
         {
             int lastSeq = 0;
 
-            string[] files = Directory.GetFiles(this.config.Destination, string.Format("{0}*{1}", device, Const.DB_EXTENSION));
+            string[] files = Directory.GetFiles(this.config.Destination, string.Format("{0}_*{1}", device, Const.DB_EXTENSION));
             if (files.Length > 0)
             {
                 for (int i = 0; i < files.Length; i++)
                 {
                     string filename = System.IO.Path.GetFileNameWithoutExtension(files[i]);
                     int sep = filename.LastIndexOf('_');
-                    int curSeq = int.Parse(filename.Substring(sep + 1));
+                    int curSeq;
+                    if (filename.Substring(0, sep) != device || !int.TryParse(filename.Substring(sep + 1), out curSeq))
+                    {
+                        continue;
+                    }
                     if (curSeq > lastSeq)
                     {
                         lastSeq = curSeq;
@@ -213,7 +218,8 @@ namespace it.dratefen.logimporter.csv.Drivers.Output
                     foreach (string maxmin in arrMaxMin)
                     {
                         string maxminkey = string.Format("{0}{1}", k, maxmin);
-                        if (!headers.Contains(maxminkey))
+                        // A min or max column of the file gets none of its own, as in the schema.
+                        if (!k.EndsWith("_MIN") && !k.EndsWith("_MAX") && !headers.Any(h => h.ToUpper() == maxminkey))
                         {
                             values.Add(maxminkey, value);
                         }
