@@ -88,6 +88,7 @@ namespace it.dratefen.logimporter.csv.Models
             string filename = string.Format("{0}_log{1}{2}", this.name, this.Timestamp(sd_date), Const.CSV_END);
             File.Move(this.filename,
                 Path.Combine(fileinfo.DirectoryName, filename));
+            this.valid = false;
 
             Logger.Info(string.Format("CONVERT FROM SD TO {0}", filename));
         }
