@@ -243,55 +243,60 @@ namespace it.dratefen.logimporter.csv
         {
             Logger.Info(string.Format("READING [{0}]...", file.FileNameOnly));
             var reader = new System.IO.StreamReader(file.FullPath);
-            
-            var csv = new LumenWorks.Framework.IO.Csv.CsvReader(reader, true, config.Separator);
-            int max = csv.FieldCount;
-            string[] tf_headers = csv.GetFieldHeaders();
-            
-
             var values = new List<Dictionary<string, string>>();
+            string[] tf_headers;
             int count = 0;
-
-            Logger.Info(string.Format("IMPORTING [{0}] {1} FIELDS...", file.FileNameOnly, csv.FieldCount));
-
-            while (csv.ReadNextRecord())
+            try
             {
-                // EXIT EARLY
-                if (this.config.Status == ConfigurationStatus.STOP)
-                {
-                    return;
-                }
-                if (this.config.Status == ConfigurationStatus.PAUSE)
-                {
-                    return;
-                }
-                try
-                {
-                    var record = new Dictionary<string, string>();
+                var csv = new LumenWorks.Framework.IO.Csv.CsvReader(reader, true, config.Separator);
+                int max = csv.FieldCount;
+                tf_headers = csv.GetFieldHeaders();
+            
 
-                    for (int i = 0; i < max; i++)
+                Logger.Info(string.Format("IMPORTING [{0}] {1} FIELDS...", file.FileNameOnly, csv.FieldCount));
+
+                while (csv.ReadNextRecord())
+                {
+                    // EXIT EARLY
+                    if (this.config.Status == ConfigurationStatus.STOP)
                     {
-                        // EXIT EARLY
-                        if (this.config.Status != ConfigurationStatus.RUN)
+                        return;
+                    }
+                    if (this.config.Status == ConfigurationStatus.PAUSE)
+                    {
+                        return;
+                    }
+                    try
+                    {
+                        var record = new Dictionary<string, string>();
+
+                        for (int i = 0; i < max; i++)
                         {
-                            return;
+                            // EXIT EARLY
+                            if (this.config.Status != ConfigurationStatus.RUN)
+                            {
+                                return;
+                            }
+
+                            record.Add(tf_headers[i], csv[i]);
                         }
 
-                        record.Add(tf_headers[i], csv[i]);
+                        // APPEND
+                        values.Add(record);
+                        count++;
                     }
-
-                    // APPEND
-                    values.Add(record);
-                    count++;
+                    catch (Exception ex)
+                    {
+                        Thread.Sleep(5);
+                        Logger.Error(string.Format("ERROR RECORD {0}", values.Count + 1));
+                        Logger.Error(ex);
+                    }
                 }
-                catch (Exception ex)
-                {
-                    Thread.Sleep(5);
-                    Logger.Error(string.Format("ERROR RECORD {0}", values.Count + 1));
-                    Logger.Error(ex);
-                }
-            }                        
-            reader.Close();
+            }
+            finally
+            {
+                reader.Close();
+            }
 
             if (this.output.Write(file.Name, tf_headers.ToList(), values))
             {
