@@ -70,18 +70,18 @@ public class ImporterTests : IDisposable
     }
 
     // Waits for the source in bkp/, then reads the device's database.
-    void AssertImported()
+    void AssertImported(string columns = "T1, P1, T1_Max", string expected = "21 0 21;22 3 22;-130 4 -130;")
     {
         WaitFor(() => Directory.GetFiles(destination, LogName, SearchOption.AllDirectories).Any(f => f.Contains("bkp")));
         using (SQLiteConnection db = new SQLiteConnection("Data Source=" + Path.Combine(destination, "dev1_0.sqlite")))
         {
             db.Open();
-            SQLiteDataReader rows = new SQLiteCommand("SELECT T1, P1, T1_Max FROM DataTable0 ORDER BY TimeStamp", db).ExecuteReader();
+            SQLiteDataReader rows = new SQLiteCommand("SELECT " + columns + " FROM DataTable0 ORDER BY TimeStamp", db).ExecuteReader();
             string values = "";
             while (rows.Read())
                 values += string.Format("{0} {1} {2};", rows[0], rows[1], rows[2]);
-            Assert.Equal("21 0 21;22 3 22;-130 4 -130;", values);
-            Assert.Equal(60, new SQLiteCommand("SELECT SamplingTime FROM Channels WHERE Name='P1'", db).ExecuteScalar());
+            Assert.Equal(expected, values);
+            Assert.Equal(60, new SQLiteCommand("SELECT SamplingTime FROM Channels WHERE Name='T1'", db).ExecuteScalar());
         }
     }
 
@@ -92,6 +92,27 @@ public class ImporterTests : IDisposable
         Start(new Source { Type = ConfigurationSource.DIRCTORY, Path = Path.Combine(root, "in") });
         AssertImported();
         Assert.Empty(Directory.GetFiles(Path.Combine(root, "in")));
+    }
+
+    // A log that brings its own max column, in another case than its channel, is imported whole.
+    [Fact]
+    public void ImportsLogWithOwnMaxColumn()
+    {
+        WriteLog(Path.Combine(root, "in"), LogName, "INDEX;TIME;T1;t1_max\n1;2024-01-02 10:00:00;21;25\n2;2024-01-02 10:01:00;22;26\n");
+        Start(new Source { Type = ConfigurationSource.DIRCTORY, Path = Path.Combine(root, "in") });
+        AssertImported("T1, T1_Min, T1_Max", "21 21 25;22 22 26;");
+    }
+
+    // A log that goes on a session (its first INDEX is not 1) lands in its own device's last database,
+    // not in one of a device whose name starts the same, nor does a stray file name stop it.
+    [Fact]
+    public void ContinuedLogSkipsOtherDevicesDatabases()
+    {
+        File.WriteAllText(Path.Combine(destination, "dev10_3.sqlite"), "");
+        File.WriteAllText(Path.Combine(destination, "dev1_old.sqlite"), "");
+        WriteLog(Path.Combine(root, "in"), LogName, Log.Replace("\n1;", "\n4;"));
+        Start(new Source { Type = ConfigurationSource.DIRCTORY, Path = Path.Combine(root, "in") });
+        AssertImported();
     }
 
     [Fact]
