@@ -1,6 +1,0 @@
-Namespace Finestre
-Partial Class frmMain
-    Inherits System.Windows.Forms.Form
-
-End Class
-End Namespace
