@@ -96,7 +96,7 @@ namespace it.dratefen.logimporter.csv.Drivers.Output
                 }
                 if (!IsExcluded(header))
                 {
-                    string ins = String.Format("INSERT INTO [Channels] (Name,Description,isDigital,UdM,BeginningScale,EndScale,SamplingTime) values (@name,'',0,'',0,10000,{0})", 60);
+                    string ins = String.Format("INSERT INTO [Channels] (Name,Description,isDigital,UdM,BeginningScale,EndScale,SamplingTime) values (@name,'',0,'',0,10000,{0})", Const.DEFAULT_SMP);
 
                     // Each column gets a trailing comma; the CREATE TABLE below relies on it to
                     // join the column list to the primary key clause.
@@ -116,8 +116,8 @@ namespace it.dratefen.logimporter.csv.Drivers.Output
                 {
                     string MIN = String.Format("[{0}_MIN]", header).ToUpper();
                     string MAX = String.Format("[{0}_MAX]", header).ToUpper();
-                    string insMIN = String.Format("INSERT INTO [Channels] (Name,Description,isDigital,UdM,BeginningScale,EndScale,SamplingTime) values (@name,'',0,'',0,10000,{0})", 60);
-                    string insMAX = String.Format("INSERT INTO [Channels] (Name,Description,isDigital,UdM,BeginningScale,EndScale,SamplingTime) values (@name,'',0,'',0,10000,{0})", 60);
+                    string insMIN = String.Format("INSERT INTO [Channels] (Name,Description,isDigital,UdM,BeginningScale,EndScale,SamplingTime) values (@name,'',0,'',0,10000,{0})", Const.DEFAULT_SMP);
+                    string insMAX = String.Format("INSERT INTO [Channels] (Name,Description,isDigital,UdM,BeginningScale,EndScale,SamplingTime) values (@name,'',0,'',0,10000,{0})", Const.DEFAULT_SMP);
                     // A header "Temp" together with "Temp_min" in the file gives only one Temp_Min
                     // column, because "[TEMP_MIN]" is already listed.
                     if (!channels.Contains(MIN))
@@ -221,7 +221,7 @@ namespace it.dratefen.logimporter.csv.Drivers.Output
             SQLiteCommand cmdSelect = new SQLiteCommand(sqlTextSelect, db);
             SQLiteDataReader reader;
             reader = cmdSelect.ExecuteReader();
-            int samplingTime = 60;
+            int samplingTime = Const.DEFAULT_SMP;
             // An empty DataTable0 returns 0 before any row is read.
             if (!reader.Read())
             {
