@@ -55,9 +55,14 @@ Namespace Driver
                 Case TipoComparazione.LastReadTime
                     sign = first.LastReadTime.CompareTo(second.LastReadTime)
                 Case TipoComparazione.DeviceName
-                    ' If either variable has no device, sign stays 0 and the two compare as equal.
+                    ' A variable with no device sorts before one with a device; two without a device
+                    ' compare as equal.
                     If first.Dispositivo IsNot Nothing AndAlso second.Dispositivo IsNot Nothing Then
                         sign = first.Dispositivo.Name.CompareTo(second.Dispositivo.Name)
+                    ElseIf first.Dispositivo IsNot Nothing Then
+                        sign = 1
+                    ElseIf second.Dispositivo IsNot Nothing Then
+                        sign = -1
                     End If
             End Select
             'Costruzione risultato
