@@ -478,7 +478,7 @@ Public Class Connessione
                 errDesc += " Var: " & comm.Nome
                 ' Only read commands are set to Errore. Both searches then skip them until their
                 ' state changes.
-                If Not comm.Scrivi Then
+                If Not comm.InScrittura Then
                     comm.ImpostaStato(StatoEnum.Errore)
                     dev.UpdateVarOPC(comm)
                 End If
