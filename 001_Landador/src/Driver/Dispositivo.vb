@@ -194,7 +194,7 @@ Namespace Driver
         ''' off the target thread re-post themselves through BeginInvoke.
         ''' </summary>
         Private Sub m_tmrPresenzaVar_Timer(ByVal source As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles mTmrPresenzaVar.Elapsed
-            If mTarget.InvokeRequired Then
+            If mTarget IsNot Nothing AndAlso mTarget.InvokeRequired Then
                 Dim del As New System.Timers.ElapsedEventHandler(AddressOf m_tmrPresenzaVar_Timer)
                 mTarget.BeginInvoke(del, New Object() {source, e})
             Else
@@ -223,7 +223,7 @@ Namespace Driver
         ''' reset in the Online setter, and the timer is not restarted.
         ''' </summary>
         Private Sub m_tmrPresenza_Timer(ByVal source As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles mTmrPresenza.Elapsed
-            If mTarget.InvokeRequired Then
+            If mTarget IsNot Nothing AndAlso mTarget.InvokeRequired Then
                 Dim del As New System.Timers.ElapsedEventHandler(AddressOf m_tmrPresenza_Timer)
                 mTarget.BeginInvoke(del, New Object() {source, e})
             Else
@@ -304,7 +304,7 @@ Namespace Driver
                 ' in stato Offline
                 If Not value Then
                     For Each tmpVar In Variabili
-                        tmpVar.Status = StatoEnum.Connesso
+                        tmpVar.Status = StatoEnum.Disconnesso
                     Next
                     For Each c In Comandi
                         c.ImpostaStato(StatoEnum.Disconnesso)
