@@ -285,6 +285,10 @@ static void toClients(int shut) {
     pthread_mutex_unlock(&mx);
 }
 void RequestDisconnect(void) { toClients(0); }
+int ResetServerRate(uint32_t rate) {
+    srvrate = rate;
+    return 1;
+}
 int UninitWTOPCsvr(void) {
     if (listener < 0) return 0;
     shutdown(listener, SHUT_RDWR);

@@ -109,7 +109,7 @@ Public Class OpcTests
         End Using
     End Sub
 
-    ''' <summary>Tools > OPC options: a new server rate goes to the project and restarts the OPC server with it.</summary>
+    ''' <summary>Tools > OPC options: a new server rate goes to the project and to the running OPC server.</summary>
     <Fact>
     Public Sub OptionsSetTheServerRate()
         Dim f As New frmOpzioniOPC(modMain.LandadorApplication)

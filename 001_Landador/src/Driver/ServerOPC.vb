@@ -185,10 +185,8 @@ Public Class ServerOPC
             If Value > ServerRateMax Then Value = ServerRateMax
             If mServerRate <> Value Then
                 mServerRate = Value
-                ' Changing the rate tears the native server down and starts it again with the new
-                ' rate.
-                UninitWTOPCsvr()
-                InitWTOPCsvr(Configurazione.App.GUID.ToByteArray()(0), mServerRate)
+                ' Changing the rate is passed to the running native server, keeping its tags.
+                ResetServerRate(CUInt(mServerRate))
             End If
         End Set
     End Property
@@ -409,8 +407,12 @@ Public Class ServerOPC
     Protected Overridable Sub Dispose(ByVal disposing As Boolean)
         If Not Me.disposedValue Then
             If disposing Then
-                ' Only the timer is stopped here.
-                If mTimer IsNot Nothing Then mTimer.Stop()
+                ' The timer is stopped and released, then the native server is shut down.
+                If mTimer IsNot Nothing Then
+                    mTimer.Stop()
+                    mTimer.Dispose()
+                End If
+                UninitWTOPCsvr()
             End If
             Me.disposedValue = True
         End If
