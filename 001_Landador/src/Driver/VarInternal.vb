@@ -31,7 +31,7 @@ Public Class VarInternal
         mIsRoot = isRoot
     End Sub
 
-    Public Function ToString() As String
+    Public Overrides Function ToString() As String
         Return ItemID
     End Function
 
