@@ -362,7 +362,7 @@ Namespace Driver
                 Case "Single"
                     mValore = 0.0F
                 Case "Double"
-                    mValore = 0.0F
+                    mValore = 0.0R
                 Case "Byte"
                     mValore = CByte(0)
                 Case "DateTime"
