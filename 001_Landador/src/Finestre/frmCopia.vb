@@ -49,9 +49,12 @@ Public Class frmCopia
     End Function
 
     Public Shared Function ShowFormCopia(ByVal [var] As Driver.Variabile, ByVal compatible As Boolean) As DialogResult
-        Dim f As frmCopia = New frmCopia()
-        f.Init([var], compatible)
-        Return f.ShowDialog()
+        Using f As frmCopia = New frmCopia()
+            Using f.EP
+                f.Init([var], compatible)
+                Return f.ShowDialog()
+            End Using
+        End Using
     End Function
 
 #End Region
