@@ -192,6 +192,10 @@ Partial Friend Class frmMain
                 ' With clients still connected, the close is cancelled and a disconnect is
                 ' requested. The timer then decides later whether to exit.
                 If connectedClient > 0 Then
+                    If mTimerChiusura IsNot Nothing Then
+                        mTimerChiusura.Stop()
+                        mTimerChiusura.Dispose()
+                    End If
                     mTimerChiusura = New Windows.Forms.Timer
                     mTimerChiusura.Interval = IntervalTimerChiusura
                     .Chiusura = True
