@@ -299,10 +299,12 @@ Partial Friend Class frmMain
         If IsNodoConnessione(TV.SelectedNode) Then
             Dim f As New frmDispositivi(mLandadorApplication, CType(TV.SelectedNode, Finestre.NodoConnessione))
             f.ShowDialog(Me)
+            f.Dispose()
         ElseIf IsNodoDispositivo(TV.SelectedNode) Then
             ' With a device selected, the new device goes to its parent connection.
             Dim f As New frmDispositivi(mLandadorApplication, CType(TV.SelectedNode.Parent, Finestre.NodoConnessione))
             f.ShowDialog(Me)
+            f.Dispose()
         Else
             MsgBox(Risorse.TestiCommon.mnuAddDispositivo_Click, MsgBoxStyle.Critical)
             ' Leaves without refreshing the tree when no connection or device is selected.
@@ -315,9 +317,11 @@ Partial Friend Class frmMain
         If IsNodoConnessione(TV.SelectedNode) Then
             Dim f As New frmAggiungiDispositivi(mLandadorApplication, CType(TV.SelectedNode, NodoConnessione).Connessione)
             f.ShowDialog(Me)
+            f.Dispose()
         ElseIf IsNodoDispositivo(TV.SelectedNode) Then
             Dim f As New frmAggiungiDispositivi(mLandadorApplication, CType(TV.SelectedNode.Parent, NodoConnessione).Connessione)
             f.ShowDialog(Me)
+            f.Dispose()
         Else
             MsgBox(Risorse.TestiCommon.mnuAddDispositivo_Click, MsgBoxStyle.Critical)
             Exit Sub
@@ -344,6 +348,7 @@ Partial Friend Class frmMain
             .ByLandador = False
             .ShowDialog(Me)
         End With
+        aboutForm.Dispose()
 
 
     End Sub
@@ -583,8 +588,8 @@ Partial Friend Class frmMain
             aggiornaFileRecenti(file)
 
         Catch ex As Exception
-            mLandadorApplication.Logger.WriteException(ex.ToString, True)
-            MessageBox.Show(ErrorWriteFile, "OPC Server CALVEREN", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            ' The caller logs the error and reports it to the user.
+            Throw
         End Try
     End Sub
 
