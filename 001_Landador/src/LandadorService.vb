@@ -92,8 +92,8 @@ Friend Class LandadorService
         MyBase.OnShutdown()
         With mLandadorApplication.ServiceLogger
             .WriteInfo(Risorse.TestiCommon.ServiceStopped2.FormatWith(Me.ServiceName), True)
-            .Dispose()
         End With
+        OnStop()
 
     End Sub
 
