@@ -57,7 +57,7 @@ Public Class frmMain
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub Dimensioni_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Private Sub Dimensioni_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Resize, MyBase.Move
         'Leggiamo le dimensioni della form solo se la Form è in stato normal, altrimenti avremmo un errore
         'la form in stato maximized, misura tutto lo schermo
         If Me.WindowState = FormWindowState.Normal Then
@@ -263,6 +263,7 @@ Public Class frmMain
             Next
 
             Me.AC.File = Nothing
+            mFile = Nothing
 
             WriteOnLogger(TestiLoc.MDBErrore, Landador.WelroFen.TipoLog.Errore)
 
@@ -292,6 +293,7 @@ Public Class frmMain
         ' that calls aggiornaDati again while a refresh is still running. Finally clears the flag
         ' even when a TrendControl throws.
         Static aggiornamento As Boolean
+        If aggiornamento Then Exit Sub
         Try
             If Not aggiornamento Then
                 aggiornamento = True
