@@ -31,8 +31,8 @@ Public Class ctlNote
         Set(ByVal value As String)
             mFile = value
 
-            ' Only an existing file replaces the connection. loadNotes runs on every assignment,
-            ' even when the path is empty or missing.
+            ' Only an existing file opens a new connection; otherwise the connection is cleared.
+            ' loadNotes runs on every assignment, even when the path is empty or missing.
             If (mFile IsNot Nothing) AndAlso (mFile.Length <> 0) AndAlso System.IO.File.Exists(mFile) Then
                 If (mConn IsNot Nothing) Then
                     ' The previous connection is closed before it is replaced.
@@ -40,6 +40,11 @@ Public Class ctlNote
 
                 End If
                 mConn = New SQLiteConnection(GetConnectionString(mFile))
+            Else
+                If (mConn IsNot Nothing) Then
+                    mConn.Close()
+                End If
+                mConn = Nothing
             End If
             loadNotes()
         End Set
