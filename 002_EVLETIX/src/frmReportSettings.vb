@@ -79,6 +79,7 @@ Public Class frmReportSettings
                 ' Either side over 200 pixels rejects the file, e.g. 250x100; the picture box is
                 ' then cleared, dropping any earlier logo.
                 If (im.Width > 200 Or im.Height > 200) Then
+                    im.Dispose()
                     im = Nothing
                     MsgBox(TestiLoc.LogoTroppoGrande.FormatWith(200, 200))
                 End If
