@@ -60,6 +60,12 @@ Public MustInherit Class AsyncOperation
                 Throw New AlreadyRunningException
             End If
             mIsRunning = True
+            ' The flags are reset here under the lock, so IsDone and a Cancel made right after
+            ' Start already refer to the new run.
+            mCancelledFlag = False
+            mCompleteFlag = False
+            mCancelAcknowledgedFlag = False
+            mFailedFlag = False
         End SyncLock
 
         'Start the back thread
@@ -71,9 +77,13 @@ Public MustInherit Class AsyncOperation
     End Sub
 
     Protected Sub Abort()
-        ' mBackThread is cleared only together with mIsRunning = False, which is why this check
-        ' guards the call.
-        If mIsRunning Then mBackThread.Abort()
+        ' The thread is taken under the lock and aborted outside it, since Abort can wait for a
+        ' worker that needs the lock to finish.
+        Dim backThread As Thread = Nothing
+        SyncLock Me
+            If mIsRunning Then backThread = mBackThread
+        End SyncLock
+        If backThread IsNot Nothing Then backThread.Abort()
     End Sub
 
     Public Sub ResetCancel()
@@ -180,13 +190,6 @@ Public MustInherit Class AsyncOperation
     End Sub
 
     Private Sub internalStart()
-        ' The flags are reset here on the worker, so until this point IsDone still reports the
-        ' previous run's outcome.
-        mCancelledFlag = False
-        mCompleteFlag = False
-        mCancelAcknowledgedFlag = False
-        mFailedFlag = False
-
         OnStarted()
 
         'Call the derived classes code for doing the work
@@ -203,7 +206,9 @@ Public MustInherit Class AsyncOperation
 
         SyncLock Me
             'Se non mi conclude lo faccio ora
-            If (Not mCancelAcknowledgedFlag AndAlso Not mFailedFlag) Then completeOperation()
+            ' A run ended by cancel or failure has let go of mBackThread, so its thread cannot
+            ' complete a next run that Start has already begun.
+            If mBackThread Is Thread.CurrentThread AndAlso Not mCancelAcknowledgedFlag AndAlso Not mFailedFlag Then completeOperation()
         End SyncLock
     End Sub
 
