@@ -35,6 +35,10 @@ Public Class Stato
             Return mFrmStatus.lblStatus.Text
         End Get
         Set(ByVal Value As String)
+            If mFrmStatus.InvokeRequired Then
+                mFrmStatus.Invoke(New Action(Of String)(Sub(v As String) Me.Text = v), Value)
+                Return
+            End If
             If mFrmStatus.lblStatus.Text <> Value Then mFrmStatus.lblStatus.Text = Value
         End Set
     End Property
@@ -83,6 +87,10 @@ Public Class Stato
             [Percent] = mFrmStatus.ProgressBar.Value
         End Get
         Set(ByVal Value As Single)
+            If mFrmStatus.InvokeRequired Then
+                mFrmStatus.Invoke(New Action(Of Single)(Sub(v As Single) Me.Percent = v), Value)
+                Return
+            End If
             If Value <> mFrmStatus.ProgressBar.Value Then
                 ' Clamped to the bar's range, 0 to 100 as set in the designer: 130 shows as 100
                 ' and -5 as 0.
@@ -107,6 +115,10 @@ Public Class Stato
 
     Public Sub Show(ByVal strMsg As String, ByVal options As WindowOptions)
         Try
+            If mOptions = options AndAlso options = WindowOptions.ActivityBar Then
+                mFrmStatus.ActBar.Stop()
+                mFrmStatus.ActBar.Start()
+            End If
             Me.Options = options
             mFrmStatus.lblStatus.Text = strMsg
 
