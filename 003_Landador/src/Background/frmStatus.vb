@@ -15,17 +15,31 @@ Friend Class frmStatus
 #Region "Events & Delegate"
     Public Event Cancella()
     Private Delegate Sub HideFormDelegate()
+    ' Set when HideForm is called before the window handle exists; honoured once the form is shown.
+    Private mHidePending As Boolean
 #End Region
 
 #Region "Gestione Eventi Controlli"
     Private Sub btnAnnulla_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAnnulla.Click
         RaiseEvent Cancella()
     End Sub
+
+    Private Sub frmStatus_ShownHidePending(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+        If mHidePending Then
+            mHidePending = False
+            HideForm()
+        End If
+    End Sub
 #End Region
 
 #Region "Classi Pubbliche"
     ''' <summary>Nasconde il form</summary>
     Public Sub HideForm()
+        ' Without a handle InvokeRequired is False on any thread: defer until the form is shown.
+        If Not Me.IsHandleCreated Then
+            mHidePending = True
+            If Not Me.IsHandleCreated Then Return
+        End If
         'Check for Cross thread references
         If (Me.InvokeRequired) Then
             ' Need to call again through the thread-safe BeginInvoke thunk.
