@@ -5,6 +5,7 @@ Imports System.Text
 Imports System
 Imports System.Runtime.InteropServices
 Imports System.IO
+Imports System.Linq
 
 Namespace Configurazione
     ''' <summary>
@@ -151,7 +152,7 @@ Namespace Configurazione
                 Dim t As Section
                 Dim t2 As Key
 
-                For Each t In mSections.Values
+                For Each t In mSections.Values.OrderBy(Function(s) s.Name <> NullSection)
                     If t.Name IsNot Nothing Then
                         If t.Name <> NullSection Then
                             str.AppendLine("[" & t.Name & "]")
@@ -208,6 +209,8 @@ Namespace Configurazione
                                     ' Aggiunge la sezione solo se non è già presente
                                     If Not mSections.ContainsKey(CurrentSect.Name) Then
                                         mSections.Add(CurrentSect.Name, CurrentSect)
+                                    Else
+                                        CurrentSect = mSections(CurrentSect.Name)
                                     End If
                                 Case Else
                                     ' Inizio chiave
@@ -218,7 +221,7 @@ Namespace Configurazione
                                     ' is Nothing.
                                     If cleanLine.Contains(NameValueDelimChar) Then
                                         kname = cleanLine.Substring(0, cleanLine.IndexOf(NameValueDelimChar)).Trim
-                                        knamevalue = cleanLine.Substring(kname.Length + 1)
+                                        knamevalue = cleanLine.Substring(cleanLine.IndexOf(NameValueDelimChar) + 1)
                                     Else
                                         kname = cleanLine
                                         knamevalue = Nothing
