@@ -24,7 +24,7 @@ Namespace Configurazione
             ' Supplying an explicit namespace set keeps the serializer from adding its default xsi
             ' and xsd declarations.
             Dim ns As New XmlSerializerNamespaces
-            ns.Add("", "__")
+            ns.Add("", "")
 
             Dim xml As XmlWriter = Nothing
             Dim xs As XmlSerializer
@@ -34,16 +34,19 @@ Namespace Configurazione
             ' The XML declaration is omitted so that the first Read in ReadFromFile lands on the
             ' wrapper element. With a declaration it would see the "xml" node and reject the file.
             xml = XmlWriter.Create(file, xmlSettings)
-            xml.WriteStartElement(settingType.Name, String.Empty)
+            Try
+                xml.WriteStartElement(settingType.Name, String.Empty)
 
-            xs = New XmlSerializer(confFile.ConfigurationInfo.GetType)
-            xs.Serialize(xml, confFile.ConfigurationInfo, ns)
+                xs = New XmlSerializer(confFile.ConfigurationInfo.GetType)
+                xs.Serialize(xml, confFile.ConfigurationInfo, ns)
 
-            xs = New XmlSerializer(settingType)
-            xs.Serialize(xml, confFile, ns)
+                xs = New XmlSerializer(settingType)
+                xs.Serialize(xml, confFile, ns)
 
-            xml.WriteEndElement()
-            xml.Close()
+                xml.WriteEndElement()
+            Finally
+                xml.Close()
+            End Try
 
         End Sub
 
