@@ -262,7 +262,7 @@ Namespace Configurazione
                 Dim xs As New XmlSerializer(type)
 
                 ' Read the stream into a byte array
-                Dim buffer() As Byte = New [Byte](CInt(fStr.Length)) {}
+                Dim buffer() As Byte = New [Byte](CInt(fStr.Length) - 1) {}
                 fStr.Read(buffer, 0, CInt(fStr.Length))
                 Dim ms As New MemoryStream(buffer)
                 ms.Position = 0
