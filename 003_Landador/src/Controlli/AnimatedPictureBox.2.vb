@@ -91,7 +91,7 @@ Public Class AnimatedPictureBox
             Image = ErrorImage
         Else
             MyBase.SizeMode = mSizeMode
-            If mStatus = True AndAlso DesignMode = False Then
+            If mStatus = True AndAlso DesignMode = False AndAlso mActualImage < mImageList.Images.Count Then
                 Image = mImageList.Images.Item(mActualImage)
             Else
                 Image = mImageList.Images.Item(0)
@@ -109,7 +109,7 @@ Public Class AnimatedPictureBox
             ' Frame 0 is the idle image, so running frames cycle from 1 to Count - 1. With 4
             ' images the order is 1, 2, 3, 1, ...
             If mActualImage >= mImageList.Images.Count - 1 Then
-                mActualImage = 1
+                mActualImage = Math.Min(1, mImageList.Images.Count - 1)
             Else
                 mActualImage += 1
             End If
