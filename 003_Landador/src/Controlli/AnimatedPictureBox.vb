@@ -139,7 +139,7 @@ Public Class AnimatedPictureBox
         Else
             MyBase.SizeMode = Me.mSizeMode
             ' In design mode image 0 is always shown, whatever Status is.
-            If Me.mStatus AndAlso Not Me.DesignMode Then
+            If Me.mStatus AndAlso Not Me.DesignMode AndAlso Me.mActualImage < Me.mImageList.Images.Count Then
                 MyBase.Image = Me.mImageList.Images(Me.mActualImage)
             Else
                 MyBase.Image = Me.mImageList.Images(0)
