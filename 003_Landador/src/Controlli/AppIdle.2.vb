@@ -76,6 +76,9 @@ Public Class AppIdle
 
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         Try
+            If (disposing) Then
+                Application.RemoveMessageFilter(Me)
+            End If
             If (disposing AndAlso components IsNot Nothing) Then
                 components.Dispose()
             End If
@@ -151,6 +154,7 @@ Public Class AppIdle
         ' first tick could fire at once.
         mLastKeyOrMouse = DateTime.Now
 
+        Application.RemoveMessageFilter(Me)
         Application.AddMessageFilter(Me)
         mTimer.Start()
 
@@ -169,7 +173,7 @@ Public Class AppIdle
 
     ''' <summary>Gets or sets a value indicating whether idle detection should be enabled.</summary>
     ''' <remarks>Upon setting Enable to True, the <c>AppIdle</c> object will automatically detect keyboard and mouse events early in the application's message pipeline.</remarks>
-    <Category("Behavior"), Description("Indicates whether the idle tests are currently running or not."), DefaultValue(True)> _
+    <Category("Behavior"), Description("Indicates whether the idle tests are currently running or not."), DefaultValue(False)> _
     Public Property Enable() As Boolean
         Get
             Return mIsRunning
