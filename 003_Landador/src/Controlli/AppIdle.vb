@@ -75,6 +75,7 @@ Public Class AppIdle
 
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         Try
+            If disposing Then Application.RemoveMessageFilter(Me)
             If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()
             End If
@@ -155,6 +156,7 @@ Public Class AppIdle
         ' The idle clock restarts here so that input before Start does not count toward the idle
         ' time.
         mLastKeyOrMouse = Now()
+        Application.RemoveMessageFilter(Me)
         Application.AddMessageFilter(Me)
         mIsIdleTimeReached = False
         mTimer.Start()
@@ -170,7 +172,7 @@ Public Class AppIdle
     ''' <summary>
     ''' Indicates whether the idle tests are currently running or not.
     ''' </summary>
-    <DefaultValue(True), Category("Behavior"), Description("Indicates whether the idle tests are currently running or not.")>
+    <DefaultValue(False), Category("Behavior"), Description("Indicates whether the idle tests are currently running or not.")>
     Public Property Enable() As Boolean
         Get
             Return mTimer.Enabled
