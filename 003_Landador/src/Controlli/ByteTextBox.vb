@@ -11,11 +11,11 @@ Public Class ByteTextBox : Inherits TextBox
   Private mAddSeparator As Boolean
 
   ''' <summary>
-  ''' Input that passes IsEmptyOrWhiteSpace is accepted before the pattern is tried; otherwise every
+  ''' Empty input is accepted before the pattern is tried; otherwise every
   ''' character must be 0-9, a-f or A-F.
   ''' </summary>
   Public Shared Function IsHexadecimal(ByVal c As String) As Boolean
-    If (c.IsEmptyOrWhiteSpace) Then Return True
+    If (String.IsNullOrEmpty(c)) Then Return True
 
     ' ^                 # match beginning of string
     ' [a-fA-F0-9]       # match a single character present in the list below
@@ -78,16 +78,20 @@ Public Class ByteTextBox : Inherits TextBox
   Protected Overrides Sub OnTextChanged(ByVal e As System.EventArgs)
     Dim oldPosition As Integer = Me.SelectionStart
     Dim s As String
+    Dim position As Integer
 
     If (mAddSeparator) Then
       s = getHexChars(Me.Text, CStr(mSeparator))
       s = getHexSepChars(s, CStr(mSeparator))
+      position = getHexChars(Me.Text.Substring(0, oldPosition), CStr(mSeparator)).Length
+      position += (position - 1) \ 2
     Else
       s = getHexChars(Me.Text, String.Empty)
+      position = getHexChars(Me.Text.Substring(0, oldPosition), String.Empty).Length
     End If
 
     Me.Text = s
-    Me.SelectionStart = oldPosition + 1
+    Me.SelectionStart = position
 
     MyBase.OnTextChanged(e)
   End Sub
@@ -163,9 +167,9 @@ Public Class ByteTextBox : Inherits TextBox
   Public ReadOnly Property StringSeparatorValue() As String
     Get
       If (mAddSeparator) Then
-        Return getHexSepChars(Me.Text, CStr(mSeparator))
+        Return getHexSepChars(getHexChars(Me.Text, CStr(mSeparator)), CStr(mSeparator))
       Else
-        Return getHexSepChars(Me.Text, String.Empty)
+        Return getHexSepChars(getHexChars(Me.Text, String.Empty), CStr(mSeparator))
       End If
     End Get
   End Property
