@@ -13,7 +13,7 @@ Public Class ByteTextbox
     Private mAddSeparator As Boolean
 
     Shared Function IsHexadecimal(c As String) As Boolean
-        If c.IsEmptyOrWhiteSpace Then Return True
+        If String.IsNullOrEmpty(c) Then Return True
 
         Dim regex As Regex = New Regex("^[a-fA-F0-9]+$")
 
@@ -63,12 +63,15 @@ Public Class ByteTextbox
             ' them.
             s = getHexChars(Text, CStr(mSeparator))
             s = getHexSepChars(s, CStr(mSeparator))
+            currCursor = getHexChars(Text.Substring(0, currCursor), CStr(mSeparator)).Length
+            currCursor += (currCursor - 1) \ 2
         Else
             s = getHexChars(Text, String.Empty)
+            currCursor = getHexChars(Text.Substring(0, currCursor), String.Empty).Length
         End If
 
         Text = s
-        Me.SelectionStart = currCursor + 1
+        Me.SelectionStart = currCursor
 
         MyBase.OnTextChanged(e)
     End Sub
@@ -151,9 +154,9 @@ Public Class ByteTextbox
             Dim s As String
 
             If mAddSeparator Then
-                s = getHexSepChars(Text, CStr(mSeparator))
+                s = getHexSepChars(getHexChars(Text, CStr(mSeparator)), CStr(mSeparator))
             Else
-                s = getHexSepChars(Text, String.Empty)
+                s = getHexSepChars(getHexChars(Text, String.Empty), CStr(mSeparator))
             End If
 
             Return s
