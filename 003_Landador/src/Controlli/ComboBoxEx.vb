@@ -9,6 +9,8 @@ Public Class ComboBoxEx
 	Public Sub New()
 		' DrawMode is shadowed read-only below, so this value cannot be changed from outside.
 		MyBase.DrawMode = Windows.Forms.DrawMode.OwnerDrawFixed
+		DropDownStyle = ComboBoxStyle.DropDownList
+		Flat = mFlat
 	End Sub
 
 #Region " FLAT RENDERING "
@@ -17,8 +19,8 @@ Public Class ComboBoxEx
 
 	Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
 		MyBase.OnPaint(e)
-		' paintComboBox draws on its own Graphics over the base painting, not on e.Graphics.
-		If Flat Then paintComboBox()
+		' paintComboBox draws on e.Graphics over the base painting.
+		If Flat Then paintComboBox(e.Graphics)
 	End Sub
 
 	Protected Overrides Sub OnDrawItem(ByVal e As System.Windows.Forms.DrawItemEventArgs)
@@ -136,11 +138,13 @@ Public Class ComboBoxEx
 		Dim rect As Rectangle = ClientRectangle
 		' Inset by one pixel so the border drawn later is not covered.
 		rect.Inflate(-1, -1)
-		g.FillRectangle(New SolidBrush(backColor), rect)
+		Dim brush As New SolidBrush(backColor)
+		g.FillRectangle(brush, rect)
+		brush.Dispose()
 	End Sub
 
 	Private Sub drawComboBoxBorder(ByVal g As Graphics, ByVal color As Color)
-		Dim pen As New Pen(New SolidBrush(color), 1)
+		Dim pen As New Pen(color, 1)
 		' DrawRectangle covers one pixel beyond width and height, hence the minus 1.
 		g.DrawRectangle(pen, ClientRectangle.Left, ClientRectangle.Top, _
 			ClientRectangle.Width - 1, ClientRectangle.Height - 1)
@@ -154,10 +158,13 @@ Public Class ComboBoxEx
 
 		If disable = False Then
 			g.FillRectangle(brush, rect)
-			g.DrawRectangle(New Pen(SystemBrushes.Window, 1), rect)
+			Dim pen As New Pen(SystemBrushes.Window, 1)
+			g.DrawRectangle(pen, rect)
+			pen.Dispose()
 		Else
 			g.FillRectangle(brush, rect.Left + 1, rect.Top + 1, rect.Width - 1, rect.Height - 1)
 		End If
+		brush.Dispose()
 
 		drawArrowGlyph(g, rect, disable)
 	End Sub
@@ -165,12 +172,17 @@ Public Class ComboBoxEx
 	Private Sub drawComboBoxArrowSelected(ByVal g As Graphics)
 		Dim rect As Rectangle = calculateArrowBoxCoordinates()
 
+		Dim brush As SolidBrush
 		If DroppedDown Then
-			g.FillRectangle(New SolidBrush(Drawing.Colors.VSNetPressedColor), rect)
+			brush = New SolidBrush(Drawing.Colors.VSNetPressedColor)
 		Else
-			g.FillRectangle(New SolidBrush(Drawing.Colors.VSNetSelectionColor), rect)
+			brush = New SolidBrush(Drawing.Colors.VSNetSelectionColor)
 		End If
-		g.DrawRectangle(New Pen(New SolidBrush(Drawing.Colors.VSNetBorderColor), 1), rect)
+		g.FillRectangle(brush, rect)
+		brush.Dispose()
+		Dim pen As New Pen(Drawing.Colors.VSNetBorderColor, 1)
+		g.DrawRectangle(pen, rect)
+		pen.Dispose()
 
 		drawArrowGlyph(g, rect, False)
 	End Sub
@@ -200,14 +212,13 @@ Public Class ComboBoxEx
 			arrowRect.Top + (arrowRect.Height \ 2) - 1 + 3)
 
 		If disable Then
-			g.FillPolygon(New SolidBrush(SystemColors.ControlDark), arrow)
+			g.FillPolygon(SystemBrushes.ControlDark, arrow)
 		Else
 			g.FillPolygon(Brushes.Black, arrow)
 		End If
 	End Sub
 
-	Private Sub paintComboBox()
-		Dim g As Graphics = CreateGraphics()
+	Private Sub paintComboBox(ByVal g As Graphics)
 		Dim clientRect As Rectangle = ClientRectangle
 
 		If Flat Then
