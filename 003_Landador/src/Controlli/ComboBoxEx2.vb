@@ -52,7 +52,7 @@ Public Class ComboBoxEx2
 		' After native painting, a border and a button separator are drawn over it. Simple style
 		' has no button and is skipped.
 		If m.Msg = WM_PAINT AndAlso DropDownStyle <> ComboBoxStyle.Simple Then
-			Using g As Graphics = Graphics.FromHwnd(Handle), pen As New Pen(mBorderColor)
+			Using g As Graphics = Graphics.FromHwnd(Handle), pen As New Pen(BorderColor)
 				g.DrawRectangle(pen, 0, 0, Width - 1, Height - 1)
 				Dim ofs As Integer = 0
 				' With Popup style the separator moves one pixel to the left.
