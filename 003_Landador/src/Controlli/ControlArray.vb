@@ -167,6 +167,7 @@ Public Class ControlArray
             Return _BackgroundImage
         End Get
         Set(ByVal Value As Image)
+            SetProperty("BackgroundImage", Value)
             _BackgroundImage = Value
         End Set
     End Property
@@ -183,7 +184,9 @@ Public Class ControlArray
             Return GetClientRectangle.Bottom
         End Get
         Set(ByVal Value As Integer)
-            SetProperty("Bottom", Value)
+            For Each ctl As Control In Controls
+                ctl.Top = Value - ctl.Height
+            Next
         End Set
     End Property
 
@@ -194,6 +197,7 @@ Public Class ControlArray
             Return _CausesValidation
         End Get
         Set(ByVal Value As Boolean)
+            SetProperty("CausesValidation", Value)
             _CausesValidation = Value
         End Set
     End Property
@@ -409,7 +413,9 @@ Public ReadOnly Property Location() As System.Drawing.Point
             Return GetClientRectangle.Right
         End Get
         Set(ByVal Value As Integer)
-            SetProperty("Right", Value)
+            For Each ctl As Control In Controls
+                ctl.Left = Value - ctl.Width
+            Next
         End Set
     End Property
 
@@ -1124,6 +1130,11 @@ Public ReadOnly Property Size() As System.Drawing.Size
         ' AddRange adds these controls. Reading Controls also creates the collection first.
         Me.Controls.AddRange(Controls)
         AddHandler ControlArrayDesigner.RightClickSupportChanged, AddressOf Designer_RightClickSupportChanged
+    End Sub
+
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        RemoveHandler ControlArrayDesigner.RightClickSupportChanged, AddressOf Designer_RightClickSupportChanged
+        MyBase.Dispose(disposing)
     End Sub
 #End Region
 
