@@ -160,15 +160,20 @@ Namespace Controlli
 
             TempList = Me.ControlList.Clone()
             TempList.Sort(Landador.Controlli.ControlCollection.SortTypes.ByType)
+            If TempList.Count = 0 Then
+                Return True
+            End If
             strLastType = TempList.Item(0).GetType.FullName
 
             For intLoopIndex = 1 To TempList.Count - 1
                 If strLastType <> TempList.Item(intLoopIndex).GetType.FullName Then
-                    Return True
+                    Return False
                 End If
 
                 strLastType = TempList.Item(intLoopIndex).GetType.FullName
             Next
+
+            Return True
         End Function
 
         ''' <summary>
