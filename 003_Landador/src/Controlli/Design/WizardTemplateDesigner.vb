@@ -117,9 +117,9 @@ Public Class WizardTemplateDesigner
             Dim p As WizardPage
             designerHost = GetService(GetType(IDesignerHost))
             objChangeSvc = GetService(GetType(IComponentChangeService))
-            dt = designerHost.CreateTransaction("Add Item")
             p = mWizardControl.CurrentPage
             If p IsNot Nothing Then
+                dt = designerHost.CreateTransaction("Add Item")
                 objChangeSvc.OnComponentChanging(mWizardControl.CurrentPage, Nothing)
                 ' This toggles the current page between Exterior and Interior.
                 If p.PageStyle = WizardPageStyle.Exterior Then
