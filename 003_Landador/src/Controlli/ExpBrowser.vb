@@ -349,8 +349,13 @@ Namespace Controlli
             Set(ByVal Value As Boolean)
                 Me.expLV.AllowNewFolders = Value
                 ' The combo handler reads AllowNewFolders after each navigation, so the button
-                ' keeps following this flag.
-                Me.btnNew.Enabled = Value
+                ' keeps following this flag, limited to folders that can hold new folders.
+                If Me.expCB.SelectedIndex >= 0 Then
+                    Dim item As CShItem = Me.expCB.SelectedItem.CShItem
+                    Me.btnNew.Enabled = Value AndAlso Not item.IsLink AndAlso Not item.Path.StartsWith("::") AndAlso Not item.IsSharePoint
+                Else
+                    Me.btnNew.Enabled = Value
+                End If
             End Set
         End Property
 
@@ -699,6 +704,7 @@ Namespace Controlli
                         New String() {column.DisplayIndex, CInt(column.ColumnType), column.Width})
                 Next
             End If
+            colSubKey.Close()
 
             regKey.SetValue("Width", Me.Width)
             regKey.SetValue("Height", Me.Height)
@@ -818,11 +824,11 @@ Namespace Controlli
                     Else
                         sortDirection = System.Windows.Forms.SortOrder.Ascending
                     End If
-                    ' The saved value is used as an index into Columns. A value of -1 means no
+                    ' The saved value is the display index of the sort column. A value of -1 means no
                     ' sort column, and then grouping is not restored either.
                     i = CInt(savedState.Tables("Sort").Rows(0).Item(0))
                     If i > -1 Then
-                        Me.expLV.SortByColumn(Me.Columns.Item(i), sortDirection)
+                        Me.expLV.SortByColumn(columnByDisplayIndex(i), sortDirection)
                         ' Grouping is only ever switched on here; a saved False leaves the current
                         ' setting as it is.
                         If CBool(savedState.Tables("Sort").Rows(0).Item(2)) Then
@@ -903,6 +909,7 @@ Namespace Controlli
                             End If
                         End If
                     Next
+                    subKey.Close()
                     For i = 0 To myHash.Count - 1
                         CType(myHash.Item(i), ExpListColumn).Visible = True
                     Next
@@ -931,7 +938,7 @@ Namespace Controlli
                     ' Height values fall back to 250.
                     i = CInt(savedState.GetValue("SortColumn", 0))
                     If i > -1 Then
-                        Me.expLV.SortByColumn(Me.Columns.Item(i), sortDirection)
+                        Me.expLV.SortByColumn(columnByDisplayIndex(i), sortDirection)
                         If CBool(savedState.GetValue("Grouped", False)) Then
                             Me.expLV.Grouped = True
                         End If
@@ -974,7 +981,7 @@ Namespace Controlli
 
         Public Overridable Function BuildCombo(ByVal rootItem As CShItem) As Boolean
 
-            Me.expCB.BuildCombo(rootItem, True)
+            Me.BuildCombo(rootItem, True)
 
         End Function
 
@@ -1012,7 +1019,7 @@ Namespace Controlli
                 ' If the target is gone from the rebuilt combo, the whole forward list is dropped.
                 If Me.expCB.Items.Contains(targetItem) Then
                     Me.expCB.SelectedItem = targetItem
-                    filterBackup.Remove(targetItem)
+                    filterBackup.RemoveAt(filterBackup.Count - 1)
                     filterPath.Add(targetItem)
                 Else
                     filterBackup.Clear()
@@ -1044,7 +1051,7 @@ Namespace Controlli
                 ' item.
                 If Me.expCB.Items.Contains(targetItem) Then
                     Me.expCB.SelectedItem = targetItem
-                    filterPath.Remove(currentItem)
+                    filterPath.RemoveAt(filterPath.Count - 1)
                     filterBackup.Add(currentItem)
                 Else
                     filterPath.Clear()
@@ -1073,6 +1080,15 @@ Namespace Controlli
             End If
 
         End Sub
+
+        Private Function columnByDisplayIndex(ByVal displayIndex As Integer) As ExpListColumn
+
+            For Each column As ExpListColumn In Me.expLV.Columns
+                If column.DisplayIndex = displayIndex Then Return column
+            Next
+            Return Nothing
+
+        End Function
 
         Private Sub btnBack_Click(ByVal sender As Object, ByVal ea As EventArgs) Handles btnBack.Click
 
