@@ -32,6 +32,7 @@ Public Class ExpListItem
         Set(ByVal value As CShItem)
             item = value
             ImageIndex = SystemImageListManager.GetIconIndex(Me.item, False, False)
+            mNoThumbnail = False
 
             ' Cleared so that the next Thumbnail read extracts the preview for the new item.
             mThumbnail = Nothing ' 28 (forza reinizializzazione) 
@@ -104,7 +105,11 @@ Public Class ExpListItem
 
     Public Overrides Function Clone() As Object
         ' Reading Thumbnail may run extraction. The copy receives the same Image instance.
-        Return New ExpListItem(Me.item) With {.Thumbnail = Me.Thumbnail}
+        Dim copia As ExpListItem = CType(MyBase.Clone(), ExpListItem)
+        copia.item = Me.item
+        copia.mState = Me.mState
+        copia.Thumbnail = Me.Thumbnail
+        Return copia
     End Function
 End Class
 End Namespace
