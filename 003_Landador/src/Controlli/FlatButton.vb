@@ -88,17 +88,21 @@ Namespace Controlli
 
                 ' (2) Pulisco lo sfondo.
                 'riempie con il colore di sfondo
-                e.Graphics.FillRectangle(
-                    New SolidBrush(Me.BackColor),
-                    New Rectangle(0, 0, Me.Width, Me.Height)
-                )
+                Using bgBrush As New SolidBrush(Me.BackColor)
+                    e.Graphics.FillRectangle(
+                        bgBrush,
+                        New Rectangle(0, 0, Me.Width, Me.Height)
+                    )
+                End Using
             Else
                 ' altrimenti, lo riempio con il colore di sfondo in stato over
 
-                'bordo
-                e.Graphics.DrawRectangle(New Pen(Me.ForeColor, 0), New Rectangle(0, 0, Me.Width - 1, Me.Height - 1))
-                'riempio
-                e.Graphics.FillRectangle(New SolidBrush(Me.BackColor), New Rectangle(1, 1, Me.Width - 2, Me.Height - 2))
+                Using borderPen As New Pen(Me.ForeColor, 0), fillBrush As New SolidBrush(Me.BackColor)
+                    'bordo
+                    e.Graphics.DrawRectangle(borderPen, New Rectangle(0, 0, Me.Width - 1, Me.Height - 1))
+                    'riempio
+                    e.Graphics.FillRectangle(fillBrush, New Rectangle(1, 1, Me.Width - 2, Me.Height - 2))
+                End Using
             End If
 
             ' (1) Creo il pennello per disegnare il testo ed il rettangolo.
@@ -156,13 +160,13 @@ Namespace Controlli
                             e.Graphics.DrawImage(Me.Image, New Rectangle(CInt((Me.Width - Me.Image.Width) / 2), 5, Me.Image.Width, Me.Image.Height), 0, 0, Me.Image.Width, Me.Image.Height, GraphicsUnit.Pixel, ia)
                         Case ContentAlignment.MiddleCenter
                             e.Graphics.DrawImage(Me.Image, New Rectangle(CInt((Me.Width - Me.Image.Width) / 2), CInt((Me.Height - Me.Image.Height) / 2), Me.Image.Width, Me.Image.Height), 0, 0, Me.Image.Width, Me.Image.Height, GraphicsUnit.Pixel, ia)
-                        ' Only TopCenter and MiddleCenter are drawn greyed out; any other
-                        ' alignment is permanently changed to MiddleCenter when the button is
+                        ' Only TopCenter and MiddleCenter are placed as set; any other
+                        ' alignment is drawn greyed out at MiddleCenter when the button is
                         ' painted disabled.
                         Case Else
-                            Me.ImageAlign = ContentAlignment.MiddleCenter
-                            OnPaint(e)
+                            e.Graphics.DrawImage(Me.Image, New Rectangle(CInt((Me.Width - Me.Image.Width) / 2), CInt((Me.Height - Me.Image.Height) / 2), Me.Image.Width, Me.Image.Height), 0, 0, Me.Image.Width, Me.Image.Height, GraphicsUnit.Pixel, ia)
                     End Select
+                    ia.Dispose()
                 End If
             End If
 
