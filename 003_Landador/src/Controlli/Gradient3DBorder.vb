@@ -46,8 +46,8 @@ Namespace Controlli
         Public Property Width() As Integer
             Get
                 ' Clamped on read too, so a resized owner is honoured without setting Width again.
-                checkWidth
-                Return mWidth
+                Dim theMaxWidth As Integer = (System.Math.Min(mControl.Width, mControl.Height) \ 2)
+                Return System.Math.Max(System.Math.Min(mWidth, theMaxWidth), 2)
             End Get
             Set
                 mWidth = value
