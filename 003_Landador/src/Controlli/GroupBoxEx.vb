@@ -132,12 +132,12 @@ Namespace Controlli
 
             ' The decorative line runs one pixel inside the main border; the main border is drawn
             ' last so it stays on top.
-            Dim innerBorderRectangle As New Rectangle(1, borderRectangle.Y + 1, borderRectangle.Width - 2, borderRectangle.Height)
-            Dim borderPath As GraphicsPath = createPath(borderRectangle, BorderRadius)
-            Dim lightPath As GraphicsPath = createPath(innerBorderRectangle, BorderRadius)
-            e.Graphics.FillPath(New SolidBrush(BackColor), borderPath)
-            e.Graphics.DrawPath(New Pen(BorderColorLight), lightPath)
-            e.Graphics.DrawPath(New Pen(mBorderColor), borderPath)
+            Dim innerBorderRectangle As New Rectangle(1, borderRectangle.Y + 1, borderRectangle.Width - 2, borderRectangle.Height - 2)
+            Using borderPath As GraphicsPath = createPath(borderRectangle, BorderRadius), lightPath As GraphicsPath = createPath(innerBorderRectangle, BorderRadius), backBrush As New SolidBrush(BackColor), lightPen As New Pen(BorderColorLight), borderPen As New Pen(mBorderColor)
+                e.Graphics.FillPath(backBrush, borderPath)
+                e.Graphics.DrawPath(lightPen, lightPath)
+                e.Graphics.DrawPath(borderPen, borderPath)
+            End Using
 
             Dim adjustedTextRectangle As RectangleF = ClientRectangle
 
@@ -152,8 +152,10 @@ Namespace Controlli
 
             ' Filling the caption area with the background erases the frame behind the text; the
             ' rectangle starts 6 pixels in and is 5 pixels wider than the text.
-            e.Graphics.FillRectangle(New SolidBrush(BackColor), adjustedTextRectangle)
-            e.Graphics.DrawString(Text, Font, New SolidBrush(ForeColor), adjustedTextRectangle)
+            Using captionBrush As New SolidBrush(BackColor), textBrush As New SolidBrush(ForeColor)
+                e.Graphics.FillRectangle(captionBrush, adjustedTextRectangle)
+                e.Graphics.DrawString(Text, Font, textBrush, adjustedTextRectangle)
+            End Using
         End Sub
 
         Private Function createPath(ByVal borderRectangle As Rectangle, ByVal radius As Integer) As GraphicsPath
