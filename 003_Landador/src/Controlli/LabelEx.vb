@@ -102,6 +102,7 @@ Public Class LabelEx
             End If
             ' The transform stays on e.Graphics, and nothing else is drawn after this in OnPaint.
             e.Graphics.DrawString(Text, Font, sb, 0, 0)
+            sb.Dispose()
         Else
             Dim sbcolor As Color
             If Enabled Then
