@@ -78,13 +78,16 @@ Public Class ListViewEx
 			If Me.HeaderStyle = ColumnHeaderStyle.Clickable Then
 
 				' disegno il Background utilizzando il colore di selezione
-				e.Graphics.FillRectangle(New SolidBrush(SystemColors.Highlight), e.Bounds)
+				Using hl As New SolidBrush(SystemColors.Highlight)
+					e.Graphics.FillRectangle(hl, e.Bounds)
+				End Using
 
 			Else
 
 				' disegno il Background del normale colore del controllo
-				Dim bg As New Drawing2D.LinearGradientBrush(e.Bounds, mHeaderBackColor, mHeaderBackColor2, Drawing2D.LinearGradientMode.Vertical)
-				e.Graphics.FillRectangle(bg, e.Bounds)
+				Using bg As New Drawing2D.LinearGradientBrush(e.Bounds, Me.HeaderBackColor, Me.HeaderBackColor2, Drawing2D.LinearGradientMode.Vertical)
+					e.Graphics.FillRectangle(bg, e.Bounds)
+				End Using
 
 			End If
 
@@ -109,6 +112,7 @@ Public Class ListViewEx
 			End If
 			e.Graphics.DrawLine(relief, e.Bounds.X, e.Bounds.Height - 1, e.Bounds.X + e.Bounds.Width - 1, e.Bounds.Height - 1)
 			e.Graphics.DrawLine(relief, e.Bounds.X, 0, e.Bounds.X + e.Bounds.Width - 1, 0)
+			relief.Dispose()
 
 			' disegno il Testo
 			Dim fnt As Font
@@ -122,8 +126,13 @@ Public Class ListViewEx
 			Dim marginH = 5
 			Dim rct1 As New RectangleF(e.Bounds.X + marginH, e.Bounds.Y,
 									   e.Bounds.Width - marginH * 2, e.Bounds.Height)
-			e.Graphics.DrawString(e.Header.Text, fnt,
-								  New SolidBrush(mHeaderForeColor), rct1, stFormat)
+			Using fg As New SolidBrush(mHeaderForeColor)
+				e.Graphics.DrawString(e.Header.Text, fnt,
+									  fg, rct1, stFormat)
+			End Using
+			If mHeaderFontBold Then
+				fnt.Dispose()
+			End If
 
 		Finally
 			' Runs even if drawing throws.
