@@ -68,10 +68,11 @@ Public Class ListViewEx
             ' Clickable headers get a flat Highlight fill. The vertical gradient from the first to
             ' the second back colour is used only for the other header styles.
             If Me.HeaderStyle = ColumnHeaderStyle.Clickable Then
-                e.Graphics.FillRectangle(New SolidBrush(SystemColors.Highlight), e.Bounds)
+                e.Graphics.FillRectangle(SystemBrushes.Highlight, e.Bounds)
             Else
                 Dim ilb As New System.Drawing.Drawing2D.LinearGradientBrush(e.Bounds, mHeaderBackColor, mHeaderBackColor2, System.Drawing.Drawing2D.LinearGradientMode.Vertical)
                 e.Graphics.FillRectangle(ilb, e.Bounds)
+                ilb.Dispose()
             End If
             Dim backColor As Color
             ' The border colour depends on the brightness of the first back colour. Dark
@@ -91,6 +92,7 @@ Public Class ListViewEx
             End If
             e.Graphics.DrawLine(p, e.Bounds.X, e.Bounds.Height - 1, e.Bounds.X + e.Bounds.Width - 1, e.Bounds.Height - 1) ' Bottom
             e.Graphics.DrawLine(p, e.Bounds.X, 0, e.Bounds.X + e.Bounds.Width - 1, 0) ' Top
+            p.Dispose()
             Dim headerFont As Font
             If Me.mHeaderFontBold Then
                 headerFont = New Font(Me.Font, FontStyle.Bold)
@@ -101,7 +103,12 @@ Public Class ListViewEx
             ' Text is inset 5 pixels on each side. For example, a 100-pixel header leaves 90
             ' pixels, and longer text is cut with an ellipsis on a single line.
             Dim rect As New RectangleF(e.Bounds.X + paddingLeft, e.Bounds.Y, e.Bounds.Width - (paddingLeft * 2), e.Bounds.Height)
-            e.Graphics.DrawString(e.Header.Text, headerFont, New SolidBrush(Me.mHeaderForeColor), rect, f)
+            Dim textBrush As New SolidBrush(Me.mHeaderForeColor)
+            e.Graphics.DrawString(e.Header.Text, headerFont, textBrush, rect, f)
+            textBrush.Dispose()
+            If Me.mHeaderFontBold Then
+                headerFont.Dispose()
+            End If
         Finally
             f.Dispose()
         End Try
