@@ -175,6 +175,9 @@ Public Class MenuPanel
 
         ' With a vertical scrollbar, or with nothing pinned, all children stack from the top.
         If needVerticalScr OrElse mNumberOfControlsAtBottom = 0 Then
+            If needVerticalScr Then
+                top -= VerticalScroll.Value
+            End If
             For Each ctrl In Controls
                 If ctrl.Visible Then
                     If autoSized Then
