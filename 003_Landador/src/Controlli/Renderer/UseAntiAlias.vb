@@ -56,6 +56,7 @@ Namespace Controlli.Renderer
             Dim reg As Region = _old.Clone()
             reg.Intersect(path)
             _g.Clip = reg
+            reg.Dispose()
         End Sub
 
         Public Sub New(ByVal g As Graphics, ByVal region As Region)
@@ -64,10 +65,12 @@ Namespace Controlli.Renderer
             Dim reg As Region = _old.Clone()
             reg.Intersect(region)
             _g.Clip = reg
+            reg.Dispose()
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose
             _g.Clip = _old
+            _old.Dispose()
         End Sub
     End Class
 
