@@ -88,7 +88,9 @@ Public Class RichToolBar
             If btn.Style = ToolBarButtonStyle.DropDownButton AndAlso (Not overDropDown OrElse Not pressed) Then
                 ' This line is the left edge of the 13-pixel arrow area set up below. It is left
                 ' out while the arrow itself is pressed.
-                g.DrawLine(New Pen(Drawing.Colors.VSNetSelectionBorderColor), buttonRect.Right - 13, buttonRect.Top, buttonRect.Right - 13, buttonRect.Bottom)
+                Using dividerPen As New Pen(Drawing.Colors.VSNetSelectionBorderColor)
+                    g.DrawLine(dividerPen, buttonRect.Right - 13, buttonRect.Top, buttonRect.Right - 13, buttonRect.Bottom)
+                End Using
             End If
         Else
             Me.DrawBackground(g, SystemColors.Control, False, buttonRect)
@@ -140,9 +142,13 @@ Public Class RichToolBar
 
     Private Sub DrawBackground(ByVal g As Graphics, ByVal color As Color, ByVal border As Boolean, ByVal rect As Rectangle)
         Try
-            g.FillRectangle(New SolidBrush(color), rect)
+            Using fillBrush As New SolidBrush(color)
+                g.FillRectangle(fillBrush, rect)
+            End Using
             If border Then
-                g.DrawRectangle(New Pen(Drawing.Colors.VSNetSelectionBorderColor), rect)
+                Using borderPen As New Pen(Drawing.Colors.VSNetSelectionBorderColor)
+                    g.DrawRectangle(borderPen, rect)
+                End Using
             End If
         Catch ex As Exception
         End Try
@@ -192,11 +198,12 @@ Public Class RichToolBar
         End If
 
         If enabled Then
-            g.DrawString(text, Me.Font, SystemBrushes.ControlText, CType(rect.X, Single), CType(rect.Y, Single), sf)
+            g.DrawString(text, Me.Font, SystemBrushes.ControlText, New RectangleF(CType(rect.X, Single), CType(rect.Y, Single), CType(rect.Width, Single), CType(rect.Height, Single)), sf)
         Else
             Dim r As New RectangleF(CType(rect.X, Single), CType(rect.Y, Single), CType(rect.Width, Single), CType(rect.Height, Single))
             ControlPaint.DrawStringDisabled(g, text, Me.Font, SystemColors.GrayText, r, sf)
         End If
+        sf.Dispose()
     End Sub
 
     Private Sub DrawArrow(ByVal g As Graphics, ByVal btn As ToolBarButton, ByVal rect As Rectangle)
@@ -207,15 +214,21 @@ Public Class RichToolBar
         Dim middle As New Point(rect.X + (rect.Width \ 2), rect.Y + (rect.Height \ 2) + 2)
 
         If btn.Enabled Then
-            g.FillPolygon(New SolidBrush(SystemColors.ControlText), New Point() {leftTop, rightTop, middle})
+            Using arrowBrush As New SolidBrush(SystemColors.ControlText)
+                g.FillPolygon(arrowBrush, New Point() {leftTop, rightTop, middle})
+            End Using
         Else
-            g.FillPolygon(New SolidBrush(Drawing.Colors.VSNetControlColor), New Point() {leftTop, rightTop, middle})
+            Using arrowBrush As New SolidBrush(Drawing.Colors.VSNetControlColor)
+                g.FillPolygon(arrowBrush, New Point() {leftTop, rightTop, middle})
+            End Using
         End If
     End Sub
 
     Private Sub DrawSeparator(ByVal g As Graphics, ByVal btn As ToolBarButton)
         Try
-            g.DrawLine(New Pen(SystemColors.ControlDarkDark), btn.Rectangle.X + 3, btn.Rectangle.Y + 3, btn.Rectangle.X + 3, btn.Rectangle.Bottom - 4)
+            Using separatorPen As New Pen(SystemColors.ControlDarkDark)
+                g.DrawLine(separatorPen, btn.Rectangle.X + 3, btn.Rectangle.Y + 3, btn.Rectangle.X + 3, btn.Rectangle.Bottom - 4)
+            End Using
         Catch ex As Exception
         End Try
     End Sub
