@@ -71,6 +71,7 @@ Namespace Controlli
             Dim rect As New RectangleF(0, 0, Width, Height)
             Dim size = g.MeasureString(Text, font, Width)
             g.DrawString(Text, font, brush, 0, 0, format)
+            brush.Dispose()
             Dim point As Point
 
             ' No line is drawn when the text plus Spacing fills the width. Example: text 60 wide,
