@@ -37,8 +37,8 @@ Public NotInheritable Class Thumbnail
 		BitmapData(1) = newImage.LockBits(r, System.Drawing.Imaging.ImageLockMode.[WriteOnly], newImage.PixelFormat)
 
 
-		Marshal.Copy(BitmapData(0).Scan0, ARGB, 0, orig.Width * orig.Height - 1)
-		Marshal.Copy(BitmapData(1).Scan0, ARGB_NEW, 0, orig.Width * orig.Height - 1)
+		Marshal.Copy(BitmapData(0).Scan0, ARGB, 0, orig.Width * orig.Height)
+		Marshal.Copy(BitmapData(1).Scan0, ARGB_NEW, 0, orig.Width * orig.Height)
 		Dim h, w As Integer
 		For h = 0 To orig.Height - 1
 			For w = 0 To orig.Width - 1
@@ -48,12 +48,14 @@ Public NotInheritable Class Thumbnail
 			Next w
 		Next h
 
-		Marshal.Copy(ARGB, 0, BitmapData(0).Scan0, orig.Width * orig.Height - 1)
-		Marshal.Copy(ARGB_NEW, 0, BitmapData(1).Scan0, orig.Width * orig.Height - 1)
+		Marshal.Copy(ARGB, 0, BitmapData(0).Scan0, orig.Width * orig.Height)
+		Marshal.Copy(ARGB_NEW, 0, BitmapData(1).Scan0, orig.Width * orig.Height)
 		orig.UnlockBits(BitmapData(0))
 		newImage.UnlockBits(BitmapData(1))
 
-		Return newImage.Clone(r, System.Drawing.Imaging.PixelFormat.Format32bppPArgb)
+		Dim result As Bitmap = newImage.Clone(r, System.Drawing.Imaging.PixelFormat.Format32bppPArgb)
+		newImage.Dispose()
+		Return result
 	End Function
 
 #Region " Public Shared "
@@ -106,8 +108,9 @@ Public NotInheritable Class Thumbnail
 				If Not (myHbitmap.Equals(IntPtr.Zero)) Then
 					' FromHbitmap makes its own copy, so the handle can still be deleted in
 					' Finally.
-					returnBmp = Bitmap.FromHbitmap(myHbitmap)
-					returnBmp = CreateTransparentBitmap(returnBmp)
+					Using hBmp As Bitmap = Bitmap.FromHbitmap(myHbitmap)
+						returnBmp = CreateTransparentBitmap(hBmp)
+					End Using
 				End If
 				Return returnBmp
 			Else
@@ -124,6 +127,7 @@ Public NotInheritable Class Thumbnail
 			If iUnknown IsNot Nothing Then
 				Marshal.ReleaseComObject(iUnknown)
 				iUnknown = Nothing
+				extractImage = Nothing
 			End If
 			If sf IsNot Nothing Then
 				Marshal.ReleaseComObject(sf)
