@@ -569,7 +569,7 @@ Public Class KeyboardControl
     Private Sub btnShift_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnShift.Click
         ' Shift and Caps exclude each other. Swapping one for the other leaves IsShift true, so
         ' the captions need no refresh.
-        If btnCaps.Checked Then
+        If btnShift.Checked AndAlso btnCaps.Checked Then
             btnCaps.Checked = False
         Else
             setButtonsValue()
@@ -579,7 +579,7 @@ Public Class KeyboardControl
     Private Sub btnCaps_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCaps.Click
         ' Same exclusion as Shift. While Shift is checked, IsShift stays true after the swap, so
         ' the captions are already right.
-        If btnShift.Checked Then
+        If btnCaps.Checked AndAlso btnShift.Checked Then
             btnShift.Checked = False
         Else
             setButtonsValue()
