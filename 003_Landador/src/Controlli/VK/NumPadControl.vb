@@ -24,6 +24,7 @@ Public Class NumPadControl
     Private mBackgroundImage As Image
     Private mBackgroundKeysColor As Color = Color.Transparent
     Private mForeKeysColor As Color = Color.Black
+    Private mShowInputTextBox As Boolean = True
 #End Region
 
 #Region "[ENUMS]"
@@ -142,9 +143,10 @@ Public Class NumPadControl
     <DefaultValue(True)>
     Public Property ShowInputTextBox() As Boolean
         Get
-            Return Me.pnlText.Visible
+            Return mShowInputTextBox
         End Get
         Set(ByVal value As Boolean)
+            mShowInputTextBox = value
             Me.pnlText.Visible = value
             Me.Invalidate()
             ' Hiding or showing the input box changes the control height through checkDim.
@@ -209,6 +211,7 @@ Public Class NumPadControl
         button.Tag = value
 
         'Verificare il contenuto che è stato passato, se è numerico rimuoverne il 48 e impostare il font Size a 10 (altrimenti è affetto dall'effetto antialising)
+        Dim oldFont As Font = button.Font
         If (value = 0) Then
             button.Text = String.Empty
         ElseIf (value >= Keys.NumPad0) AndAlso (value <= Keys.NumPad9) Then
@@ -222,6 +225,7 @@ Public Class NumPadControl
             button.Text = [Enum].GetName(GetType(Keys), value)
             button.Font = New Font(button.Font.FontFamily.Name, FONT_SIZE_FUNCTION, button.Font.Style)
         End If
+        If (button.Parent IsNot Nothing AndAlso oldFont IsNot button.Font AndAlso oldFont IsNot button.Parent.Font) Then oldFont.Dispose()
 
         'Impostare gli eventi per ogni pulsante (il removehandler è per evitare di associare gli eventi due volte allo stesso controllo)
         RemoveHandler button.MouseEnter, AddressOf btn_MouseEnter
@@ -386,7 +390,7 @@ Public Class NumPadControl
         ' the scaling to the screen's font. Setting the same size again raises no further resize,
         ' so OnResize does not loop.
         Dim h As Integer = btnEnter.Bottom + btnBlocNum.Top
-        If (Me.pnlText.Visible) Then h += Me.pnlText.Height
+        If (mShowInputTextBox) Then h += Me.pnlText.Height
         Me.Size = New Size(btnEnter.Right + btnBlocNum.Left, h)
     End Sub
 
