@@ -19,10 +19,12 @@ Public Class frmCustomKeyboard
         k.posizionaFinestra(formParent, position)
         ' testo is written back only on OK; Cancel or closing the window leaves the caller's
         ' string unchanged.
-        If k.ShowDialog(formParent) = System.Windows.Forms.DialogResult.OK Then
+        Dim res As DialogResult = k.ShowDialog(formParent)
+        If res = System.Windows.Forms.DialogResult.OK Then
             testo = k.ctlKeyboard.TypedText
         End If
-        Return k.DialogResult
+        k.Dispose()
+        Return res
 
     End Function
 
@@ -32,17 +34,17 @@ Public Class frmCustomKeyboard
         Dim s As Screen = Screen.FromControl(form)
         Dim pos As Point = New Point()
         Dim p = form.PointToScreen(r.Location)
-        ' Centres the keyboard under the rectangle, then clamps it to the screen width. Example:
-        ' p.X 100, r.Width 200, Width 861 gives 100 + 100 - 430 = -230, so 0.
+        ' Centres the keyboard under the rectangle, then clamps it to the screen edges. Example:
+        ' p.X 100, r.Width 200, Width 861 gives 100 + 100 - 430 = -230, so the screen's left edge.
         pos.X = p.X + r.Width \ 2 - Width \ 2
-        If pos.X < 0 Then pos.X = 0
-        If pos.X + Width > s.Bounds.Width Then
-            pos.X = s.Bounds.Width - Width
+        If pos.X < s.Bounds.Left Then pos.X = s.Bounds.Left
+        If pos.X + Width > s.Bounds.Right Then
+            pos.X = s.Bounds.Right - Width
         End If
         pos.Y = p.Y + r.Height
         ' When the keyboard would run past the bottom of the screen, it goes above the rectangle,
         ' one pixel clear.
-        If pos.Y + Height > s.Bounds.Height Then
+        If pos.Y + Height > s.Bounds.Bottom Then
             pos.Y = p.Y - Height - 1
         End If
         Location = pos
