@@ -29,8 +29,9 @@ Public Class frmKeyboardControl
 
         ' mControl must be set before this, since positioning reads its size and location.
         k.posizionaFinestra()
-        k.ShowDialog(ctl)
-        Return k.DialogResult
+        Dim res As DialogResult = k.ShowDialog(ctl)
+        k.Dispose()
+        Return res
 
     End Function
     Private Sub posizionaFinestra()
@@ -42,12 +43,12 @@ Public Class frmKeyboardControl
         ' already sit inside a container.
         Dim p = mControl.Parent.PointToScreen(mControl.Location)
         pos.X = p.X + mControl.Width \ 2 - Width \ 2
-        If pos.X < 0 Then pos.X = 0
-        If pos.X + Width > s.Bounds.Width Then
-            pos.X = s.Bounds.Width - Width
+        If pos.X < s.Bounds.Left Then pos.X = s.Bounds.Left
+        If pos.X + Width > s.Bounds.Right Then
+            pos.X = s.Bounds.Right - Width
         End If
         pos.Y = p.Y + mControl.Height
-        If pos.Y + Height > s.Bounds.Height Then
+        If pos.Y + Height > s.Bounds.Bottom Then
             ' With no room below, the keyboard goes above the control, one pixel clear of it.
             pos.Y = p.Y - Height - 1
         End If
