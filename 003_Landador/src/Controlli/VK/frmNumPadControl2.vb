@@ -14,6 +14,7 @@ Public Class frmNumPadControl2
         frm.npc.Value = ctl.Text
         frm.posizionaFinestra()
         frm.ShowDialog(ctl)
+        frm.Dispose()
 
     End Sub
 
