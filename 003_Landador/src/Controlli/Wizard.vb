@@ -81,6 +81,11 @@ Public Class Wizard
             If Not oPage Is Nothing Then
                 Me.Controls.Remove(oPage)
             End If
+            ' The page leaves Pages only after this event, so it is still counted here.
+            If Pages.Contains(oPage) AndAlso mCurrentItem > Pages.Count - 2 Then
+                mCurrentItem = Math.Max(Pages.Count - 2, 0)
+                Me.DisplayCurrentPage()
+            End If
             Me.Refresh()
         Catch ex As Exception
         End Try
@@ -402,6 +407,8 @@ Public Class Wizard
                     mCurrentItem = 0
                 End If
                 Me.DisplayCurrentPage()
+            ElseIf Me.Pages.IndexOf(currentTab) > -1 AndAlso Me.Pages.IndexOf(currentTab) < mCurrentItem Then
+                mCurrentItem -= 1
             End If
             If Me.FindForm Is Nothing = False Then
                 Me.FindForm.Controls.Remove(e.Control)
@@ -413,6 +420,7 @@ Public Class Wizard
             End If
             Application.DoEvents()
         End If
+        MyBase.OnControlRemoved(e)
     End Sub
 
     ''' <summary>
