@@ -13,7 +13,18 @@ Public Class WizardPageCollection
         End Get
         Set(ByVal value As WizardPage)
             ' Replacing a page raises Changed with the collection, not the page, as sender.
+            Dim oldPage As WizardPage = CType(List.Item(index), WizardPage)
             List(index) = value
+            RemoveHandler oldPage.ItemChanged, AddressOf OnChanged
+            RemoveHandler oldPage.IsFinishButtonChange, AddressOf OnIsFinishButtonChange
+            RemoveHandler oldPage.NextButtonStateChange, AddressOf OnNextButtonStateChange
+            RemoveHandler oldPage.CancelButtonStateChange, AddressOf OnCancelButtonStateChange
+            RemoveHandler oldPage.PreviousButtonStateChange, AddressOf OnPreviousButtonStateChange
+            AddHandler value.ItemChanged, AddressOf OnChanged
+            AddHandler value.IsFinishButtonChange, AddressOf OnIsFinishButtonChange
+            AddHandler value.NextButtonStateChange, AddressOf OnNextButtonStateChange
+            AddHandler value.CancelButtonStateChange, AddressOf OnCancelButtonStateChange
+            AddHandler value.PreviousButtonStateChange, AddressOf OnPreviousButtonStateChange
             OnChanged(Me, New EventArgs)
         End Set
     End Property
@@ -45,9 +56,8 @@ Public Class WizardPageCollection
             AddHandler value.CancelButtonStateChange, AddressOf OnCancelButtonStateChange
             AddHandler value.PreviousButtonStateChange, AddressOf OnPreviousButtonStateChange
             OnChanged(Me, New EventArgs)
-            OnAdded(value)
         Catch ex As Exception
-
+            Throw
         End Try
     End Function
 
@@ -106,10 +116,16 @@ Public Class WizardPageCollection
 
     Public Sub Insert(ByVal index As Integer, ByVal value As WizardPage)
         List.Insert(index, value)
+        AddHandler value.ItemChanged, AddressOf OnChanged
+        AddHandler value.IsFinishButtonChange, AddressOf OnIsFinishButtonChange
+        AddHandler value.NextButtonStateChange, AddressOf OnNextButtonStateChange
+        AddHandler value.CancelButtonStateChange, AddressOf OnCancelButtonStateChange
+        AddHandler value.PreviousButtonStateChange, AddressOf OnPreviousButtonStateChange
         OnChanged(Me, New EventArgs)
     End Sub
 
     Public Sub Remove(ByVal value As WizardPage)
+        If Not List.Contains(value) Then Exit Sub
         Try
 
 
