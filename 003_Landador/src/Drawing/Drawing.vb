@@ -101,6 +101,8 @@ Namespace Drawing
             ' Ring i uses the corner box inset by i, with size d - 2 * i. Example: radius 10 on
             ' ring 3 gives a 14-pixel box.
             g.DrawArc(p, (r.X + r.Width) - d + i, r.Y + i, d - (2 * i), d - (2 * i), 270, 90)
+            p.Dispose()
+            br1.Dispose()
             br1 = New LinearGradientBrush(New Rectangle(r.X + i, r.Y + r.Height - radius, radius - i, radius - i), iTL, iBR, LinearGradientMode.ForwardDiagonal)
             p = New Pen(br1)
             p.Width = pencilWidth
@@ -282,7 +284,9 @@ Namespace Drawing
         Case Shapes.RoundedRectangle
           ' A radius of zero or below was already turned into a rectangle, so the path builder
           ' always gets a positive radius here.
-          g.FillPath(brush, RoundedRectToGraphicsPath(r, radius))
+          Dim path As GraphicsPath = RoundedRectToGraphicsPath(r, radius)
+          g.FillPath(brush, path)
+          path.Dispose()
         Case Shapes.Ellipse
           g.FillEllipse(brush, r)
       End Select
@@ -748,6 +752,8 @@ Namespace Drawing
       p = New Pen(br)
       g.DrawArc(p, (r.X + r.Width) - d, r.Y, d, d, 270, 90)
 
+      p.Dispose()
+      br.Dispose()
       br = New LinearGradientBrush(New Rectangle(r.X, r.Y + r.Height - radius, radius, radius), c.ColorLightLight, c.ColorDarkDark, LinearGradientMode.ForwardDiagonal)
       p = New Pen(br)
       g.DrawArc(p, r.X, (r.Y + r.Height) - d, d, d, 90, 90)
@@ -778,6 +784,8 @@ Namespace Drawing
       p = New Pen(br)
       g.DrawArc(p, (r.X + r.Width) - d, r.Y, d, d, 270, 90)
 
+      p.Dispose()
+      br.Dispose()
       br = New LinearGradientBrush(New Rectangle(r.X, r.Y + r.Height - radius, radius, radius), c.Color, c.ColorDark, LinearGradientMode.ForwardDiagonal)
       p = New Pen(br)
       g.DrawArc(p, r.X, (r.Y + r.Height) - d, d, d, 90, 90)
@@ -821,6 +829,8 @@ Namespace Drawing
       p = New Pen(br)
       g.DrawArc(p, (r.X + r.Width) - d, r.Y, d, d, 270, 90)
 
+      p.Dispose()
+      br.Dispose()
       br = New LinearGradientBrush(New Rectangle(r.X, r.Y + r.Height - radius, radius, radius), c.ColorDarkDark, c.ColorLightLight, LinearGradientMode.ForwardDiagonal)
       p = New Pen(br)
       g.DrawArc(p, r.X, (r.Y + r.Height) - d, d, d, 90, 90)
@@ -848,6 +858,8 @@ Namespace Drawing
       p = New Pen(br)
       g.DrawArc(p, (r.X + r.Width) - d, r.Y, d, d, 270, 90)
 
+      p.Dispose()
+      br.Dispose()
       br = New LinearGradientBrush(New Rectangle(r.X, r.Y + r.Height - radius, radius, radius), c.ColorDark, c.Color, LinearGradientMode.ForwardDiagonal)
       p = New Pen(br)
       g.DrawArc(p, r.X, (r.Y + r.Height) - d, d, d, 90, 90)
@@ -892,6 +904,8 @@ Namespace Drawing
       p = New Pen(br)
       g.DrawArc(p, (r.X + r.Width) - d, r.Y, d, d, 270, 90)
 
+      p.Dispose()
+      br.Dispose()
       br = New LinearGradientBrush(New Rectangle(r.X, r.Y + r.Height - radius, radius, radius), c.ColorLightLight, c.ColorDark, LinearGradientMode.ForwardDiagonal)
       p = New Pen(br)
       g.DrawArc(p, r.X, (r.Y + r.Height) - d, d, d, 90, 90)
@@ -934,6 +948,8 @@ Namespace Drawing
       p = New Pen(br)
       g.DrawArc(p, (r.X + r.Width) - d, r.Y, d, d, 270, 90)
 
+      p.Dispose()
+      br.Dispose()
       br = New LinearGradientBrush(New Rectangle(r.X, r.Y + r.Height - radius, radius, radius), c.ColorDark, c.ColorLightLight, LinearGradientMode.ForwardDiagonal)
       p = New Pen(br)
       g.DrawArc(p, r.X, (r.Y + r.Height) - d, d, d, 90, 90)
@@ -967,9 +983,15 @@ Namespace Drawing
 
       ' Uses the same three outlines as the rectangular bump border, traced as rounded paths. The
       ' inset paths keep the same radius, and a radius of 0 gives plain rectangles.
-      g.DrawPath(LightPen, RoundedRectToGraphicsPath(r.X, r.Y, r.Width, r.Height, radius))
-      g.DrawPath(LightPen, RoundedRectToGraphicsPath(r.X + 1, r.Y + 1, r.Width - 1, r.Height - 1, radius))
-      g.DrawPath(DarkPen, RoundedRectToGraphicsPath(r.X, r.Y, r.Width - 1, r.Height - 1, radius))
+      Dim path1 As GraphicsPath = RoundedRectToGraphicsPath(r.X, r.Y, r.Width, r.Height, radius)
+      Dim path2 As GraphicsPath = RoundedRectToGraphicsPath(r.X + 1, r.Y + 1, r.Width - 1, r.Height - 1, radius)
+      Dim path3 As GraphicsPath = RoundedRectToGraphicsPath(r.X, r.Y, r.Width - 1, r.Height - 1, radius)
+      g.DrawPath(LightPen, path1)
+      g.DrawPath(LightPen, path2)
+      g.DrawPath(DarkPen, path3)
+      path1.Dispose()
+      path2.Dispose()
+      path3.Dispose()
 
       DarkPen.Dispose()
       LightPen.Dispose()
@@ -987,9 +1009,15 @@ Namespace Drawing
       Dim LightPen As New Pen(ControlPaint.Dark(c.Color, 0.0F))
 
       ' Uses the same three outlines as the rectangular etched border, traced as rounded paths.
-      g.DrawPath(DarkPen, RoundedRectToGraphicsPath(r.X, r.Y, r.Width, r.Height, radius))
-      g.DrawPath(DarkPen, RoundedRectToGraphicsPath(r.X + 1, r.Y + 1, r.Width - 1, r.Height - 1, radius))
-      g.DrawPath(LightPen, RoundedRectToGraphicsPath(r.X, r.Y, r.Width - 1, r.Height - 1, radius))
+      Dim path1 As GraphicsPath = RoundedRectToGraphicsPath(r.X, r.Y, r.Width, r.Height, radius)
+      Dim path2 As GraphicsPath = RoundedRectToGraphicsPath(r.X + 1, r.Y + 1, r.Width - 1, r.Height - 1, radius)
+      Dim path3 As GraphicsPath = RoundedRectToGraphicsPath(r.X, r.Y, r.Width - 1, r.Height - 1, radius)
+      g.DrawPath(DarkPen, path1)
+      g.DrawPath(DarkPen, path2)
+      g.DrawPath(LightPen, path3)
+      path1.Dispose()
+      path2.Dispose()
+      path3.Dispose()
 
       DarkPen.Dispose()
       LightPen.Dispose()
