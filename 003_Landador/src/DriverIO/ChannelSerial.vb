@@ -228,6 +228,12 @@ Public Class ChannelSerial
     Public Overrides Sub Connect()
         If mState = ConnectionStates.Disconnected Then
 
+            ' The previous receive thread must have ended, and any leftover signal be cleared,
+            ' before a new thread starts.
+            If wThread IsNot Nothing AndAlso wThread IsNot System.Threading.Thread.CurrentThread Then
+                wThread.Join()
+            End If
+            waitDataEvent.Reset()
             ' This must be cleared before the thread starts, or the new thread would exit on its
             ' first wake.
             disposo = False
@@ -419,6 +425,7 @@ Public Class ChannelSerial
 
             ' Each response starts from an empty buffer.
             ReDim mDataBuffer(-1)
+            dataLen = 0
             Try
                 StartTimeout(mReadTotalTimeoutConstant)
                 Do Until TimeoutExpired()
