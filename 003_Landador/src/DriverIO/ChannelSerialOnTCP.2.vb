@@ -122,7 +122,7 @@ Namespace DriverIO
             If mState = ConnectionStates.Connected Then
                 If mStream.DataAvailable Then
                     Dim buffer(mSocketTCP.Available - 1) As Byte
-                    mStream.Read(buffer, 0, mSocketTCP.Available)
+                    mStream.Read(buffer, 0, buffer.Length)
                 End If
             End If
         End Sub
@@ -132,9 +132,9 @@ Namespace DriverIO
                 Try
                     mErrorMsg = String.Empty
                     ' Poll waits up to 10 microseconds. SelectRead is true when the peer has
-                    ' closed and also while unread bytes are pending, and both cases give False
-                    ' here.
-                    Return Not mSocketTCP.Client.Poll(10, SelectMode.SelectRead)
+                    ' closed and also while unread bytes are pending, and only the closed case,
+                    ' with no bytes available, gives False here.
+                    Return Not (mSocketTCP.Client.Poll(10, SelectMode.SelectRead) AndAlso mSocketTCP.Client.Available = 0)
                 Catch ex As Exception
                     mErrorMsg = ex.Message
                     Return False
@@ -150,7 +150,7 @@ Namespace DriverIO
         ''' </summary>
         Private Sub mTmrTimeout_Elapsed(sender As Object, e As ElapsedEventArgs) Handles mTmrTimeout.Elapsed
             mTmrTimeout.Stop()
-            mState = ConnectionStates.Connected
+            Disconnect()
             OnTimeout()
         End Sub
 
@@ -209,8 +209,13 @@ Namespace DriverIO
 
             Try
                 mStopReadWatcher = False
+                mEventReadWatcher.Reset()
                 ' While the state is Connecting, a repeated Connect returns at once.
                 mState = ConnectionStates.Connecting
+
+                ' Fires once and limits the connect attempt to mTmrTimeout.Interval ms.
+                mTmrTimeout.AutoReset = False
+                mTmrTimeout.Start()
 
                 ' Held so that Disconnect cannot close the client between its creation and
                 ' BeginConnect.
@@ -228,13 +233,11 @@ Namespace DriverIO
                         mSocketTCP.BeginConnect(ip, mParameters.Port, New AsyncCallback(AddressOf endConnect), Nothing)
                     End If
                 End SyncLock
-
-                ' Fires once and limits the connect attempt to mTmrTimeout.Interval ms.
-                mTmrTimeout.AutoReset = False
-                mTmrTimeout.Start()
             Catch ex As SocketException
+                Disconnect()
                 OnError(TestiDLL.ErrorCode + ": " + CStr(ex.ErrorCode) + " - " + ex.Message)
             Catch ex As Exception
+                Disconnect()
                 OnError(TestiDLL.ErrorCode + ": " + ex.Message)
             End Try
         End Sub
@@ -254,9 +257,11 @@ Namespace DriverIO
                 Try
                     mSocketTCP.EndConnect(ar)
                 Catch ex As SocketException
+                    Disconnect()
                     OnError(TestiDLL.ErrorCode + ": " + CStr(ex.ErrorCode) + " - " + ex.Message)
                     Exit Sub
                 Catch ex As Exception
+                    Disconnect()
                     OnError(ex.ToString)
                     Exit Sub
                 End Try
