@@ -66,6 +66,9 @@ Namespace DriverIO
 			If mDisposed Then Return
 
 			If disposing Then
+				mStopReadWatcher = True
+				If mEventReadWatcher IsNot Nothing Then mEventReadWatcher.Set()
+				If mThreadReadWatcher IsNot Nothing AndAlso mThreadReadWatcher IsNot Thread.CurrentThread Then mThreadReadWatcher.Join()
 				If mEventReadWatcher IsNot Nothing Then mEventReadWatcher.Dispose()
 				If mSocketTCP IsNot Nothing Then mSocketTCP.Dispose()
 				If mStream IsNot Nothing Then mStream.Dispose()
@@ -145,9 +148,9 @@ Namespace DriverIO
 				Try
 					mErrorMsg = String.Empty
 					' Poll with SelectRead is true both when the peer has closed and when unread
-					' bytes are waiting, so either case returns False here. The wait is 10
-					' microseconds.
-					Return Not (mSocketTCP.Client.Poll(10, SelectMode.SelectRead))
+					' bytes are waiting, so it counts as closed only when no bytes are available.
+					' The wait is 10 microseconds.
+					Return Not (mSocketTCP.Client.Poll(10, SelectMode.SelectRead) AndAlso mSocketTCP.Available = 0)
 				Catch ex As Exception
 					mErrorMsg = ex.Message
 					Return False
@@ -164,7 +167,11 @@ Namespace DriverIO
 		Private Sub mTmrTimeout_Elapsed(sender As Object, e As ElapsedEventArgs) Handles mTmrTimeout.Elapsed
 			mTmrTimeout.Stop()
 
-			mState = ConnectionStates.Connected
+			SyncLock mLock
+				If mState <> ConnectionStates.Connecting Then Return
+				If mSocketTCP IsNot Nothing Then mSocketTCP.Close()
+				mState = ConnectionStates.Disconnected
+			End SyncLock
 			MyBase.OnTimeout()
 		End Sub
 
@@ -232,6 +239,8 @@ Namespace DriverIO
 			If mState <> ConnectionStates.Disconnected Then Return
 
 			Try
+				If mThreadReadWatcher IsNot Nothing AndAlso mThreadReadWatcher IsNot Thread.CurrentThread Then mThreadReadWatcher.Join()
+				mEventReadWatcher.Reset()
 				mStopReadWatcher = False
 				mState = ConnectionStates.Connecting
 
@@ -276,9 +285,11 @@ Namespace DriverIO
 					If mSocketTCP.Client Is Nothing Then Return
 					mSocketTCP.EndConnect(ar)
 				Catch ex As SocketException
+					mState = ConnectionStates.Disconnected
 					MyBase.OnError(TestiDLL.ErrorCode & ": " & CStr(ex.ErrorCode) & " - " & ex.Message)
 					Return
 				Catch ex As Exception
+					mState = ConnectionStates.Disconnected
 					MyBase.OnError(ex.ToString())
 					Return
 				End Try
@@ -299,10 +310,10 @@ Namespace DriverIO
 					MyBase.OnError(ex.ToString())
 					Return
 				End Try
-			End SyncLock
 
-			' Reached only after EndConnect and GetStream both succeed.
-			mState = ConnectionStates.Connected
+				' Reached only after EndConnect and GetStream both succeed.
+				mState = ConnectionStates.Connected
+			End SyncLock
 
 			' One reader thread per successful connect. The previous one ends when Disconnect sets
 			' the stop flag and signals.
