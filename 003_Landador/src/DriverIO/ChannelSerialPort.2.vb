@@ -171,7 +171,7 @@ Namespace DriverIO
                     ' Logged before the write, so a failed write still appears in the log.
                     Me.OnLog(bytes, True)
                     mSerialPort.Write(bytes, 0, bytes.Length)
-                Catch ex As IO.IOException
+                Catch ex As Exception When TypeOf ex Is IO.IOException OrElse TypeOf ex Is TimeoutException OrElse TypeOf ex Is InvalidOperationException
                     If (ex.InnerException Is Nothing) Then
                         MyBase.OnError(ex.Message)
                     Else
@@ -212,6 +212,10 @@ Namespace DriverIO
 
                     ' Cleared before the reader starts; otherwise, after an earlier Disconnect,
                     ' the new thread would exit on its first wake.
+                    If mThreadReadWatcher IsNot Nothing AndAlso mThreadReadWatcher IsNot Threading.Thread.CurrentThread Then
+                        mThreadReadWatcher.Join()
+                    End If
+                    mEventReadWatcher.Reset()
                     mStopReadWatcher = False
                     SyncLock mLock
                         mSerialPort = New System.IO.Ports.SerialPort()
@@ -357,6 +361,16 @@ Namespace DriverIO
             Return (Now.Ticks >= Me.mTimeoutTicks + Me.mTimeStart)
         End Function
         '
+        Private Function endResponse() As Boolean
+            SyncLock mLock
+                If Me.mState = ConnectionStates.WaitingResponse Then
+                    Me.mState = ConnectionStates.Connected
+                    Return True
+                End If
+                Return False
+            End SyncLock
+        End Function
+        '
         Private Sub readByte(ByVal num As Integer)
             Dim nBytes As Integer = 0
             nBytes = Me.mByteRicevuti.Length
@@ -407,7 +421,7 @@ Namespace DriverIO
                     If bytesToRead = 0 Then
                         ' No byte arrived within mTimeout: back to Connected and a timeout is
                         ' reported with no data.
-                        Me.mState = ConnectionStates.Connected
+                        Me.endResponse()
                         MyBase.OnTimeout()
                     Else
                         Me.readByte(bytesToRead)
@@ -526,7 +540,7 @@ Namespace DriverIO
                     End If
                 Catch ex As IOTimeoutException
                     ' Ends this response only; the loop goes back to waiting for the next Receive.
-                    Me.mState = ConnectionStates.Connected
+                    Me.endResponse()
                     MyBase.OnTimeout()
                 Catch ex As System.Exception
                     ' After Disconnect, errors from the closed port are expected and are not
@@ -534,7 +548,7 @@ Namespace DriverIO
                     If Me.mStopReadWatcher Then
                         'Ferma tutto
                     Else
-                        Me.mState = ConnectionStates.Connected
+                        Me.endResponse()
                         If ex.InnerException Is Nothing Then
                             MyBase.OnError(ex.Message)
                         Else
