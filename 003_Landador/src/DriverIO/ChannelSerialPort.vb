@@ -47,6 +47,8 @@ Namespace DriverIO
 			If mDisposed Then Return
 
 			If disposing Then
+				Disconnect()
+				If mThreadReadWatcher IsNot Nothing AndAlso mThreadReadWatcher IsNot Thread.CurrentThread Then mThreadReadWatcher.Join()
 				If mEventReadWatcher IsNot Nothing Then mEventReadWatcher.Dispose()
 				If mSerialPort IsNot Nothing Then mSerialPort.Dispose()
 				If mTmrTimeout IsNot Nothing Then mTmrTimeout.Stop()
@@ -146,6 +148,12 @@ Namespace DriverIO
 				End If
 
 				Return False
+			Catch ex As TimeoutException
+				MyBase.OnError(ex.Message)
+				Return False
+			Catch ex As InvalidOperationException
+				MyBase.OnError(ex.Message)
+				Return False
 			End Try
 
 			Return True
@@ -170,7 +178,9 @@ Namespace DriverIO
 			If mState <> ConnectionStates.Disconnected Then Return
 
 			Try
+				If mThreadReadWatcher IsNot Nothing AndAlso mThreadReadWatcher IsNot Thread.CurrentThread Then mThreadReadWatcher.Join()
 				mStopReadWatcher = False
+				mEventReadWatcher.Reset()
 
 				SyncLock mLock
 					mSerialPort = New SerialPort
@@ -288,6 +298,7 @@ Namespace DriverIO
 					Try
 						mSerialPort.Open()
 					Catch ex As Exception
+						Disconnect()
 						MyBase.OnError(ex.Message.ToString())
 						Return
 					End Try
