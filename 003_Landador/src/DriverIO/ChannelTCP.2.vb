@@ -65,6 +65,9 @@ Namespace DriverIO
                 OnLog(bytes, True)
                 mStream.Write(bytes, 0, bytes.Length)
                 mStream.Flush()
+            Catch ex As Exception When TypeOf ex Is ObjectDisposedException OrElse TypeOf ex Is NullReferenceException
+                OnError(ex.Message)
+                Return False
             Catch ex As System.IO.IOException
                 If ex.InnerException Is Nothing Then
                     OnError(ex.Message)
