@@ -36,6 +36,8 @@ Public Class ChannelTCP : Inherits ChannelPh
   Protected Overrides Sub Dispose(ByVal disposing As Boolean)
     If Not mDisposed Then
       If disposing Then
+        mStopReadWatcher = True
+        mEventReadWatcher?.Set()
         mStream?.Dispose()
         mSocketTCP?.Dispose()
         mEventReadWatcher?.Dispose()
@@ -135,7 +137,7 @@ Public Class ChannelTCP : Inherits ChannelPh
       End SyncLock
       mTmrTimeout.AutoReset = False
       ' The timer is one-shot and covers only the connect attempt. endConnect stops it. If it
-      ' fires first, the state is set to Connected and OnTimeout is raised.
+      ' fires first, the pending connect is closed and OnTimeout is raised.
       mTmrTimeout.Start()
     Catch ex As System.Net.Sockets.SocketException
       OnError(TestiDLL.ErrorCode & ": " & ex.ErrorCode & " - " & ex.Message)
@@ -157,9 +159,11 @@ Public Class ChannelTCP : Inherits ChannelPh
         If mSocketTCP.Client Is Nothing Then Exit Sub
         mSocketTCP.EndConnect(ar)
       Catch ex As System.Net.Sockets.SocketException
+        mSocketTCP.Close()
         OnError(TestiDLL.ErrorCode & ": " & ex.ErrorCode & " - " & ex.Message)
         Exit Sub
       Catch ex As Exception
+        mSocketTCP.Close()
         OnError(ex.Message)
         Exit Sub
       End Try
@@ -199,7 +203,14 @@ Public Class ChannelTCP : Inherits ChannelPh
 
   'Disconnette la connessione
   Overrides Sub Disconnect()
-    If mState = ConnectionStates.Disconnected Then Exit Sub
+    If mState = ConnectionStates.Disconnected Then
+      ' Closes a connect that may still be pending so it cannot complete later.
+      SyncLock mLock
+        mTmrTimeout.Stop()
+        mSocketTCP?.Close()
+      End SyncLock
+      Exit Sub
+    End If
 
     mStopReadWatcher = True
     ' Wakes the watcher thread blocked in WaitOne so it can see the stop flag and exit. The handle
@@ -226,8 +237,11 @@ Public Class ChannelTCP : Inherits ChannelPh
   'Superato il timeout
   Private Sub mTmrTimeout_Elapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles mTmrTimeout.Elapsed
     mTmrTimeout.Stop()
-    ' Puts the state back to Connected so a new Send is accepted.
-    mState = ConnectionStates.Connected
+    ' Closes the pending connect so it cannot complete after the timeout.
+    SyncLock mLock
+      If mState <> ConnectionStates.Disconnected Then Exit Sub
+      mSocketTCP?.Close()
+    End SyncLock
     OnTimeout()
   End Sub
 
@@ -345,8 +359,10 @@ Public Class ChannelTCP : Inherits ChannelPh
       Try
         ' Cleared before the poll so Send reports only this call's failure.
         mErrorMsg = String.Empty
-        ' Waits at most 10 microseconds for an error condition on the socket.
-        Return Not mSocketTCP.Client.Poll(10, Net.Sockets.SelectMode.SelectError)
+        ' Waits at most 10 microseconds for an error condition on the socket, or for a readable
+        ' socket with no data, which means the peer has closed the connection.
+        Return Not (mSocketTCP.Client.Poll(10, Net.Sockets.SelectMode.SelectError) OrElse _
+                    (mSocketTCP.Client.Poll(10, Net.Sockets.SelectMode.SelectRead) AndAlso mSocketTCP.Available = 0))
       Catch ex As Exception
         mErrorMsg = ex.Message
         Return False
