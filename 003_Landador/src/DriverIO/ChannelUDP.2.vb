@@ -77,8 +77,8 @@ Public Class ChannelUDP
 
   Public Overrides Sub Receive()
     ' Nothing is read here. The loop in endRicevi picks up the reply and stops the timer.
-    mState = ConnectionStates.WaitingResponse
     mTmrTimeout.Start()
+    mState = ConnectionStates.WaitingResponse
   End Sub
 
   ''' <summary>
@@ -168,7 +168,7 @@ Public Class ChannelUDP
 
 
       ' Port 0, as passed by Connect(), lets the system pick a free local port.
-      mSocketUDP = New UdpClient(localPort)
+      mSocketUDP = New UdpClient(localPort, mEndPoint.AddressFamily)
       mTmrTimeout.AutoReset = False
       mState = ConnectionStates.Connected
 
