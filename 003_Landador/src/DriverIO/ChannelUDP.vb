@@ -152,7 +152,12 @@ Public Class ChannelUDP : Inherits ChannelPh
     End Try
 
     ' Local port 0 lets the system choose the port.
-    mSocketUDP = New System.Net.Sockets.UdpClient(localPort)
+    Try
+      mSocketUDP = New System.Net.Sockets.UdpClient(localPort, mEndPoint.AddressFamily)
+    Catch ex As System.Net.Sockets.SocketException
+      OnError(ex.Message & " - Error Code: " & ex.ErrorCode)
+      Exit Sub
+    End Try
     ' One-shot: each Receive starts the timer once, and a matching reply stops it.
     mTmrTimeout.AutoReset = False
     mState = ConnectionStates.Connected
