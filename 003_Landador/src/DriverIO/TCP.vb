@@ -127,6 +127,7 @@ Public Class TCP
         Catch ex As Exception
             OnError(ex.Message)
         End Try
+        mTmrTimeout.Stop()
         mRicezione = False
         ' mConnesso becomes True only here, after EndConnect succeeds. Send and Receive refuse to
         ' work before that.
@@ -206,8 +207,8 @@ Public Class TCP
             Try
                 _SocketErrorMessage = String.Empty
                 ' Poll with SelectRead is True for a closed peer and also for unread pending data,
-                ' so both cases return False here.
-                Return (Not Me._tcpclient.Client.Poll(10, SelectMode.SelectRead))
+                ' so only Poll True with no bytes available returns False here.
+                Return (Not (Me._tcpclient.Client.Poll(10, SelectMode.SelectRead) AndAlso Me._tcpclient.Client.Available = 0))
             Catch ex As Exception
                 _SocketErrorMessage = ex.Message
                 Return (False)
