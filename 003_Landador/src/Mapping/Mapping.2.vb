@@ -22,6 +22,7 @@ Public Class Mapping
             Return mMap1
         End Get
         Set(ByVal value As Map)
+            If mMap1 IsNot Nothing Then mMap1.MappedVar = Nothing
             mMap1 = value
             setMappedVar()
         End Set
