@@ -29,6 +29,7 @@ Public Class IEProxy
         mIEProxyEnable = CInt(yKey.GetValue("ProxyEnable", 0))
         mIEProxyServer = CStr(yKey.GetValue("ProxyServer", String.Empty))
         mIEIgnoraIndirizziLocali = CStr(yKey.GetValue("ProxyOverride", String.Empty))
+        yKey.Close()
     End Sub
 
     Public Sub ScriviRegistry()
@@ -38,6 +39,7 @@ Public Class IEProxy
         yKey.SetValue("ProxyEnable", mIEProxyEnable)
         yKey.SetValue("ProxyServer", mIEProxyServer)
         yKey.SetValue("ProxyOverride", mIEIgnoraIndirizziLocali)
+        yKey.Close()
     End Sub
 
     Public Property IgnoraIndirizziLocali() As Boolean
