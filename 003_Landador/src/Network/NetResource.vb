@@ -196,8 +196,6 @@ Public Class NetResource
                     ' in a 64-bit one.
                     Offset += Marshal.SizeOf(Resource)
                 Next
-                Marshal.FreeHGlobal(Buffer)
-                WNetEnumCode = WNetCloseEnum(hEnum)
                 If listenPrinters Then
                     mListeningPrinters = True
                 Else
@@ -205,6 +203,8 @@ Public Class NetResource
                 End If
             End If
         End If
+        Marshal.FreeHGlobal(Buffer)
+        WNetEnumCode = WNetCloseEnum(hEnum)
     End Sub
 
 #End Region
