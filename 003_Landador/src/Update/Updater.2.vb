@@ -54,13 +54,17 @@ Friend Class Updater
         ' happens.
         Static allowRetry As Boolean = True
         Try
-            Dim response As HttpWebResponse = CType(CType(asynchronousResult.AsyncState, HttpWebRequest).EndGetResponse(asynchronousResult), HttpWebResponse)
-            Dim streamResponse As Stream = response.GetResponseStream
-            Dim reader As StreamReader = New StreamReader(streamResponse)
-            Dim responseString As String = reader.ReadToEnd
-            reader.Close()
-            streamResponse.Close()
-            response.Close()
+            Dim responseString As String = Nothing
+            Using response As HttpWebResponse = CType(CType(asynchronousResult.AsyncState, HttpWebRequest).EndGetResponse(asynchronousResult), HttpWebResponse)
+                Using streamResponse As Stream = response.GetResponseStream
+                    Using reader As StreamReader = New StreamReader(streamResponse)
+                        responseString = reader.ReadToEnd
+                        reader.Close()
+                        streamResponse.Close()
+                        response.Close()
+                    End Using
+                End Using
+            End Using
 
 
             ' On an empty or whitespace body nothing is set and no event is raised.
