@@ -114,11 +114,14 @@ Friend Class Updater
             response.EnsureSuccessStatusCode()
             Dim responseBody = Await response.Content.ReadAsStringAsync()
 
-            Return parseResponse(responseBody)
+            Dim result = parseResponse(responseBody)
+            mNumberOfChannelFailure = 0
+            Return result
         Catch ex As Exception
             mNumberOfChannelFailure += 1
 
             If mNumberOfChannelFailure > 1 Then
+                mNumberOfChannelFailure = 0
                 mIsError = True
 
                 If TypeOf ex Is HttpRequestException Then
