@@ -185,6 +185,7 @@ Public NotInheritable Class FileUtils
         If dir.IsEmptyOrWhiteSpace Then
             Return newName & ext
         Else
+            If dir.EndsWith(System.IO.Path.DirectorySeparatorChar) Then Return dir & newName & ext
             Return dir & System.IO.Path.DirectorySeparatorChar & newName & ext
         End If
     End Function
