@@ -1,3 +1,4 @@
+Imports System.Globalization
 Imports System.IO
 Imports System.Net
 
@@ -34,8 +35,8 @@ Public NotInheritable Class IpLookup
                     Dim longitude As Single = 0
                     ' A field that does not parse leaves 0, which cannot be told apart from a real
                     ' coordinate of 0.
-                    Single.TryParse(arrIpInfo(8), latitude)
-                    Single.TryParse(arrIpInfo(9), longitude)
+                    Single.TryParse(arrIpInfo(8), NumberStyles.Float, CultureInfo.InvariantCulture, latitude)
+                    Single.TryParse(arrIpInfo(9), NumberStyles.Float, CultureInfo.InvariantCulture, longitude)
 
                     ' Field 2 is skipped and the caller's ipAddress is stored instead; fields 3 to
                     ' 7 map in order to country code, country name, region, city and zip, field 10
@@ -125,10 +126,12 @@ Public NotInheritable Class IpLookup
         Catch ex As Exception
             Return String.Empty
         End Try
-        Dim sr As StreamReader = New StreamReader(response.GetResponseStream())
-        Dim content As String = sr.ReadToEnd()
-        sr.Close()
-        response.GetResponseStream.Close()
+        Dim content As String
+        Using response
+            Using sr As StreamReader = New StreamReader(response.GetResponseStream())
+                content = sr.ReadToEnd()
+            End Using
+        End Using
 
         Return content
 
