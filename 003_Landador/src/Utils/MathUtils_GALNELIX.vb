@@ -394,12 +394,17 @@ Namespace Utils
 			Dim bmpScreenshot As New Bitmap(Screen.PrimaryScreen.Bounds.Width, Screen.PrimaryScreen.Bounds.Height)
 			'Create a graphics object with which
 			'	to draw.
-			Dim grDrawTo As Graphics = Graphics.FromImage(bmpScreenshot)
-			'Draw the screenshot with the
-			'	copyfromscreen method.
-			grDrawTo.CopyFromScreen(0, 0, 0, 0, bmpScreenshot.Size)
-			'Dispose of the graphics object.
-			grDrawTo.Dispose()
+			Try
+				Using grDrawTo As Graphics = Graphics.FromImage(bmpScreenshot)
+					'Draw the screenshot with the
+					'	copyfromscreen method.
+					grDrawTo.CopyFromScreen(0, 0, 0, 0, bmpScreenshot.Size)
+					'Dispose of the graphics object.
+				End Using
+			Catch
+				bmpScreenshot.Dispose()
+				Throw
+			End Try
 
 			Return bmpScreenshot
 
