@@ -184,7 +184,11 @@ Friend Class frmOpzioniLog
         ' four kinds shown, currTop ends 96 below the first row, so diff = 144 - 96 = 48.
         diff = 144 - (currTop - ofrm.chkLogErrori.Top)
         ofrm.Height -= diff
-        Return ofrm.ShowDialog(parentForm)
+        Try
+            Return ofrm.ShowDialog(parentForm)
+        Finally
+            ofrm.Dispose()
+        End Try
     End Function
 
 End Class
