@@ -140,8 +140,9 @@ Namespace DriverIO
             Try
                 Dim n As Integer
 
-                SyncLock mStream
-                    n = mStream.EndRead(ar)
+                Dim stream As NetworkStream = CType(ar.AsyncState, NetworkStream)
+                SyncLock stream
+                    n = stream.EndRead(ar)
                 End SyncLock
 
                 ' Zero bytes means the peer closed the connection.
@@ -156,7 +157,10 @@ Namespace DriverIO
                     OnDataReceived(bytesLetti)
                 End If
             Catch ex As Exception
-                OnError(ex.Message)
+                ' A read ended by Close is not reported.
+                If mStream IsNot Nothing Then
+                    OnError(ex.Message)
+                End If
             End Try
         End Sub
 
