@@ -42,7 +42,7 @@ Namespace Modbus
       Dim args As EventArgs = EventArgs.Empty
       If target Is Nothing Then
         RaiseEvent Updated(Me, args)
-      Else
+      ElseIf UpdatedEvent IsNot Nothing Then
         target.BeginInvoke(UpdatedEvent, New Object() {Me, args})
       End If
     End Sub
