@@ -136,9 +136,18 @@ Public Class ctlMemoryArea
 
     Private Function colRow2Reg(col As Integer, row As Integer) As Integer
         ' Inverse of the column layout in reg2ColRow, where label column 2k and value column 2k+1
-        ' both map to pair k. Example: 7 rows, col 5, row 6 give 6 + 2 * 7 = 20. Needs an area to
-        ' be set, and returns -1 past the end of the area.
+        ' both map to pair k. Example: 7 rows, col 5, row 6 give 6 + 2 * 7 = 20. The row layout
+        ' inverts its header-offset mapping instead, with one cell per register pair in 32-bit
+        ' views. Needs an area to be set, and returns -1 for header cells of the row layout and
+        ' past the end of the area.
         Dim reg As Integer = row + ((col \ 2) * grd.Rows.Count)
+        If Not mGridFormatColumns Then
+            If row < 1 OrElse col < 1 Then Return -1
+            reg = (row - 1) * (grd.Cols.Count - 1) + col - 1
+            If mMemoryArea.IsRegisterArea AndAlso (mView = ViewsEnum.Float OrElse mView = ViewsEnum.Int32) Then
+                reg *= 2
+            End If
+        End If
 
         If reg < mMemoryArea.Length Then
             Return reg
@@ -194,7 +203,7 @@ Public Class ctlMemoryArea
             ' One header column plus as many value columns as fit in the client width. Example:
             ' width 550 and value width 100 give 1 + 500 \ 100 = 6 columns. The row counts below
             ' divide by the value column count.
-            .Cols.Count = 1 + ((.ClientRectangle.Width - LARGHEZZA_INTESTAZIONE) \ Me.mLarghValori(vista))
+            .Cols.Count = 1 + Math.Max(1, (.ClientRectangle.Width - LARGHEZZA_INTESTAZIONE) \ Me.mLarghValori(vista))
             .Cols(0).Width = LARGHEZZA_INTESTAZIONE
             .Cols(0).Style = .Styles.Fixed
             If vista = ViewsEnum.Float OrElse vista = ViewsEnum.Int32 Then
@@ -702,8 +711,9 @@ Public Class ctlMemoryArea
 #Region "Variables ToolTip"
     Private Sub grd_MouseMove(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles grd.MouseMove
         With grd
-            ' The header row and the header column carry no tooltip.
-            If .MouseCol > 0 AndAlso .MouseRow > 0 Then
+            ' The header row and the header column carry no tooltip. The column layout has no
+            ' header row.
+            If .MouseCol > 0 AndAlso .MouseRow >= If(mGridFormatColumns, 0, 1) Then
                 Dim v As Object = .GetUserData(.MouseRow, .MouseCol)
                 If v Is Nothing Then
                     tt.SetToolTip(grd, String.Empty)
