@@ -124,7 +124,7 @@ Partial Class frmConnessioni
         'txtLocalePort
         '
         resources.ApplyResources(Me.txtLocalePort, "txtLocalePort")
-        Me.txtLocalePort.Maximum = New Decimal(New Integer() {65565, 0, 0, 0})
+        Me.txtLocalePort.Maximum = New Decimal(New Integer() {65535, 0, 0, 0})
         Me.txtLocalePort.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
         Me.txtLocalePort.Name = "txtLocalePort"
         Me.TT.SetToolTip(Me.txtLocalePort, resources.GetString("txtLocalePort.ToolTip"))
