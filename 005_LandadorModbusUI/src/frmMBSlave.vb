@@ -194,10 +194,12 @@ Public Class frmMBSlave
         nodo.Remove()
     End Sub
     Private Sub eliminaVariabile(var As Variable)
-        Dim m As Mapping.Mapping = mModbusSlaveApplication.Project.DictionaryVars(var)
-        mModbusSlaveApplication.Project.Mappings.Remove(m)
-        m.Dispose()
-        mModbusSlaveApplication.Project.DictionaryVars.Remove(var)
+        If mModbusSlaveApplication.Project.DictionaryVars.ContainsKey(var) Then
+            Dim m As Mapping.Mapping = mModbusSlaveApplication.Project.DictionaryVars(var)
+            mModbusSlaveApplication.Project.Mappings.Remove(m)
+            m.Dispose()
+            mModbusSlaveApplication.Project.DictionaryVars.Remove(var)
+        End If
         var.MemoryArea.Variables.Remove(var)
     End Sub
     Private Sub eliminaSlave(nodo As NodoSlave)
@@ -388,9 +390,9 @@ Public Class frmMBSlave
         If Not mModbusSlaveApplication.Project.DictionaryVars.ContainsKey(v) Then Return
         Dim m As Mapping.Mapping = mModbusSlaveApplication.Project.DictionaryVars(v)
         With m.Map1
-            ' Grid column to parameter index: column 6 reads Parameters(2). Indexes outside the
+            ' Grid column to parameter index: column 6 reads Parameters(1). Indexes outside the
             ' parameter list leave the cell empty.
-            Dim i As Integer = e.Col - 4
+            Dim i As Integer = e.Col - grdVariabiliCols.Parameter1
             If i >= 0 AndAlso i < .Parameters.Count Then e.Value = .Parameters(i)
         End With
     End Sub
