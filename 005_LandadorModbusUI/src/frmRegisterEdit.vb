@@ -32,8 +32,9 @@ Public Class frmRegisterEdit
     End Property
 
     Public Shared Sub ShowEditForm(ByVal owner As System.Windows.Forms.Form, ByVal reg As UInt16, ByVal disp As MemoryArea, ByVal view As ViewsEnum)
-        Dim frm As New frmRegisterEdit(reg, disp, view)
-        frm.ShowDialog(owner)
+        Using frm As New frmRegisterEdit(reg, disp, view)
+            frm.ShowDialog(owner)
+        End Using
     End Sub
 
     ''' <summary>
@@ -42,7 +43,9 @@ Public Class frmRegisterEdit
     ''' </summary>
     Private Sub applica()
         Select Case mView
-            Case ViewsEnum.Hexadecimal, ViewsEnum.Decimal
+            Case ViewsEnum.Hexadecimal
+                mMemoryArea.Int16(mReg) = CShort(If(CInt(Me.Value) > Short.MaxValue, CInt(Me.Value) - 65536, CInt(Me.Value)))
+            Case ViewsEnum.Decimal
                 mMemoryArea.Int16(mReg) = CShort(Me.Value)
             Case ViewsEnum.Float
                 mMemoryArea.Real(mReg) = CSng(Me.Value)
