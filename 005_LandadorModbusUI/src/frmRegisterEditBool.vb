@@ -17,8 +17,9 @@ Public Class frmRegisterEditBool
     End Sub
 
     Public Shared Sub ShowEditForm(owner As Form, reg As Integer, disp As MemoryArea)
-        Dim frm As New frmRegisterEditBool(reg, disp)
-        frm.ShowDialog(owner)
+        Using frm As New frmRegisterEditBool(reg, disp)
+            frm.ShowDialog(owner)
+        End Using
     End Sub
 
     Private Sub applica()
