@@ -280,6 +280,8 @@ Public Class COM2
         ' and no watcher is started.
         If (mConnesso = False) Then
 
+            If (mThreadReadWatcher IsNot Nothing AndAlso mThreadReadWatcher IsNot Threading.Thread.CurrentThread) Then mThreadReadWatcher.Join()
+            mEventReadWatcher.Reset()
             mStopReadWatcher = False
             With mRS
                 .Port = portCOM
