@@ -242,13 +242,17 @@ Public Class ChannelSerialPortAPI
     ''' Mette la connessione in attesa della stringa di ritorno e ritorna il messaggio ricevuto
     ''' </summary>
     Public Function ReceiveStrSync() As String
-        Return System.Text.Encoding.ASCII.GetString(ReceiveSync())
+        Dim bytes() As Byte = ReceiveSync()
+        If (bytes Is Nothing) Then Return Nothing
+        Return System.Text.Encoding.ASCII.GetString(bytes)
     End Function
 
     Public Overrides Sub Connect()
         ' Only from Closed. If Open fails, the error goes to OnError, the state stays Closed and
         ' no watcher thread is started.
         If (mState <> ConnectionStates.Closed) Then Return
+        If (mThreadReadWatcher IsNot Nothing AndAlso mThreadReadWatcher IsNot Threading.Thread.CurrentThread) Then mThreadReadWatcher.Join()
+        mEventReadWatcher.Reset()
         mStopReadWatcher = False
         With mRS
             .Port = mParameters.Port
@@ -418,6 +422,7 @@ Public Class ChannelSerialPortAPI
                 'Inizio ciclo di lettura
                 '-------------------------------------------------------------------------
                 'Timeout sulla ricezione del primo byte
+                numByteDisponibili = 0
                 initTimeout(mReadTotalTimeoutConstant)
                 Do While (timeoutIsOver() = False)
                     If (mStopReadWatcher) Then Return
