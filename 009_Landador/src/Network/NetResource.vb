@@ -150,45 +150,49 @@ Public Class NetResource
         Dim hBuffer As IntPtr
 
         hBuffer = Marshal.AllocHGlobal(iBufferSize) ' Allocate our Buffers
-        ' Only this one call is made, so the collection holds just the entries it returns.
-        result = WNetEnumResource(hEnum, iCount, hBuffer, iBufferSize) ' 'Pass Handle, Get Pointer to Buffer
-        ' An empty result also leaves the flag unset, so an empty container is enumerated again on
-        ' each access.
-        If result = 0 AndAlso
-                iCount >= 1 Then
-            Dim lPtr As Long
-            Dim intloop As Integer
-            lPtr = hBuffer.ToInt64
-            For intloop = 0 To iCount - 1
-                ' PtrToStructure copies the strings into managed strings, so they remain valid
-                ' after the buffer is freed below.
-                objEntry = CType(Marshal.PtrToStructure(
-                        New IntPtr(lPtr),
-                        GetType(NET_RESOURCE)), NET_RESOURCE)
-                File = New NetResource
-                File.mvNetRes = objEntry
-                File.mvAmRoot = False
-                ' Only entries displayed as shares count as printers. Other entries from the print
-                ' enumeration keep their own display type.
-                If printer AndAlso objEntry.dwDisplayType = RESOURCE_DISPLAYTYPE.SHARE Then
+        ' The call is repeated until it returns no more entries, so the collection holds them all.
+        Do
+            iCount = &HFFFFFFFF '-1
+            iBufferSize = 16384
+            result = WNetEnumResource(hEnum, iCount, hBuffer, iBufferSize) ' 'Pass Handle, Get Pointer to Buffer
+            ' An empty result also leaves the flag unset, so an empty container is enumerated again on
+            ' each access.
+            If result = 0 AndAlso
+                    iCount >= 1 Then
+                Dim lPtr As Long
+                Dim intloop As Integer
+                lPtr = hBuffer.ToInt64
+                For intloop = 0 To iCount - 1
+                    ' PtrToStructure copies the strings into managed strings, so they remain valid
+                    ' after the buffer is freed below.
+                    objEntry = CType(Marshal.PtrToStructure(
+                            New IntPtr(lPtr),
+                            GetType(NET_RESOURCE)), NET_RESOURCE)
+                    File = New NetResource
+                    File.mvNetRes = objEntry
+                    File.mvAmRoot = False
+                    ' Only entries displayed as shares count as printers. Other entries from the print
+                    ' enumeration keep their own display type.
+                    If printer AndAlso objEntry.dwDisplayType = RESOURCE_DISPLAYTYPE.SHARE Then
 
-                    File.mvAmPrinter = True
-                End If
+                        File.mvAmPrinter = True
+                    End If
+                    If printer Then
+                        mvPrinters.Add(File)
+                    Else
+                        mvChildren.Add(File)
+                    End If
+                    ' Entries sit back to back in the buffer, so the pointer advances by the structure
+                    ' size. Long arithmetic keeps 64-bit addresses whole.
+                    lPtr += Marshal.SizeOf(objEntry)
+                Next intloop
                 If printer Then
-                    mvPrinters.Add(File)
+                    mvGotPrinters = True
                 Else
-                    mvChildren.Add(File)
+                    mvGotChildren = True
                 End If
-                ' Entries sit back to back in the buffer, so the pointer advances by the structure
-                ' size. Long arithmetic keeps 64-bit addresses whole.
-                lPtr += Marshal.SizeOf(objEntry)
-            Next intloop
-            If printer Then
-                mvGotPrinters = True
-            Else
-                mvGotChildren = True
             End If
-        End If
+        Loop While result = 0 AndAlso iCount >= 1
         Marshal.FreeHGlobal(hBuffer)
         WNetCloseEnum(hEnum)
     End Sub
