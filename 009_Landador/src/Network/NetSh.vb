@@ -54,6 +54,7 @@ Public Class NetSh
     Public Shared Function IPAdresses(scheda As String) As System.Collections.Generic.List(Of AddressSubnet)
         Dim Res = New List(Of AddressSubnet)
         Dim iface = getNetworkInterface(scheda)
+        If iface Is Nothing Then Return Res
         Dim Properties = iface.GetIPProperties()
 
         For Each ip In Properties.UnicastAddresses
@@ -156,13 +157,14 @@ Public Class NetSh
         cmdStartInfo.CreateNoWindow = True
         cmdStartInfo.UseShellExecute = False
         cmdStartInfo.RedirectStandardOutput = True
-        Dim process As Process = Process.Start(cmdStartInfo)
+        Using process As Process = Process.Start(cmdStartInfo)
 
-        ' All output is read before WaitForExit so that a full pipe cannot block the child
-        ' process.
-        Dim output As String = process.StandardOutput.ReadToEnd()
-        process.WaitForExit()
-        Return DOS_ASCII_To_UNICODE(output)
+            ' All output is read before WaitForExit so that a full pipe cannot block the child
+            ' process.
+            Dim output As String = process.StandardOutput.ReadToEnd()
+            process.WaitForExit()
+            Return DOS_ASCII_To_UNICODE(output)
+        End Using
     End Function
 
     Private Shared Function DOS_ASCII_To_UNICODE(input As String) As String
@@ -178,13 +180,14 @@ Public Class NetSh
         cmdStartInfo.CreateNoWindow = True
         cmdStartInfo.UseShellExecute = False
         cmdStartInfo.RedirectStandardInput = True
-        Dim process As Process = Process.Start(cmdStartInfo)
+        Using process As Process = Process.Start(cmdStartInfo)
 
-        ' Write adds no line break, so the script must end with one or its last line joins "quit".
-        process.StandardInput.Write(str)
-        process.StandardInput.WriteLine("quit")
-        process.WaitForExit()
-        Return process.ExitCode.ToString()
+            ' Write adds no line break, so the script must end with one or its last line joins "quit".
+            process.StandardInput.Write(str)
+            process.StandardInput.WriteLine("quit")
+            process.WaitForExit()
+            Return process.ExitCode.ToString()
+        End Using
     End Function
 
 
