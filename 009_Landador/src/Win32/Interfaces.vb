@@ -1,5 +1,6 @@
 Imports System.Runtime.InteropServices
 Imports System.Runtime.InteropServices.ComTypes
+Imports System.Text
 
 Namespace Win32
 ''' <summary>
@@ -272,7 +273,7 @@ Public Interface IDataObject
     ''' Pformatetcin, this method returns DATA_S_SAMEFORMATETC.</returns>
     <PreserveSig()>
     Function GetCanonicalFormatEtc(
-         ByVal pformatetc As FORMATETC,
+         ByRef pformatetc As FORMATETC,
         ByRef pformatetcout As FORMATETC) As Integer
     ''' <summary>
     ''' Takes a FormatETC and STGMEDIUM structure as arguments, and stores the data in
@@ -341,7 +342,7 @@ Public Interface IDataObject
     '''     OLE_E_ADVISENOTSUPPORTED if there are no advisory connections.
     ''' </returns>
     <PreserveSig()>
-    Function EnumDAdvise(ByRef ppenumAdvise As Object) As Integer
+    Function EnumDAdvise(<MarshalAs(UnmanagedType.Interface)> ByRef ppenumAdvise As Object) As Integer
 End Interface
 
 ''' <summary>
@@ -446,7 +447,7 @@ Public Interface IContextMenu
     ''' time a menu is populated.)
     ''' </remarks>
     <PreserveSig>
-    Function GetCommandString(ByVal idCommand As Integer, ByVal type As Integer, ByVal reserved As Integer, ByVal commandName As String, ByVal cchMax As Integer) As Integer
+    Function GetCommandString(ByVal idCommand As IntPtr, ByVal type As Integer, ByVal reserved As IntPtr, ByVal commandName As StringBuilder, ByVal cchMax As Integer) As Integer
 End Interface
 
 ''' <summary>
@@ -455,12 +456,24 @@ End Interface
 <ComImport(), Guid("000214f4-0000-0000-c000-000000000046"),
     InterfaceType(ComInterfaceType.InterfaceIsIUnknown)>
 Public Interface IContextMenu2
+    <PreserveSig>
+    Function QueryContextMenu(
+        ByVal hMenu As IntPtr,
+        ByVal indexMenu As Integer,
+        ByVal idFirstCommand As Integer,
+        ByVal idLastCommand As Integer,
+        ByVal flags As QueryContextMenuFlags
+       ) As Integer
+    <PreserveSig>
+    Function InvokeCommand(ByRef ici As CMINVOKECOMMANDINFO) As Integer
+    <PreserveSig>
+    Function GetCommandString(ByVal idCommand As IntPtr, ByVal type As Integer, ByVal reserved As IntPtr, ByVal commandName As StringBuilder, ByVal cchMax As Integer) As Integer
     ''' <summary>
     ''' With PreserveSig, the HRESULT is returned as an Integer instead of being turned into an
     ''' exception, so the caller must test it.
     ''' </summary>
     <PreserveSig>
-    Function HandleMenuMsg(ByVal message As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
+    Function HandleMenuMsg(ByVal message As Integer, ByVal wParam As IntPtr, ByVal lParam As IntPtr) As Integer
 End Interface
 
 End Namespace
