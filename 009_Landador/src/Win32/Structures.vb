@@ -57,6 +57,7 @@ Public Structure BROWSEINFO
     Public flags As Integer
     <MarshalAs(UnmanagedType.FunctionPtr)> Public callback As Landador.Win32.CallBacks.BrowseCallbackProc
     Public lparam As IntPtr
+    Public iImage As Integer
 End Structure
 
 ''' <summary>
@@ -64,10 +65,10 @@ End Structure
 ''' </summary>
 <StructLayout(LayoutKind.Sequential)>
 Public Structure BITMAP32
-    Public bmType As Int64
-    Public bmWidth As Int64
-    Public bmHeight As Int64
-    Public bmWidthBytes As Int64
+    Public bmType As Int32
+    Public bmWidth As Int32
+    Public bmHeight As Int32
+    Public bmWidthBytes As Int32
     Public bmPlanes As Int16
     Public bmBitsPixel As Int16
     Public bmBits As IntPtr
