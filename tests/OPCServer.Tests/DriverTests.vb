@@ -121,6 +121,19 @@ Public Class DriverTests
         Assert.Equal(StatoEnum.Disconnesso, d.Status)
     End Sub
 
+    ''' <summary>A polled fan that is disabled shows none of its variables as connected.</summary>
+    <Fact>
+    Public Sub DisabledFanShowsNoConnectedVariable()
+        Dim d = Start(TipiConnessione.ConnTCP, mBus.Port, 1)
+        Try
+            Assert.True(WaitFor(Function() d.Variabili.Any(Function(v) v.Status = StatoEnum.Connesso)), "no values read")
+            d.Attivo = False
+            Assert.DoesNotContain(d.Variabili, Function(v) v.Status = StatoEnum.Connesso)
+        Finally
+            [Stop](d)
+        End Try
+    End Sub
+
     ''' <summary>A fan that does not answer (the stand-in has no fan 9) times out after its retry: a read error and the device in error; after WatchTime it is polled again.</summary>
     <Fact>
     Public Sub SilentFanTimesOutAndIsPolledAgain()

@@ -85,6 +85,34 @@ Public Class ProjectTests
         Assert.False(mApp.Modificato)
     End Sub
 
+    ''' <summary>A legacy .mos project that cannot be written is reported and stays modified.</summary>
+    <Fact>
+    Public Sub FailedLegacySaveKeepsTheProjectModified()
+        Dim dir = IO.Path.Combine(IO.Path.GetTempPath(), "legacy-" & System.Guid.NewGuid.ToString("N"))
+        IO.Directory.CreateDirectory(dir)
+        Dim file = IO.Path.Combine(dir, "legacy.mos")
+        IO.File.WriteAllText(file, String.Join(vbCrLf, "[General]", "Version=" & Configurazione.App.VersioneMaggiore & "." & Configurazione.App.VersioneMinore, "AppName=" & Configurazione.App.Assembly, "NumConn=0"))
+        ApriDaRecenti(file)
+        NuovaConnessione("Bus").btnOK.PerformClick()
+        Assert.True(mApp.Modificato)
+        IO.Directory.Delete(dir, True)
+        Dim reported As Boolean
+        Dim t As New Timer With {.Interval = 50}
+        AddHandler t.Tick, Sub()
+                               Dim box = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Text = "OPC Server CALVEREN")
+                               If box Is Nothing Then Return
+                               t.Stop()
+                               reported = True
+                               box.Close()
+                           End Sub
+        t.Start()
+
+        mMain.msFileSalva.PerformClick()
+
+        Assert.True(reported)
+        Assert.True(mApp.Modificato)
+    End Sub
+
     <Fact>
     Public Sub AddDevicesAddsThemAtConsecutiveAddresses()
         mApp.Progetto.Connessioni.Add(New Connessione With {.Name = "Bus"})
