@@ -423,6 +423,7 @@ Public Class COM2
                 'Inizio ciclo di lettura
                 '-------------------------------------------------------------------------
                 'Timeout sulla ricezione del primo byte
+                numByteDisponibili = 0
                 initTimeout(mReadTotalTimeoutConstant)
                 Do While timeoutIsOver() = False
                     If (mStopReadWatcher) Then Return
