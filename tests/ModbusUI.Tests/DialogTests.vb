@@ -88,6 +88,19 @@ Public Class DialogTests
     End Sub
 
     <Fact>
+    Public Sub DeletingAnAreaRemovesItWithItsUnmappedVariable()
+        mArea.Variables.Add(New Variable With {.Name = "V1", .Address = 2, .DataType = ModbusSlaveDataType.TYPE_INT})
+        Dim tv = mWindow.GetTreeView()
+        tv.SelectedNode = Nodo.Nodes(0)
+        mWindow.ActiveControl = tv
+        Application.DoEvents()
+        DirectCast(Ctl(Of MenuStrip)(mWindow, "mnuStrip").Items("msEdit"), ToolStripMenuItem).DropDownItems("msEditElimina").PerformClick()
+        Application.DoEvents()
+        Assert.Empty(mSlave.MemoryAreas)
+        Assert.Empty(mArea.Variables)
+    End Sub
+
+    <Fact>
     Public Sub TheBitDialogWritesBit15OfARegister()
         Dim frm As New frmRegisterEditBool(3, mArea)
         Conferma(frm, Sub()
