@@ -206,6 +206,27 @@ Public Class TrendTests
     End Sub
 
     <Fact>
+    Public Sub NotesOfTheOldFileGoWhenTheNewFileIsMissing()
+        Using frm As New Form, note As New ctlNote
+            frm.Controls.Add(note)
+            frm.Show()
+            note.File = mFile
+            Using db As New SQLiteConnection("Data Source=" & mFile), cmd As New SQLiteCommand("INSERT INTO [Notes] ([TimeStamp], [Description], [Code]) VALUES (@p0, @p1, @p2)", db)
+                db.Open()
+                cmd.Parameters.AddWithValue("@p0", T0)
+                cmd.Parameters.AddWithValue("@p1", "Valve replaced")
+                cmd.Parameters.AddWithValue("@p2", "V12")
+                cmd.ExecuteNonQuery()
+            End Using
+            note.File = mFile
+            Assert.Equal(2, note.grd.Rows.Count)
+            note.File = Path.ChangeExtension(mFile, ".old.sqlite")
+            Assert.Equal(1, note.grd.Rows.Count)
+            Assert.False(note.btnAdd.Enabled)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ReportPrintsChartTableAndAlarmsOnThePdfPrinter()
         Assert.NotEmpty(Drawing.Printing.PrinterSettings.InstalledPrinters)
         Dim cartella = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
