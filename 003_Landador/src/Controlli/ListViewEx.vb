@@ -70,7 +70,7 @@ Public Class ListViewEx
             If Me.HeaderStyle = ColumnHeaderStyle.Clickable Then
                 e.Graphics.FillRectangle(SystemBrushes.Highlight, e.Bounds)
             Else
-                Dim ilb As New System.Drawing.Drawing2D.LinearGradientBrush(e.Bounds, mHeaderBackColor, mHeaderBackColor2, System.Drawing.Drawing2D.LinearGradientMode.Vertical)
+                Dim ilb As New System.Drawing.Drawing2D.LinearGradientBrush(e.Bounds, Me.HeaderBackColor, Me.HeaderBackColor2, System.Drawing.Drawing2D.LinearGradientMode.Vertical)
                 e.Graphics.FillRectangle(ilb, e.Bounds)
                 ilb.Dispose()
             End If
