@@ -84,4 +84,48 @@ Public Class ControlsTests
             Assert.True(finished)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub WizardKeepsItsPageWhenAnEarlierOneIsRemoved()
+        Dim w As New Wizard With {.Dock = DockStyle.Fill}
+        Dim pages = {New WizardPage With {.HeaderCaption = "Porta"},
+                     New WizardPage With {.HeaderCaption = "Dispositivi"},
+                     New WizardPage With {.HeaderCaption = "Fine"}}
+        Using f As New Form With {.ClientSize = New System.Drawing.Size(500, 360)}
+            f.Controls.Add(w)
+            For Each p In pages
+                w.Pages.Add(p)
+            Next
+            f.Show()
+            Click(w, "btnNext")
+            Click(w, "btnNext")
+            w.Pages.Remove(pages(0))
+            Assert.Same(pages(2), w.CurrentPage)
+            Click(w, "btnPrevious")
+            Assert.Same(pages(1), w.CurrentPage)
+        End Using
+    End Sub
+
+    ''' <summary>A page class of the host's own.</summary>
+    Private Class PortPage
+        Inherits WizardPage
+    End Class
+
+    <Fact>
+    Public Sub WizardStepsBackWhenItsShownLastPageIsRemoved()
+        Dim w As New Wizard With {.Dock = DockStyle.Fill}
+        Dim pages = {New PortPage With {.HeaderCaption = "Porta"},
+                     New PortPage With {.HeaderCaption = "Dispositivi"}}
+        Using f As New Form With {.ClientSize = New System.Drawing.Size(500, 360)}
+            f.Controls.Add(w)
+            For Each p In pages
+                w.Pages.Add(p)
+            Next
+            f.Show()
+            Click(w, "btnNext")
+            w.Pages.Remove(pages(1))
+            Assert.Same(pages(0), w.CurrentPage)
+            Assert.Equal("Porta", w.Controls.Find("lblHeaderCaption", True)(0).Text)
+        End Using
+    End Sub
 End Class
