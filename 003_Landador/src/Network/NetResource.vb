@@ -162,47 +162,48 @@ Public Class NetResource
         Catch eEndEnum As Exception
             MsgBox(eEndEnum)
         End Try
-        ' One WNetEnumResource call into 16 KB, so only the entries that fit in this first batch
-        ' are listed.
+        ' WNetEnumResource fills 16 KB per call and is called until no more entries come back.
         BufferSize = 16384
         Buffer = Marshal.AllocHGlobal(BufferSize)
-        ' -1 asks WNetEnumResource for as many entries as fit in the buffer.
-        Count = -1
-        BufferSize = 16384
-        WNetEnumCode = WNetEnumResource(hEnum, Count, Buffer, BufferSize)
-        If WNetEnumCode = 0 Then
-            If (Count >= 1) Then
-                Offset = Buffer.ToInt64()
-                For I = 0 To Count - 1
-                    ' The string fields point into Buffer, so they must be marshaled into managed
-                    ' strings before FreeHGlobal.
-                    Resource = DirectCast(Marshal.PtrToStructure(New IntPtr(Offset), GetType(NETRESOURCE_STRUCT)), NETRESOURCE_STRUCT)
-                    nr = New NetResource
-                    nr.mStructNetResource = Resource
-                    nr.mIsRootResource = False
-                    If listenPrinters Then
-                        ' During a printer enumeration, an entry shown as a share is a printer
-                        ' share.
-                        If Resource.dwDisplayType = RESOURCE_DISPLAYTYPE.SHARE Then
-                            nr.mIsPrinter = True
+        Do
+            ' -1 asks WNetEnumResource for as many entries as fit in the buffer.
+            Count = -1
+            BufferSize = 16384
+            WNetEnumCode = WNetEnumResource(hEnum, Count, Buffer, BufferSize)
+            If WNetEnumCode = 0 Then
+                If (Count >= 1) Then
+                    Offset = Buffer.ToInt64()
+                    For I = 0 To Count - 1
+                        ' The string fields point into Buffer, so they must be marshaled into managed
+                        ' strings before FreeHGlobal.
+                        Resource = DirectCast(Marshal.PtrToStructure(New IntPtr(Offset), GetType(NETRESOURCE_STRUCT)), NETRESOURCE_STRUCT)
+                        nr = New NetResource
+                        nr.mStructNetResource = Resource
+                        nr.mIsRootResource = False
+                        If listenPrinters Then
+                            ' During a printer enumeration, an entry shown as a share is a printer
+                            ' share.
+                            If Resource.dwDisplayType = RESOURCE_DISPLAYTYPE.SHARE Then
+                                nr.mIsPrinter = True
+                            End If
                         End If
-                    End If
+                        If listenPrinters Then
+                            mPrinters.Add(nr)
+                        Else
+                            mChildren.Add(nr)
+                        End If
+                        ' Step size is 4 integers plus 4 pointers: 32 bytes in a 32-bit process and 48
+                        ' in a 64-bit one.
+                        Offset += Marshal.SizeOf(Resource)
+                    Next
                     If listenPrinters Then
-                        mPrinters.Add(nr)
+                        mListeningPrinters = True
                     Else
-                        mChildren.Add(nr)
+                        mListeningChildren = True
                     End If
-                    ' Step size is 4 integers plus 4 pointers: 32 bytes in a 32-bit process and 48
-                    ' in a 64-bit one.
-                    Offset += Marshal.SizeOf(Resource)
-                Next
-                If listenPrinters Then
-                    mListeningPrinters = True
-                Else
-                    mListeningChildren = True
                 End If
             End If
-        End If
+        Loop While WNetEnumCode = 0 AndAlso Count >= 1
         Marshal.FreeHGlobal(Buffer)
         WNetEnumCode = WNetCloseEnum(hEnum)
     End Sub
