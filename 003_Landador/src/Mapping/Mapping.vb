@@ -42,6 +42,7 @@ Public Class Mapping
 			Return Me.mMap1
 		End Get
 		Set(value As Map)
+			If Me.mMap1 IsNot Nothing Then Me.mMap1.MappedVar = Nothing
 			Me.mMap1 = value
 			' Relinks after every assignment, so the two maps point at each other only while both
 			' are set.
