@@ -308,6 +308,12 @@ Namespace DriverIO
         Public Overrides Sub Connect(ByVal nomeHost As String, ByVal port As Integer, ByVal portCOM As Integer, ByVal baudRate As Integer, ByVal dataBits As Integer, ByVal stopBits As StopBitEnum, ByVal parity As ParityEnum)
             ' A second Connect while connected is ignored.
             If mConnesso Then Exit Sub
+            ' The previous receive thread must have ended, and any leftover signal be cleared,
+            ' before a new thread starts.
+            If mRxThread IsNot Nothing AndAlso mRxThread IsNot Thread.CurrentThread Then
+                mRxThread.Join()
+            End If
+            mRxSignal.Reset()
             ' A previous Disconnect left this True; the new thread would stop at its first signal.
             mStopRequested = False
 
@@ -472,6 +478,7 @@ Namespace DriverIO
 
                 Try
                     'aspetta che esista almeno un carattere in arrivo
+                    len = 0
                     SetTimeoutMS(mReadTotalTimeoutConstant)
                     While Not SaTimeOut()
                         ' Leaving the Sub ends the thread without raising any event.
