@@ -129,7 +129,7 @@ Partial Public Class ModbusSlave
 
     If mTarget Is Nothing Then
       RaiseEvent VariablesChanged(Me, e)
-    Else
+    ElseIf VariablesChangedEvent IsNot Nothing Then
       mTarget.BeginInvoke(VariablesChangedEvent, New Object() {Me, e})
     End If
 

@@ -35,7 +35,7 @@ Namespace Modbus
             Dim e = New VariablesChangedEventArgs(vars)
             If modbusSlave.Target Is Nothing Then
                 RaiseEvent VariablesChanged(modbusSlave, e)
-            Else
+            ElseIf VariablesChangedEvent IsNot Nothing Then
                 modbusSlave.Target.BeginInvoke(VariablesChangedEvent, New Object() {modbusSlave, e})
             End If
         End Sub
