@@ -297,6 +297,7 @@ Partial Friend Class frmMain
             frm = New frmDispositivi(mLandadorApplication, nc, nd1)
         End If
         frm.ShowDialog(Me)
+        frm.Dispose()
     End Sub
 
     Private Sub TV_AfterSelect(sender As Object, e As TreeViewEventArgs) Handles TV.AfterSelect
@@ -571,6 +572,7 @@ Partial Friend Class frmMain
         Dim d As Dispositivo = DirectCast(grdDisp.Rows(row).DataSource, Dispositivo)
         Dim frm As New frmDispositivi(mLandadorApplication, GetNodoConnessione(d.Connessione), GetNodoDispositivo(d))
         frm.ShowDialog(Me)
+        frm.Dispose()
         Call bsDispositivo.ResetBindings(False)
     End Sub
 
