@@ -46,8 +46,8 @@ Public Class UDP
     ''' Receive only arms the flag and the timer; the data comes from the loop started in Connect.
     ''' </summary>
     Public Overrides Sub Receive()
-        mRicezione = True
         mTmrTimeout.Start()
+        mRicezione = True
     End Sub
 
     Private Sub UDPReadCallback(ByVal state As Object)
@@ -105,7 +105,7 @@ Public Class UDP
             Exit Sub
         End Try
         ' Port 0 lets the system pick a free local port, and the device must reply to that port.
-        Me._udpclient = New System.Net.Sockets.UdpClient(DirectCast(0, Integer))
+        Me._udpclient = New System.Net.Sockets.UdpClient(0, Me._HostEndPoint.AddressFamily)
         mTmrTimeout.AutoReset = False
         mRicezione = False
         ' mConnesso is set before the loop is queued, so the loop's error handling sees the
