@@ -324,6 +324,16 @@ Namespace DriverIO
 			Return Now.Ticks >= mTimeoutTicks + mTimeStart
 		End Function
 
+		Private Function endResponse() As Boolean
+			SyncLock mLock
+				If mState = ConnectionStates.WaitingResponse Then
+					mState = ConnectionStates.Connected
+					Return True
+				End If
+				Return False
+			End SyncLock
+		End Function
+
 		''' <summary>
 		''' Appends num bytes from the port to the current reply. Callers pass BytesToRead, so the
 		''' bytes are already buffered.
@@ -367,7 +377,7 @@ Namespace DriverIO
 					If readed = 0 Then
 						' c'è stata un'interruzione perchè ho forzato lo stop
 						' ad esempio per timeout -> ritorno
-						mState = ConnectionStates.Connected
+						endResponse()
 						MyBase.OnTimeout()
 						Continue While
 					End If
@@ -490,13 +500,13 @@ Namespace DriverIO
 					End If
 				Catch ex As IOTimeoutException
 					' timeout scattato in readByte
-					mState = ConnectionStates.Connected
+					endResponse()
 					MyBase.OnTimeout()
 				Catch ex As Exception
 					' se sto stoppando il thread, non faccio niente
 					If mStopReadWatcher Then Continue While
 
-					mState = ConnectionStates.Connected
+					endResponse()
 					If ex.InnerException Is Nothing Then
 						MyBase.OnError(ex.Message)
 					Else
