@@ -81,8 +81,8 @@ Public Class ChannelUDP : Inherits ChannelPh
 
   'Fa partire il thread che verificherà l'arrivo del messaggio
   Public Overrides Sub Receive()
-    mState = ConnectionStates.WaitingResponse
     mTmrTimeout.Start()
+    mState = ConnectionStates.WaitingResponse
   End Sub
 
   Private Sub endRicevi(ByVal o As Object)
