@@ -168,7 +168,12 @@ Public Class ChannelUDP
 
 
       ' Port 0, as passed by Connect(), lets the system pick a free local port.
-      mSocketUDP = New UdpClient(localPort, mEndPoint.AddressFamily)
+      Try
+        mSocketUDP = New UdpClient(localPort, mEndPoint.AddressFamily)
+      Catch SckEx As SocketException
+        OnError(SckEx.Message & " - Error Code: " & SckEx.ErrorCode)
+        Exit Sub
+      End Try
       mTmrTimeout.AutoReset = False
       mState = ConnectionStates.Connected
 
