@@ -120,6 +120,8 @@ Public Class ChannelTCP : Inherits ChannelPh
     If mState <> ConnectionStates.Disconnected Then Exit Sub
 
     Try
+      If mThreadReadWatcher IsNot Nothing AndAlso mThreadReadWatcher IsNot System.Threading.Thread.CurrentThread Then mThreadReadWatcher.Join()
+      mEventReadWatcher.Reset()
       mStopReadWatcher = False
       'Lock dei messaggi
       SyncLock mLock
