@@ -285,10 +285,12 @@ Namespace DriverIO
 					If mSocketTCP.Client Is Nothing Then Return
 					mSocketTCP.EndConnect(ar)
 				Catch ex As SocketException
+					mSocketTCP.Close()
 					mState = ConnectionStates.Disconnected
 					MyBase.OnError(TestiDLL.ErrorCode & ": " & CStr(ex.ErrorCode) & " - " & ex.Message)
 					Return
 				Catch ex As Exception
+					mSocketTCP.Close()
 					mState = ConnectionStates.Disconnected
 					MyBase.OnError(ex.ToString())
 					Return
