@@ -208,6 +208,7 @@ Namespace DriverIO
             If mState <> ConnectionStates.Disconnected Then Exit Sub
 
             Try
+                If mThreadReadWatcher IsNot Nothing AndAlso mThreadReadWatcher IsNot Thread.CurrentThread Then mThreadReadWatcher.Join()
                 mStopReadWatcher = False
                 mEventReadWatcher.Reset()
                 ' While the state is Connecting, a repeated Connect returns at once.
