@@ -97,6 +97,8 @@ Namespace DriverIO
             If mState <> ConnectionStates.Disconnected Then Exit Sub
 
             Try
+                If mThreadReadWatcher IsNot Nothing AndAlso mThreadReadWatcher IsNot Thread.CurrentThread Then mThreadReadWatcher.Join()
+                mEventReadWatcher.Reset()
                 mStopReadWatcher = False
 
                 ' Held so that Disconnect cannot close the client between its creation and
@@ -134,9 +136,11 @@ Namespace DriverIO
                 Try
                     mSocketTCP.EndConnect(ar)
                 Catch ex As SocketException
+                    mSocketTCP.Close()
                     OnError(TestiDLL.ErrorCode + ": " + CStr(ex.ErrorCode) + " - " + ex.Message)
                     Exit Sub
                 Catch ex As Exception
+                    mSocketTCP.Close()
                     OnError(ex.Message)
                     Exit Sub
                 End Try
@@ -196,7 +200,9 @@ Namespace DriverIO
 
         Private Sub mTmrTimeout_Elapsed(sender As Object, e As ElapsedEventArgs) Handles mTmrTimeout.Elapsed
             mTmrTimeout.Stop()
-            mState = ConnectionStates.Connected
+            ' Only a connect still pending is closed; a connect that has completed is kept.
+            If mState <> ConnectionStates.Disconnected Then Exit Sub
+            Disconnect()
             OnTimeout()
         End Sub
 
@@ -280,9 +286,10 @@ Namespace DriverIO
             If mSocketTCP IsNot Nothing Then
                 Try
                     mErrorMsg = String.Empty
-                    ' SelectError reports only socket error states, so unread bytes do not change
-                    ' the result.
-                    Return Not mSocketTCP.Client.Poll(10, SelectMode.SelectError)
+                    ' An error state, or a readable socket with no bytes available, means the peer
+                    ' has gone; unread bytes do not change the result.
+                    Return Not (mSocketTCP.Client.Poll(10, SelectMode.SelectError) OrElse
+                                (mSocketTCP.Client.Poll(10, SelectMode.SelectRead) AndAlso mSocketTCP.Client.Available = 0))
                 Catch ex As Exception
                     mErrorMsg = ex.Message
                     Return False
