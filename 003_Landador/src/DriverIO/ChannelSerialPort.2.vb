@@ -330,6 +330,7 @@ Namespace DriverIO
                     Try
                         Me.mSerialPort.Open()
                     Catch exOpen As Exception
+                        Me.Disconnect()
                         MyBase.OnError(exOpen.Message.ToString)
                         Return
                     End Try
