@@ -45,6 +45,50 @@ Public Class DriverIOTests
     End Sub
 
     <Fact>
+    Public Sub TcpRaisesNoTimeoutAfterConnecting()
+        Dim listener As New TcpListener(IPAddress.Loopback, 0)
+        listener.Start()
+        Dim port As Integer = CType(listener.LocalEndpoint, IPEndPoint).Port
+        Dim tcp As New TCP(Nothing)
+        tcp.SetTimeout(300)
+        Dim connected As New ManualResetEventSlim
+        Dim timedOut As New ManualResetEventSlim
+        AddHandler tcp.Connected, Sub(s, e) connected.Set()
+        AddHandler tcp.TimeOut, Sub(s, e) timedOut.Set()
+        tcp.Connect("127.0.0.1", port, 0, 0, 0, StopBitEnum.One, ParityEnum.None)
+        Using peer = listener.AcceptTcpClient()
+            Assert.True(connected.Wait(5000))
+            Assert.False(timedOut.Wait(1000), "timeout raised with no request pending")
+        End Using
+        tcp.Disconnect()
+        listener.Stop()
+    End Sub
+
+    <Fact>
+    Public Sub TcpSendsWhileUnreadBytesWait()
+        Dim listener As New TcpListener(IPAddress.Loopback, 0)
+        listener.Start()
+        Dim port As Integer = CType(listener.LocalEndpoint, IPEndPoint).Port
+        Dim tcp As New TCP(Nothing)
+        tcp.SetTimeout(3000)
+        Dim connected As New ManualResetEventSlim
+        AddHandler tcp.Connected, Sub(s, e) connected.Set()
+        tcp.Connect("127.0.0.1", port, 0, 0, 0, StopBitEnum.One, ParityEnum.None)
+        Using peer = listener.AcceptTcpClient()
+            Assert.True(connected.Wait(5000))
+            Dim stream = peer.GetStream
+            stream.Write(New Byte() {7}, 0, 1)
+            Thread.Sleep(200)
+            Assert.True(tcp.Send(New Byte() {1, 2, 3}))
+            Dim buf(2) As Byte
+            stream.Read(buf, 0, 3)
+            Assert.Equal(New Byte() {1, 2, 3}, buf)
+        End Using
+        tcp.Disconnect()
+        listener.Stop()
+    End Sub
+
+    <Fact>
     Public Sub UdpSendsAndReceives()
         Using peer As New UdpClient(New IPEndPoint(IPAddress.Loopback, 0))
             Dim port As Integer = CType(peer.Client.LocalEndPoint, IPEndPoint).Port
