@@ -60,7 +60,6 @@ Public Class BackgroundTests
         Assert.Equal("completed", op.Outcome)
         Assert.Equal({25, 50, 75, 100}, percents)
         Assert.Equal({"started", "step 1", "step 2", "step 3", "step 4"}, events)
-        ' Until the new run's thread clears them, IsDone and the waits still see the last outcome.
         op.Run()
         Assert.True(op.Ended.Wait(5000))
         Assert.Equal(2, op.Runs)
@@ -72,7 +71,6 @@ Public Class BackgroundTests
         Dim op As New Counter
         Dim started As New ManualResetEventSlim
         AddHandler op.Started, Sub(s, e) started.Set()
-        ' A cancel is kept once the run's thread has started.
         op.Run()
         Assert.True(started.Wait(5000))
         Assert.True(op.CancelAndWait())
@@ -85,5 +83,33 @@ Public Class BackgroundTests
         Assert.True(op.Ended.Wait(5000))
         Assert.Equal("failed", op.Outcome)
         Assert.Same(op.FailWith, op.Failure)
+    End Sub
+
+    <Fact>
+    Public Sub CancelRightAfterStartIsKept()
+        Dim op As New Counter
+        ' Each cancel comes before the run's thread has begun its work.
+        For i = 1 To 5
+            op.Run()
+            Assert.True(op.CancelAndWait())
+            Assert.True(op.Ended.Wait(5000))
+            Assert.Equal("cancelled", op.Outcome)
+        Next
+        Assert.Equal(0, op.Runs)
+    End Sub
+
+    <Fact>
+    Public Sub StatusWindowClosedBeforeItOpensStillCloses()
+        Dim status As New Stato
+        ' The work ends and closes the window before Show has created it.
+        Dim work As New Thread(Sub() status.Close())
+        work.Start()
+        work.Join()
+        Dim shown As New Thread(Sub() status.Show("Attendere")) With {.IsBackground = True}
+        shown.Start()
+        Dim closed As Boolean = shown.Join(5000)
+        ' A window left open is closed here, so that a failure does not hold up the other tests.
+        If Not closed Then status.Close()
+        Assert.True(closed)
     End Sub
 End Class

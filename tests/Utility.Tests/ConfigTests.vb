@@ -34,6 +34,22 @@ Public Class ConfigTests
     End Sub
 
     <Fact>
+    Public Sub IniKeysOutsideAnySectionSurviveSaveAndLoad()
+        Dim file As String = Path.Combine(mDir, "b.ini")
+        Dim ini As New INI
+        ini.Sezione = "General"
+        ini.ScriviChiave("Versione", "2")
+        ini.Sezione = String.Empty
+        ini.ScriviChiave("Nome", "Impianto")
+        ini.SaveFile(file)
+
+        Dim read As New INI
+        read.LoadFile(file)
+        Assert.Equal("Impianto", read.LeggiChiave("Nome", ""))
+        Assert.Equal({"Versione"}, read.NomiChiavi("General"))
+    End Sub
+
+    <Fact>
     Public Sub UserSettingsRoundTrip()
         Dim file As String = Path.Combine(mDir, "s.xml")
         Dim s As New SampleSettings With {.Name = "fan", .Count = 3}
