@@ -22,6 +22,10 @@ Public Class Stato
       Return mFrmStatus.lblStatus.Text
     End Get
     Set(ByVal Value As String)
+      If mFrmStatus.InvokeRequired Then
+        mFrmStatus.Invoke(New Action(Of String)(Sub(v As String) Me.Text = v), Value)
+        Return
+      End If
       If mFrmStatus.lblStatus.Text <> Value Then
         mFrmStatus.lblStatus.Text = Value
       End If
@@ -62,6 +66,10 @@ Public Class Stato
       Return mFrmStatus.ProgressBar.Value
     End Get
     Set(ByVal Value As Single)
+      If mFrmStatus.InvokeRequired Then
+        mFrmStatus.Invoke(New Action(Of Single)(Sub(v As Single) Me.Percent = v), Value)
+        Return
+      End If
       ' Clamped to Min..Max. With the designer range 0..100, 150 becomes 100 and -5 becomes 0.
       If value <> mFrmStatus.ProgressBar.Value Then
         If value < mFrmStatus.ProgressBar.Min Then
@@ -81,6 +89,10 @@ Public Class Stato
 
   Public Sub Show(ByVal strMsg As String, ByVal options As WindowOptions)
     Try
+      If mOptions = options AndAlso options = WindowOptions.ActivityBar Then
+        mFrmStatus.ActBar.Stop()
+        mFrmStatus.ActBar.Start()
+      End If
       Me.Options = options
       mFrmStatus.lblStatus.Text = strMsg
       ' Returns only when HideForm sets DialogResult, so the work must run on another thread.
