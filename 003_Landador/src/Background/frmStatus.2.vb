@@ -19,11 +19,25 @@ Friend Class frmStatus
     Private Sub btnAnnulla_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnAnnulla.Click
         RaiseEvent Cancella()
     End Sub
+
+    Private Sub frmStatus_ShownHidePending(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Shown
+        If mHidePending Then
+            mHidePending = False
+            HideForm()
+        End If
+    End Sub
 #End Region
 
 #Region "HIDE FROM RICHIAMABILE DA AZIONI IN METODI MULTI-THREADO"
     Private Delegate Sub HideFormDelegate()
+    ' Set when HideForm is called before the window handle exists; honoured once the form is shown.
+    Private mHidePending As Boolean
     Sub HideForm()
+        ' Without a handle InvokeRequired is False on any thread: defer until the form is shown.
+        If Not Me.IsHandleCreated Then
+            mHidePending = True
+            If Not Me.IsHandleCreated Then Return
+        End If
         ' From another thread, BeginInvoke posts the call and returns without waiting.
         If Me.InvokeRequired Then
             Dim d As New HideFormDelegate(AddressOf HideForm)
