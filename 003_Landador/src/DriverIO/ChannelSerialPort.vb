@@ -47,6 +47,8 @@ Namespace DriverIO
 			If mDisposed Then Return
 
 			If disposing Then
+				Disconnect()
+				If mThreadReadWatcher IsNot Nothing AndAlso mThreadReadWatcher IsNot Thread.CurrentThread Then mThreadReadWatcher.Join()
 				If mEventReadWatcher IsNot Nothing Then mEventReadWatcher.Dispose()
 				If mSerialPort IsNot Nothing Then mSerialPort.Dispose()
 				If mTmrTimeout IsNot Nothing Then mTmrTimeout.Stop()
@@ -146,6 +148,12 @@ Namespace DriverIO
 				End If
 
 				Return False
+			Catch ex As TimeoutException
+				MyBase.OnError(ex.Message)
+				Return False
+			Catch ex As InvalidOperationException
+				MyBase.OnError(ex.Message)
+				Return False
 			End Try
 
 			Return True
@@ -170,7 +178,9 @@ Namespace DriverIO
 			If mState <> ConnectionStates.Disconnected Then Return
 
 			Try
+				If mThreadReadWatcher IsNot Nothing AndAlso mThreadReadWatcher IsNot Thread.CurrentThread Then mThreadReadWatcher.Join()
 				mStopReadWatcher = False
+				mEventReadWatcher.Reset()
 
 				SyncLock mLock
 					mSerialPort = New SerialPort
@@ -288,6 +298,7 @@ Namespace DriverIO
 					Try
 						mSerialPort.Open()
 					Catch ex As Exception
+						Disconnect()
 						MyBase.OnError(ex.Message.ToString())
 						Return
 					End Try
@@ -311,6 +322,16 @@ Namespace DriverIO
 
 		Private Function timeoutIsOver() As Boolean
 			Return Now.Ticks >= mTimeoutTicks + mTimeStart
+		End Function
+
+		Private Function endResponse() As Boolean
+			SyncLock mLock
+				If mState = ConnectionStates.WaitingResponse Then
+					mState = ConnectionStates.Connected
+					Return True
+				End If
+				Return False
+			End SyncLock
 		End Function
 
 		''' <summary>
@@ -356,7 +377,7 @@ Namespace DriverIO
 					If readed = 0 Then
 						' c'è stata un'interruzione perchè ho forzato lo stop
 						' ad esempio per timeout -> ritorno
-						mState = ConnectionStates.Connected
+						endResponse()
 						MyBase.OnTimeout()
 						Continue While
 					End If
@@ -479,13 +500,13 @@ Namespace DriverIO
 					End If
 				Catch ex As IOTimeoutException
 					' timeout scattato in readByte
-					mState = ConnectionStates.Connected
+					endResponse()
 					MyBase.OnTimeout()
 				Catch ex As Exception
 					' se sto stoppando il thread, non faccio niente
 					If mStopReadWatcher Then Continue While
 
-					mState = ConnectionStates.Connected
+					endResponse()
 					If ex.InnerException Is Nothing Then
 						MyBase.OnError(ex.Message)
 					Else

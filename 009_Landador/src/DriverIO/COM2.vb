@@ -280,6 +280,8 @@ Public Class COM2
         ' and no watcher is started.
         If (mConnesso = False) Then
 
+            If (mThreadReadWatcher IsNot Nothing AndAlso mThreadReadWatcher IsNot Threading.Thread.CurrentThread) Then mThreadReadWatcher.Join()
+            mEventReadWatcher.Reset()
             mStopReadWatcher = False
             With mRS
                 .Port = portCOM
@@ -421,6 +423,7 @@ Public Class COM2
                 'Inizio ciclo di lettura
                 '-------------------------------------------------------------------------
                 'Timeout sulla ricezione del primo byte
+                numByteDisponibili = 0
                 initTimeout(mReadTotalTimeoutConstant)
                 Do While timeoutIsOver() = False
                     If (mStopReadWatcher) Then Return
