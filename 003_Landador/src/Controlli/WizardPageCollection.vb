@@ -15,16 +15,8 @@ Public Class WizardPageCollection
             ' Replacing a page raises Changed with the collection, not the page, as sender.
             Dim oldPage As WizardPage = CType(List.Item(index), WizardPage)
             List(index) = value
-            RemoveHandler oldPage.ItemChanged, AddressOf OnChanged
-            RemoveHandler oldPage.IsFinishButtonChange, AddressOf OnIsFinishButtonChange
-            RemoveHandler oldPage.NextButtonStateChange, AddressOf OnNextButtonStateChange
-            RemoveHandler oldPage.CancelButtonStateChange, AddressOf OnCancelButtonStateChange
-            RemoveHandler oldPage.PreviousButtonStateChange, AddressOf OnPreviousButtonStateChange
-            AddHandler value.ItemChanged, AddressOf OnChanged
-            AddHandler value.IsFinishButtonChange, AddressOf OnIsFinishButtonChange
-            AddHandler value.NextButtonStateChange, AddressOf OnNextButtonStateChange
-            AddHandler value.CancelButtonStateChange, AddressOf OnCancelButtonStateChange
-            AddHandler value.PreviousButtonStateChange, AddressOf OnPreviousButtonStateChange
+            detachPage(oldPage)
+            attachPage(value)
             OnChanged(Me, New EventArgs)
         End Set
     End Property
@@ -48,13 +40,7 @@ Public Class WizardPageCollection
         Try
 
             Add = List.Add(value)
-            ' The page's own events are forwarded through this collection's events, so the wizard
-            ' subscribes once rather than to each page.
-            AddHandler value.ItemChanged, AddressOf OnChanged
-            AddHandler value.IsFinishButtonChange, AddressOf OnIsFinishButtonChange
-            AddHandler value.NextButtonStateChange, AddressOf OnNextButtonStateChange
-            AddHandler value.CancelButtonStateChange, AddressOf OnCancelButtonStateChange
-            AddHandler value.PreviousButtonStateChange, AddressOf OnPreviousButtonStateChange
+            attachPage(value)
             OnChanged(Me, New EventArgs)
         Catch ex As Exception
             Throw
@@ -114,13 +100,29 @@ Public Class WizardPageCollection
         RaiseEvent IsFinishButtonChange(sender, bEnabled)
     End Sub
 
+    ''' <summary>
+    ''' The page's own events are forwarded through this collection's events, so the wizard
+    ''' subscribes once rather than to each page.
+    ''' </summary>
+    Private Sub attachPage(ByVal page As WizardPage)
+        AddHandler page.ItemChanged, AddressOf OnChanged
+        AddHandler page.IsFinishButtonChange, AddressOf OnIsFinishButtonChange
+        AddHandler page.NextButtonStateChange, AddressOf OnNextButtonStateChange
+        AddHandler page.CancelButtonStateChange, AddressOf OnCancelButtonStateChange
+        AddHandler page.PreviousButtonStateChange, AddressOf OnPreviousButtonStateChange
+    End Sub
+
+    Private Sub detachPage(ByVal page As WizardPage)
+        RemoveHandler page.ItemChanged, AddressOf OnChanged
+        RemoveHandler page.IsFinishButtonChange, AddressOf OnIsFinishButtonChange
+        RemoveHandler page.NextButtonStateChange, AddressOf OnNextButtonStateChange
+        RemoveHandler page.CancelButtonStateChange, AddressOf OnCancelButtonStateChange
+        RemoveHandler page.PreviousButtonStateChange, AddressOf OnPreviousButtonStateChange
+    End Sub
+
     Public Sub Insert(ByVal index As Integer, ByVal value As WizardPage)
         List.Insert(index, value)
-        AddHandler value.ItemChanged, AddressOf OnChanged
-        AddHandler value.IsFinishButtonChange, AddressOf OnIsFinishButtonChange
-        AddHandler value.NextButtonStateChange, AddressOf OnNextButtonStateChange
-        AddHandler value.CancelButtonStateChange, AddressOf OnCancelButtonStateChange
-        AddHandler value.PreviousButtonStateChange, AddressOf OnPreviousButtonStateChange
+        attachPage(value)
         OnChanged(Me, New EventArgs)
     End Sub
 
@@ -131,11 +133,7 @@ Public Class WizardPageCollection
 
             ' The page's events are detached first, so a removed page can no longer change the
             ' wizard's buttons.
-            RemoveHandler value.ItemChanged, AddressOf OnChanged
-            RemoveHandler value.IsFinishButtonChange, AddressOf OnIsFinishButtonChange
-            RemoveHandler value.NextButtonStateChange, AddressOf OnNextButtonStateChange
-            RemoveHandler value.CancelButtonStateChange, AddressOf OnCancelButtonStateChange
-            RemoveHandler value.PreviousButtonStateChange, AddressOf OnPreviousButtonStateChange
+            detachPage(value)
             ' Removal events are raised before List.Remove, so their handlers still find the page
             ' in the list at its old index.
             OnItemRemoved(value, New EventArgs)
