@@ -59,9 +59,6 @@ Friend Class Updater
                 Using streamResponse As Stream = response.GetResponseStream
                     Using reader As StreamReader = New StreamReader(streamResponse)
                         responseString = reader.ReadToEnd
-                        reader.Close()
-                        streamResponse.Close()
-                        response.Close()
                     End Using
                 End Using
             End Using
