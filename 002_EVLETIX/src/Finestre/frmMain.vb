@@ -295,22 +295,20 @@ Public Class frmMain
         Static aggiornamento As Boolean
         If aggiornamento Then Exit Sub
         Try
-            If Not aggiornamento Then
-                aggiornamento = True
-                Dim i As Integer
-                Dim tc As TrendControl
-                For i = 0 To Me.numeroTrendControl - 1
-                    tc = Me.TabControl.TabPages(i).Controls(0)
-                    tc.AggiornaDati(False)
-                    'dopo aggiornaDati aspettiamo 0.4 sec
-                    For j As Integer = 1 To 40
-                        System.Threading.Thread.Sleep(10)
-                        Application.DoEvents()
-                    Next
+            aggiornamento = True
+            Dim i As Integer
+            Dim tc As TrendControl
+            For i = 0 To Me.numeroTrendControl - 1
+                tc = Me.TabControl.TabPages(i).Controls(0)
+                tc.AggiornaDati(False)
+                'dopo aggiornaDati aspettiamo 0.4 sec
+                For j As Integer = 1 To 40
+                    System.Threading.Thread.Sleep(10)
+                    Application.DoEvents()
                 Next
-                Logger.WriteInfo("Data updated.")
-                aggiornamento = False
-            End If
+            Next
+            Logger.WriteInfo("Data updated.")
+            aggiornamento = False
         Catch ex As Exception
             Throw ex
         Finally
