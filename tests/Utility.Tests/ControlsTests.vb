@@ -8,6 +8,15 @@ Public Class ControlsTests
         GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(parent.Controls.Find(name, True)(0), {EventArgs.Empty})
     End Sub
 
+    ''' <summary>Shows w on f, its pages added once it is on the form, as a designer does.</summary>
+    Private Shared Sub ShowWizard(ByVal f As Form, ByVal w As Wizard, ByVal pages As IEnumerable(Of WizardPage))
+        f.Controls.Add(w)
+        For Each p In pages
+            w.Pages.Add(p)
+        Next
+        f.Show()
+    End Sub
+
     <Fact>
     Public Sub KeyboardSendsItsKeys()
         Dim kb As New KeyboardControl With {.KeyboardCulture = New Globalization.CultureInfo("it-IT")}
@@ -56,12 +65,7 @@ Public Class ControlsTests
         AddHandler w.BeforeMoveNext, Sub(s, e) e.Cancel = veto
         AddHandler w.ClickFinish, Sub(s, e) finished = True
         Using f As New Form With {.ClientSize = New System.Drawing.Size(500, 360)}
-            ' Pages added to a wizard already on its form, as a designer does.
-            f.Controls.Add(w)
-            For Each p In pages
-                w.Pages.Add(p)
-            Next
-            f.Show()
+            ShowWizard(f, w, pages)
             Dim header = w.Controls.Find("lblHeaderCaption", True)(0)
             Dim nextButton = w.Controls.Find("btnNext", True)(0)
             Assert.Same(pages(0), w.CurrentPage)
@@ -92,11 +96,7 @@ Public Class ControlsTests
                      New WizardPage With {.HeaderCaption = "Dispositivi"},
                      New WizardPage With {.HeaderCaption = "Fine"}}
         Using f As New Form With {.ClientSize = New System.Drawing.Size(500, 360)}
-            f.Controls.Add(w)
-            For Each p In pages
-                w.Pages.Add(p)
-            Next
-            f.Show()
+            ShowWizard(f, w, pages)
             Click(w, "btnNext")
             Click(w, "btnNext")
             w.Pages.Remove(pages(0))
@@ -117,11 +117,7 @@ Public Class ControlsTests
         Dim pages = {New PortPage With {.HeaderCaption = "Porta"},
                      New PortPage With {.HeaderCaption = "Dispositivi"}}
         Using f As New Form With {.ClientSize = New System.Drawing.Size(500, 360)}
-            f.Controls.Add(w)
-            For Each p In pages
-                w.Pages.Add(p)
-            Next
-            f.Show()
+            ShowWizard(f, w, pages)
             Click(w, "btnNext")
             w.Pages.Remove(pages(1))
             Assert.Same(pages(0), w.CurrentPage)

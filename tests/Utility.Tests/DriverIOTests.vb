@@ -17,18 +17,23 @@ Public Class DriverIOTests
         Return got
     End Function
 
+    ''' <summary>Connects tcp to listener on a free local port; returns the accepted peer.</summary>
+    Private Shared Function ConnectTcp(ByVal tcp As TCP, ByVal listener As TcpListener) As TcpClient
+        listener.Start()
+        Dim connected As New ManualResetEventSlim
+        AddHandler tcp.Connected, Sub(s, e) connected.Set()
+        tcp.Connect("127.0.0.1", CType(listener.LocalEndpoint, IPEndPoint).Port, 0, 0, 0, StopBitEnum.One, ParityEnum.None)
+        Dim peer = listener.AcceptTcpClient()
+        Assert.True(connected.Wait(5000))
+        Return peer
+    End Function
+
     <Fact>
     Public Sub TcpSendsAndReceives()
         Dim listener As New TcpListener(IPAddress.Loopback, 0)
-        listener.Start()
-        Dim port As Integer = CType(listener.LocalEndpoint, IPEndPoint).Port
         Dim tcp As New TCP(Nothing)
         tcp.SetTimeout(3000)
-        Dim connected As New ManualResetEventSlim
-        AddHandler tcp.Connected, Sub(s, e) connected.Set()
-        tcp.Connect("127.0.0.1", port, 0, 0, 0, StopBitEnum.One, ParityEnum.None)
-        Using peer = listener.AcceptTcpClient()
-            Assert.True(connected.Wait(5000))
+        Using peer = ConnectTcp(tcp, listener)
             Dim stream = peer.GetStream
             Dim reply = Received(tcp, Sub()
                                           Assert.True(tcp.Send(New Byte() {1, 2, 3}))
@@ -47,17 +52,11 @@ Public Class DriverIOTests
     <Fact>
     Public Sub TcpRaisesNoTimeoutAfterConnecting()
         Dim listener As New TcpListener(IPAddress.Loopback, 0)
-        listener.Start()
-        Dim port As Integer = CType(listener.LocalEndpoint, IPEndPoint).Port
         Dim tcp As New TCP(Nothing)
         tcp.SetTimeout(300)
-        Dim connected As New ManualResetEventSlim
         Dim timedOut As New ManualResetEventSlim
-        AddHandler tcp.Connected, Sub(s, e) connected.Set()
         AddHandler tcp.TimeOut, Sub(s, e) timedOut.Set()
-        tcp.Connect("127.0.0.1", port, 0, 0, 0, StopBitEnum.One, ParityEnum.None)
-        Using peer = listener.AcceptTcpClient()
-            Assert.True(connected.Wait(5000))
+        Using peer = ConnectTcp(tcp, listener)
             Assert.False(timedOut.Wait(1000), "timeout raised with no request pending")
         End Using
         tcp.Disconnect()
@@ -67,15 +66,9 @@ Public Class DriverIOTests
     <Fact>
     Public Sub TcpSendsWhileUnreadBytesWait()
         Dim listener As New TcpListener(IPAddress.Loopback, 0)
-        listener.Start()
-        Dim port As Integer = CType(listener.LocalEndpoint, IPEndPoint).Port
         Dim tcp As New TCP(Nothing)
         tcp.SetTimeout(3000)
-        Dim connected As New ManualResetEventSlim
-        AddHandler tcp.Connected, Sub(s, e) connected.Set()
-        tcp.Connect("127.0.0.1", port, 0, 0, 0, StopBitEnum.One, ParityEnum.None)
-        Using peer = listener.AcceptTcpClient()
-            Assert.True(connected.Wait(5000))
+        Using peer = ConnectTcp(tcp, listener)
             Dim stream = peer.GetStream
             stream.Write(New Byte() {7}, 0, 1)
             Thread.Sleep(200)
