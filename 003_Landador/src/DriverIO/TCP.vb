@@ -91,13 +91,14 @@ Public Class TCP
         If mConnesso Then Exit Sub
         Try
             Me._tcpclient = New System.Net.Sockets.TcpClient
-            Me._tcpclient.BeginConnect(nomeHost, port, AddressOf TCPConnectCallback, Nothing)
             ' AutoReset False makes the timer fire once. The setting stays in place for all later
             ' Receive timeouts.
             mTmrTimeout.AutoReset = False
             mTmrTimeout.Start()                 ' 09/02/2016 - Set a timeout. Purtroppo non esite un timeout di default per il metodo connect di TCPClient. 
                                                 ' Nel caso non succeda nulla entro tot secondi, il timer è abilitato ed uscirà dopo tot secondi!
+            Me._tcpclient.BeginConnect(nomeHost, port, AddressOf TCPConnectCallback, Nothing)
         Catch sEx As System.Net.Sockets.SocketException
+            mTmrTimeout.Stop()
             OnError(ConnectErrorPrefix() & co.aij(752862684) & sEx.ErrorCode & co.aij(752844991) & sEx.Message)
         End Try
     End Sub
