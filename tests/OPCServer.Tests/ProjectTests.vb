@@ -197,4 +197,21 @@ Public Class ProjectTests
         Assert.Equal(2, mMain.grdDisp.Rows.Count)
         Assert.Equal(1 + 16, mMain.grdVariabili.Rows.Count)
     End Sub
+
+    <Fact>
+    Public Sub VariableRowPastTheShorterListStopsOnItsLastRow()
+        mApp.Progetto.Connessioni.Add(New Connessione With {.Name = "Bus"})
+        For Each n In {"F1", "F2"}
+            mApp.Progetto.Connessioni(0).Dispositivi.Add(New Dispositivo With {.Name = n})
+        Next
+        ApriDaRecenti(SalvaProgetto())
+        mMain.TabControl.SelectedTab = mMain.tpVariabili
+        mMain.TV.SelectedNode = mMain.TV.Nodes(0)
+        mMain.grdVariabili.Row = 1 + 16 + 15
+
+        mMain.TV.SelectedNode = mMain.TV.Nodes(0).Nodes(0)
+
+        Assert.Equal(1 + 16, mMain.grdVariabili.Rows.Count)
+        Assert.Equal(16, mMain.grdVariabili.Row)
+    End Sub
 End Class

@@ -411,11 +411,11 @@ Partial Friend Class frmMain
             Exit Sub
         End If
         If topRow > bottomRow Then Exit Sub
-        ' A row of 1 or lower leaves the selection unchanged. Rows beyond Rows.Count are clamped
-        ' to it.
+        ' A row of 1 or lower leaves the selection unchanged. Rows past the last one are clamped
+        ' to the last row.
         If topRow <= 1 Then Exit Sub
-        If topRow > useGrid.Rows.Count Then topRow = useGrid.Rows.Count
-        If bottomRow > useGrid.Rows.Count Then bottomRow = useGrid.Rows.Count
+        If topRow > useGrid.Rows.Count - 1 Then topRow = useGrid.Rows.Count - 1
+        If bottomRow > useGrid.Rows.Count - 1 Then bottomRow = useGrid.Rows.Count - 1
         useGrid.Row = topRow
         useGrid.RowSel = bottomRow
     End Sub
