@@ -2561,6 +2561,7 @@ Public Class TrendControl
         Dim time As DateTime
         If media Then
             Dim campValueArr(p.Count - 1) As Double
+            Dim numCampArr(p.Count - 1) As Integer
             Dim numCamp As Integer = 0
             Dim oraCorretta As DateTime = New DateTime
             For idxRow = 0 To mDati.Rows.Count - 1
@@ -2571,13 +2572,20 @@ Public Class TrendControl
                     End If
                     numCamp += 1
                     For ctr = 0 To p.Count - 1
-                        campValueArr(ctr) += CDbl(mDati.Rows(idxRow)(p(ctr)))
+                        'i valori nulli non entrano nella media
+                        If Not mDati.Rows(idxRow)(p(ctr)) Is DBNull.Value Then
+                            campValueArr(ctr) += CDbl(mDati.Rows(idxRow)(p(ctr)))
+                            numCampArr(ctr) += 1
+                        End If
                     Next
                 End If
             Next
             If numCamp > 0 Then
                 For ctr = 0 To p.Count - 1
-                    campValueArr(ctr) = campValueArr(ctr) / numCamp
+                    ' A column holding only nulls stays 0, as every column does with no rows.
+                    If numCampArr(ctr) > 0 Then
+                        campValueArr(ctr) = campValueArr(ctr) / numCampArr(ctr)
+                    End If
                 Next
             Else
                 oraCorretta = dataIniziale

@@ -178,6 +178,29 @@ Public Class TrendTests
     End Sub
 
     <Fact>
+    Public Sub Export2AverageLeavesOutNullValues()
+        Using db As New SQLiteConnection("Data Source=" & mFile), cmd As New SQLiteCommand("UPDATE [DataTable0] SET [T1] = NULL WHERE [TimeStamp] = '2024-05-01 10:29:30'", db)
+            db.Open()
+            cmd.ExecuteNonQuery()
+        End Using
+        modMain.Setting = New Settings
+        Using f As New frmEsporta(mTrend)
+            f.dtpMomento.Value = T0.AddMinutes(30)
+            f.nudPrima.Value = 1
+            f.nudDopo.Value = 0
+            f.chkMedia.Checked = True
+            f.chkTutti.Checked = True
+            f.Show()
+            Rispondi(Of Form)(Sub(m) m.Close())
+            f.btnEsporta.PerformClick()
+        End Using
+        ' T1 is null in row 177: its average is that of rows 175, 176, 178 and 179.
+        Dim csv = Path.Combine(Path.GetDirectoryName(mFile), Path.GetFileNameWithoutExtension(mFile) & "_2_1.csv")
+        Assert.Equal({"TimeStamp;P1;P1_Max;P1_Min;T1;T1_Max;T1_Min", T0.AddSeconds(1790).ToString & ";50;50;50;177;177;177"}, File.ReadAllLines(csv))
+        File.Delete(csv)
+    End Sub
+
+    <Fact>
     Public Sub NoteAddedIsKeptAndDeleted()
         Using frm As New Form, note As New ctlNote
             frm.Controls.Add(note)
