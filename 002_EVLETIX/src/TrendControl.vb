@@ -1610,8 +1610,8 @@ Public Class TrendControl
     ''' Uses the same bucket width rules as generaDati, but always with at least one bucket. It
     ''' emits the end time of every bucket, empty ones included, so its length matches what
     ''' generaDati returns. Example: 10:00:00 to 10:01:00 at 10 s gives up to six times, 10:00:10 to
-    ''' 10:01:00. It adds 10:00:00 in front when the first row is exactly at the start, and stops
-    ''' early when the rows run out.
+    ''' 10:01:00. In trend mode it adds 10:00:00 in front when the first row is exactly at the
+    ''' start. It stops early when the rows run out.
     ''' </summary>
     Private Function generaTempi(ByVal samplingTime As Integer) As DateTime()
         If samplingTime = 0 OrElse mDati.Rows.Count = 0 Then
@@ -1642,7 +1642,8 @@ Public Class TrendControl
 
         'trovo il primo dato nell'intervallo corrente
         Dim ctr As Integer = 0
-        If CDate(mDati.Rows(0)(0)) = cursor Then
+        'solo il trend dà un punto proprio alla riga all'inizio; l'istogramma la conta nella prima barra
+        If Not rbIstogramma.Checked AndAlso CDate(mDati.Rows(0)(0)) = cursor Then
             plotTempi.Add(cursor)
             ctr += 1 'incrementa
         End If

@@ -76,6 +76,16 @@ Public Class TrendTests
         Assert.Equal(T0.AddMinutes(30), CType(serie.X.CopyDataOut(GetType(Date)), Date())(30))
     End Sub
 
+    <Fact>
+    Public Sub HistogramBarsLineUpWithTheirHoursWhenTheFirstRowIsAtTheStart()
+        Penna.SetCanale("T1")
+        mTrend.rbIstogramma.Checked = True
+        ' One day of hourly bars from 10:00, the first row's time: the rows fill the hour to 11:00, whose bar is their max.
+        Dim serie = mTrend.Chart.ChartGroups(0).ChartData.SeriesList(0)
+        Assert.Equal({T0.AddHours(1)}, CType(serie.X.CopyDataOut(GetType(Date)), Date()))
+        Assert.Equal({360.0}, CType(serie.Y.CopyDataOut(GetType(Double)), Double()))
+    End Sub
+
     ''' <summary>The chart as the mouse reaches it, at a point on the screen.</summary>
     Private Sub Mouse(ByVal evento As String, ByVal tasto As MouseButtons, ByVal schermo As Drawing.Point)
         Cursor.Position = schermo
