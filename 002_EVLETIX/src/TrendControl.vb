@@ -1504,8 +1504,10 @@ Public Class TrendControl
                         End If
                         ctr2 += 1
                     Loop
-                    'in base alla selezione del max min avremo il max o il min
-                    If rbMax.Checked Then
+                    'in base alla selezione del max min avremo il max o il min; un intervallo di soli valori nulli è un buco
+                    If Double.IsNegativeInfinity(max) Then
+                        plottenna.Add(hole)
+                    ElseIf rbMax.Checked Then
                         plottenna.Add(max)
                     Else
                         plottenna.Add(min)

@@ -86,6 +86,18 @@ Public Class TrendTests
         Assert.Equal({360.0}, CType(serie.Y.CopyDataOut(GetType(Double)), Double()))
     End Sub
 
+    <Fact>
+    Public Sub HistogramBarOfOnlyNullRowsIsAHole()
+        Using db As New SQLiteConnection("Data Source=" & mFile), cmd As New SQLiteCommand("UPDATE [DataTable0] SET [T1] = NULL", db)
+            db.Open()
+            cmd.ExecuteNonQuery()
+        End Using
+        Penna.SetCanale("T1")
+        mTrend.rbIstogramma.Checked = True
+        Dim serie = mTrend.Chart.ChartGroups(0).ChartData.SeriesList(0)
+        Assert.Equal(mTrend.Chart.ChartGroups(0).ChartData.Hole, CType(serie.Y.CopyDataOut(GetType(Double)), Double()).Last)
+    End Sub
+
     ''' <summary>The chart as the mouse reaches it, at a point on the screen.</summary>
     Private Sub Mouse(ByVal evento As String, ByVal tasto As MouseButtons, ByVal schermo As Drawing.Point)
         Cursor.Position = schermo
