@@ -1504,8 +1504,10 @@ Public Class TrendControl
                         End If
                         ctr2 += 1
                     Loop
-                    'in base alla selezione del max min avremo il max o il min
-                    If rbMax.Checked Then
+                    'in base alla selezione del max min avremo il max o il min; un intervallo di soli valori nulli è un buco
+                    If Double.IsNegativeInfinity(max) Then
+                        plottenna.Add(hole)
+                    ElseIf rbMax.Checked Then
                         plottenna.Add(max)
                     Else
                         plottenna.Add(min)
@@ -1610,8 +1612,8 @@ Public Class TrendControl
     ''' Uses the same bucket width rules as generaDati, but always with at least one bucket. It
     ''' emits the end time of every bucket, empty ones included, so its length matches what
     ''' generaDati returns. Example: 10:00:00 to 10:01:00 at 10 s gives up to six times, 10:00:10 to
-    ''' 10:01:00. It adds 10:00:00 in front when the first row is exactly at the start, and stops
-    ''' early when the rows run out.
+    ''' 10:01:00. In trend mode it adds 10:00:00 in front when the first row is exactly at the
+    ''' start. It stops early when the rows run out.
     ''' </summary>
     Private Function generaTempi(ByVal samplingTime As Integer) As DateTime()
         If samplingTime = 0 OrElse mDati.Rows.Count = 0 Then
@@ -1642,7 +1644,8 @@ Public Class TrendControl
 
         'trovo il primo dato nell'intervallo corrente
         Dim ctr As Integer = 0
-        If CDate(mDati.Rows(0)(0)) = cursor Then
+        'solo il trend dà un punto proprio alla riga all'inizio; l'istogramma la conta nella prima barra
+        If Not rbIstogramma.Checked AndAlso CDate(mDati.Rows(0)(0)) = cursor Then
             plotTempi.Add(cursor)
             ctr += 1 'incrementa
         End If
@@ -2561,6 +2564,7 @@ Public Class TrendControl
         Dim time As DateTime
         If media Then
             Dim campValueArr(p.Count - 1) As Double
+            Dim numCampArr(p.Count - 1) As Integer
             Dim numCamp As Integer = 0
             Dim oraCorretta As DateTime = New DateTime
             For idxRow = 0 To mDati.Rows.Count - 1
@@ -2571,13 +2575,20 @@ Public Class TrendControl
                     End If
                     numCamp += 1
                     For ctr = 0 To p.Count - 1
-                        campValueArr(ctr) += CDbl(mDati.Rows(idxRow)(p(ctr)))
+                        'i valori nulli non entrano nella media
+                        If Not mDati.Rows(idxRow)(p(ctr)) Is DBNull.Value Then
+                            campValueArr(ctr) += CDbl(mDati.Rows(idxRow)(p(ctr)))
+                            numCampArr(ctr) += 1
+                        End If
                     Next
                 End If
             Next
             If numCamp > 0 Then
                 For ctr = 0 To p.Count - 1
-                    campValueArr(ctr) = campValueArr(ctr) / numCamp
+                    ' A column holding only nulls stays 0, as every column does with no rows.
+                    If numCampArr(ctr) > 0 Then
+                        campValueArr(ctr) = campValueArr(ctr) / numCampArr(ctr)
+                    End If
                 Next
             Else
                 oraCorretta = dataIniziale

@@ -76,6 +76,28 @@ Public Class TrendTests
         Assert.Equal(T0.AddMinutes(30), CType(serie.X.CopyDataOut(GetType(Date)), Date())(30))
     End Sub
 
+    <Fact>
+    Public Sub HistogramBarsLineUpWithTheirHoursWhenTheFirstRowIsAtTheStart()
+        Penna.SetCanale("T1")
+        mTrend.rbIstogramma.Checked = True
+        ' One day of hourly bars from 10:00, the first row's time: the rows fill the hour to 11:00, whose bar is their max.
+        Dim serie = mTrend.Chart.ChartGroups(0).ChartData.SeriesList(0)
+        Assert.Equal({T0.AddHours(1)}, CType(serie.X.CopyDataOut(GetType(Date)), Date()))
+        Assert.Equal({360.0}, CType(serie.Y.CopyDataOut(GetType(Double)), Double()))
+    End Sub
+
+    <Fact>
+    Public Sub HistogramBarOfOnlyNullRowsIsAHole()
+        Using db As New SQLiteConnection("Data Source=" & mFile), cmd As New SQLiteCommand("UPDATE [DataTable0] SET [T1] = NULL", db)
+            db.Open()
+            cmd.ExecuteNonQuery()
+        End Using
+        Penna.SetCanale("T1")
+        mTrend.rbIstogramma.Checked = True
+        Dim serie = mTrend.Chart.ChartGroups(0).ChartData.SeriesList(0)
+        Assert.Equal(mTrend.Chart.ChartGroups(0).ChartData.Hole, CType(serie.Y.CopyDataOut(GetType(Double)), Double()).Last)
+    End Sub
+
     ''' <summary>The chart as the mouse reaches it, at a point on the screen.</summary>
     Private Sub Mouse(ByVal evento As String, ByVal tasto As MouseButtons, ByVal schermo As Drawing.Point)
         Cursor.Position = schermo
@@ -172,6 +194,29 @@ Public Class TrendTests
             f.btnEsporta.PerformClick()
         End Using
         ' Rows strictly between 10:29:00 and 10:30:00 are 175 to 179; T1 and its min and max are the row number, P1 is 50.
+        Dim csv = Path.Combine(Path.GetDirectoryName(mFile), Path.GetFileNameWithoutExtension(mFile) & "_2_1.csv")
+        Assert.Equal({"TimeStamp;P1;P1_Max;P1_Min;T1;T1_Max;T1_Min", T0.AddSeconds(1790).ToString & ";50;50;50;177;177;177"}, File.ReadAllLines(csv))
+        File.Delete(csv)
+    End Sub
+
+    <Fact>
+    Public Sub Export2AverageLeavesOutNullValues()
+        Using db As New SQLiteConnection("Data Source=" & mFile), cmd As New SQLiteCommand("UPDATE [DataTable0] SET [T1] = NULL WHERE [TimeStamp] = '2024-05-01 10:29:30'", db)
+            db.Open()
+            cmd.ExecuteNonQuery()
+        End Using
+        modMain.Setting = New Settings
+        Using f As New frmEsporta(mTrend)
+            f.dtpMomento.Value = T0.AddMinutes(30)
+            f.nudPrima.Value = 1
+            f.nudDopo.Value = 0
+            f.chkMedia.Checked = True
+            f.chkTutti.Checked = True
+            f.Show()
+            Rispondi(Of Form)(Sub(m) m.Close())
+            f.btnEsporta.PerformClick()
+        End Using
+        ' T1 is null in row 177: its average is that of rows 175, 176, 178 and 179.
         Dim csv = Path.Combine(Path.GetDirectoryName(mFile), Path.GetFileNameWithoutExtension(mFile) & "_2_1.csv")
         Assert.Equal({"TimeStamp;P1;P1_Max;P1_Min;T1;T1_Max;T1_Min", T0.AddSeconds(1790).ToString & ";50;50;50;177;177;177"}, File.ReadAllLines(csv))
         File.Delete(csv)
