@@ -4,8 +4,11 @@ Imports System.Threading
 Imports Landador.FTP
 
 Public Class FtpTests
-    <Fact>
-    Public Sub ListsDownloadsAndUploads()
+    ''' <summary>
+    ''' Runs body with a temporary root folder, its served folder root/ftp/data holding "fan 1.log",
+    ''' and the port of a local anonymous, writable pyftpdlib server over root/ftp.
+    ''' </summary>
+    Private Shared Sub WithServer(body As Action(Of String, String, Integer))
         Dim root As String = Path.Combine(Path.GetTempPath(), "utiltest-" & Guid.NewGuid.ToString("N"))
         Dim data As String = Path.Combine(root, "ftp", "data")
         Directory.CreateDirectory(data)
@@ -26,6 +29,17 @@ Public Class FtpTests
                         Thread.Sleep(100)
                     End Try
                 Loop
+                body(root, data, port)
+            Finally
+                server.Kill()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ListsDownloadsAndUploads()
+        WithServer(
+            Sub(root, data, port)
                 Dim ftp As New ClientFTP("127.0.0.1", "/data", "anonymous", "test", port) With {.Timeout = 5000}
                 Dim list As FileInfoFTP() = Nothing, failure As Exception = Nothing
                 AddHandler ftp.GetListCompleted, Sub(s, e) list = e.FileInfo
@@ -48,9 +62,17 @@ Public Class FtpTests
                 ftp.DownloadFile("fan 1.log", local)
                 Assert.Equal("speed=1200", IO.File.ReadAllText(local))
                 ftp.Logout()
-            Finally
-                server.Kill()
-            End Try
-        End Using
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub UploadOfAMissingLocalFileKeepsTheRemoteFile()
+        WithServer(
+            Sub(root, data, port)
+                Dim ftp As New ClientFTP("127.0.0.1", "/data", "anonymous", "test", port) With {.Timeout = 5000, .PassiveMode = True}
+                Assert.Throws(Of IOException)(Sub() ftp.UploadFile(Path.Combine(root, "fan 1.log")))
+                Assert.Equal("speed=1200", IO.File.ReadAllText(Path.Combine(data, "fan 1.log")))
+                ftp.Logout()
+            End Sub)
     End Sub
 End Class

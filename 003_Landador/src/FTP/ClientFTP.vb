@@ -755,6 +755,12 @@ Public NotInheritable Class ClientFTP
 
             Try
 
+                ' A missing local file is checked before REST and STOR, since STOR would empty a
+                ' remote file of the same name. It is only flagged; the exception is raised after
+                ' Finally.
+                throwNotFound = Not File.Exists(fileName)
+                If throwNotFound Then Exit Try
+
                 If (mPassiveMode) Then
                     cSocket = createDataSocket()
                 Else
@@ -806,8 +812,8 @@ Public NotInheritable Class ClientFTP
                 If cancellazione() Then Exit Do
 
                 throwNotFound = False
-                ' A missing local file is only flagged here. The exception is raised after the
-                ' sockets are closed in Finally.
+                ' A local file removed since the check above is only flagged here. The exception is
+                ' raised after the sockets are closed in Finally.
                 If File.Exists(fileName) Then
 
                     Try
