@@ -66,6 +66,19 @@ Public Class FtpTests
     End Sub
 
     <Fact>
+    Public Sub DownloadReplacesALongerLocalFile()
+        WithServer(
+            Sub(root, data, port)
+                Dim ftp As New ClientFTP("127.0.0.1", "/data", "anonymous", "test", port) With {.Timeout = 5000, .PassiveMode = True}
+                Dim local As String = Path.Combine(root, "copy.log")
+                IO.File.WriteAllText(local, "speed=900, an older and longer log")
+                ftp.DownloadFile("fan 1.log", local)
+                Assert.Equal("speed=1200", IO.File.ReadAllText(local))
+                ftp.Logout()
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub UploadOfAMissingLocalFileKeepsTheRemoteFile()
         WithServer(
             Sub(root, data, port)

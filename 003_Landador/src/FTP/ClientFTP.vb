@@ -587,7 +587,7 @@ Public NotInheritable Class ClientFTP
             End If
 
             ' OpenOrCreate keeps existing content, which lets resume continue from the current
-            ' local length.
+            ' local length. Without an accepted REST the file is emptied once RETR is accepted.
             foutput = New FileStream(localFileName, FileMode.OpenOrCreate)
 
             Try
@@ -635,6 +635,9 @@ Public NotInheritable Class ClientFTP
                     foutput.Close()
                     Throw New IOException(reply)
                 End If
+
+                ' Data written from the start replaces the old content, so no longer tail is left.
+                If offset = 0 Then foutput.SetLength(0)
 
                 If cancellazione() Then
                     Exit Do
