@@ -262,12 +262,12 @@ Public NotInheritable Class ClientFTP
         'Get the endpoint for the remote host
         Try
             Dim ip As New Regex(RegExp.GetPattern(RegExp.Patterns.AddressTCPIP, True, True))
-            ' A literal IP address is used as is. A name is resolved and the first address
-            ' returned is used.
+            ' A literal IP address is used as is. A name is resolved and the first IPv4 address
+            ' returned is used, since the control and data sockets are IPv4.
             If ip.IsMatch(mRemoteHost) Then
                 remoteEndPoint = New IPEndPoint(IPAddress.Parse(mRemoteHost), mRemotePort)
             Else
-                remoteEndPoint = New IPEndPoint(Dns.GetHostEntry(mRemoteHost).AddressList(0), mRemotePort)
+                remoteEndPoint = New IPEndPoint(Array.Find(Dns.GetHostEntry(mRemoteHost).AddressList, Function(a) a.AddressFamily = AddressFamily.InterNetwork), mRemotePort)
             End If
         Catch e As SocketException
             ' A failure after a requested cancel returns quietly; otherwise the exception
