@@ -262,12 +262,12 @@ Public NotInheritable Class ClientFTP
         'Get the endpoint for the remote host
         Try
             Dim ip As New Regex(RegExp.GetPattern(RegExp.Patterns.AddressTCPIP, True, True))
-            ' A literal IP address is used as is. A name is resolved and the first address
-            ' returned is used.
+            ' A literal IP address is used as is. A name is resolved and the first IPv4 address
+            ' returned is used, since the control and data sockets are IPv4.
             If ip.IsMatch(mRemoteHost) Then
                 remoteEndPoint = New IPEndPoint(IPAddress.Parse(mRemoteHost), mRemotePort)
             Else
-                remoteEndPoint = New IPEndPoint(Dns.GetHostEntry(mRemoteHost).AddressList(0), mRemotePort)
+                remoteEndPoint = New IPEndPoint(Array.Find(Dns.GetHostEntry(mRemoteHost).AddressList, Function(a) a.AddressFamily = AddressFamily.InterNetwork), mRemotePort)
             End If
         Catch e As SocketException
             ' A failure after a requested cancel returns quietly; otherwise the exception
@@ -587,7 +587,7 @@ Public NotInheritable Class ClientFTP
             End If
 
             ' OpenOrCreate keeps existing content, which lets resume continue from the current
-            ' local length.
+            ' local length. Without an accepted REST the file is emptied once RETR is accepted.
             foutput = New FileStream(localFileName, FileMode.OpenOrCreate)
 
             Try
@@ -635,6 +635,9 @@ Public NotInheritable Class ClientFTP
                     foutput.Close()
                     Throw New IOException(reply)
                 End If
+
+                ' Data written from the start replaces the old content, so no longer tail is left.
+                If offset = 0 Then foutput.SetLength(0)
 
                 If cancellazione() Then
                     Exit Do
@@ -755,6 +758,12 @@ Public NotInheritable Class ClientFTP
 
             Try
 
+                ' A missing local file is checked before REST and STOR, since STOR would empty a
+                ' remote file of the same name. It is only flagged; the exception is raised after
+                ' Finally.
+                throwNotFound = Not File.Exists(fileName)
+                If throwNotFound Then Exit Try
+
                 If (mPassiveMode) Then
                     cSocket = createDataSocket()
                 Else
@@ -806,8 +815,8 @@ Public NotInheritable Class ClientFTP
                 If cancellazione() Then Exit Do
 
                 throwNotFound = False
-                ' A missing local file is only flagged here. The exception is raised after the
-                ' sockets are closed in Finally.
+                ' A local file removed since the check above is only flagged here. The exception is
+                ' raised after the sockets are closed in Finally.
                 If File.Exists(fileName) Then
 
                     Try
