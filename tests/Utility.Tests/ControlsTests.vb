@@ -17,6 +17,11 @@ Public Class ControlsTests
         f.Show()
     End Sub
 
+    ''' <summary>Calls the protected On<name> of c with e, as Windows Forms does.</summary>
+    Private Shared Sub Raise(ByVal c As Control, ByVal name As String, ByVal e As EventArgs)
+        c.GetType().GetMethod("On" & name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, {e})
+    End Sub
+
     <Fact>
     Public Sub KeyboardSendsItsKeys()
         Dim kb As New KeyboardControl With {.KeyboardCulture = New Globalization.CultureInfo("it-IT")}
@@ -122,6 +127,17 @@ Public Class ControlsTests
             w.Pages.Remove(pages(1))
             Assert.Same(pages(0), w.CurrentPage)
             Assert.Equal("Porta", w.Controls.Find("lblHeaderCaption", True)(0).Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FlatButtonKeepsItsBackColorAfterHover()
+        Using b As New FlatButton
+            b.BackColor = System.Drawing.Color.Red
+            Raise(b, "MouseEnter", EventArgs.Empty)
+            Assert.Equal(System.Drawing.Color.Silver, b.BackColor)
+            Raise(b, "MouseLeave", EventArgs.Empty)
+            Assert.Equal(System.Drawing.Color.Red, b.BackColor)
         End Using
     End Sub
 End Class

@@ -70,8 +70,8 @@ Namespace Controlli
             Me.mHighlightColor = Color.Gainsboro
             Me.mHoverColor = Color.Silver
             Me.mHighlightHover = Color.DarkGray
-            ' This is the colour restored when neither focus nor hover applies, so it is the
-            ' BackColor as it was at construction, not any value assigned later.
+            ' This is the colour restored when neither focus nor hover applies; MouseEnter and
+            ' GotFocus take it again from BackColor, so a value assigned later is kept.
             Me.mBackColor = Me.BackColor
         End Sub
 
@@ -265,11 +265,15 @@ Namespace Controlli
         End Sub
 
         ''' <summary>
-        ''' The four handlers keep this mapping: neither state uses mBackColor, hover alone
-        ''' HoverColor, focus alone HighlightColor, both HighlightHoverColor. Assigning BackColor
-        ''' makes Windows Forms repaint, and OnPaint picks the colour up from it.
+        ''' The four handlers keep this mapping: neither state uses mBackColor (the BackColor held
+        ''' when the button left that state), hover alone HoverColor, focus alone HighlightColor,
+        ''' both HighlightHoverColor. Assigning BackColor makes Windows Forms repaint, and OnPaint
+        ''' picks the colour up from it.
         ''' </summary>
         Private Sub MyBase_MouseEnter(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.MouseEnter
+            If (Not mFocus) AndAlso (Not mMouseEntered) Then
+                mBackColor = Me.BackColor
+            End If
             mMouseEntered = True
 
             If (mFocus) Then
@@ -290,6 +294,9 @@ Namespace Controlli
         End Sub
 
         Private Sub MyBase_GotFocus(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.GotFocus
+            If (Not mFocus) AndAlso (Not mMouseEntered) Then
+                mBackColor = Me.BackColor
+            End If
             mFocus = True
 
             If (mMouseEntered) Then
