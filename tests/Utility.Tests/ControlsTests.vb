@@ -140,4 +140,22 @@ Public Class ControlsTests
             Assert.Equal(System.Drawing.Color.Red, b.BackColor)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub TabControlExRaisesTabMouseEnterOverATab()
+        Dim tabs As New TabControlEx With {.Dock = DockStyle.Fill}
+        tabs.TabPages.Add("Uno")
+        tabs.TabPages.Add("Due")
+        Dim entered As Integer
+        AddHandler tabs.TabMouseEnter, Sub(s, e) entered += 1
+        Using f As New Form With {.StartPosition = FormStartPosition.Manual, .Location = New System.Drawing.Point(300, 200), .ClientSize = New System.Drawing.Size(300, 200)}
+            f.Controls.Add(tabs)
+            f.Show()
+            Application.DoEvents()
+            Dim r = tabs.GetTabRect(1)
+            Cursor.Position = tabs.PointToScreen(New System.Drawing.Point(r.X + r.Width \ 2, r.Y + r.Height \ 2))
+            Raise(tabs, "MouseEnter", EventArgs.Empty)
+        End Using
+        Assert.Equal(1, entered)
+    End Sub
 End Class

@@ -453,7 +453,7 @@ Namespace Controlli
         End Sub
 
         Protected Overrides Sub OnMouseEnter(ByVal e As EventArgs)
-            Dim hitIndex = Me.GetTabIndexFromPoint(Control.MousePosition)
+            Dim hitIndex = Me.GetTabIndexFromPoint(PointToClient(Control.MousePosition))
             If hitIndex <> -1 Then
                 RaiseEvent TabMouseEnter(Me, e)
             Else
@@ -462,7 +462,7 @@ Namespace Controlli
         End Sub
 
         Protected Overrides Sub OnMouseLeave(ByVal e As EventArgs)
-            Dim hitIndex = Me.GetTabIndexFromPoint(Control.MousePosition)
+            Dim hitIndex = Me.GetTabIndexFromPoint(PointToClient(Control.MousePosition))
             If hitIndex <> -1 Then
                 RaiseEvent TabMouseLeave(Me, e)
             Else
@@ -473,7 +473,7 @@ Namespace Controlli
         End Sub
 
         Protected Overrides Sub OnMouseHover(ByVal e As EventArgs)
-            Dim hitIndex = Me.GetTabIndexFromPoint(Control.MousePosition)
+            Dim hitIndex = Me.GetTabIndexFromPoint(PointToClient(Control.MousePosition))
             If hitIndex <> -1 Then
                 RaiseEvent TabMouseHover(Me, e)
             Else
