@@ -158,4 +158,32 @@ Public Class ControlsTests
         End Using
         Assert.Equal(1, entered)
     End Sub
+
+    <Fact>
+    Public Sub TabControlExMirroredTabKeepsTextOffItsImage()
+        Dim icon As New System.Drawing.Bitmap(16, 16)
+        Using g = System.Drawing.Graphics.FromImage(icon)
+            g.Clear(System.Drawing.Color.Red)
+        End Using
+        Dim images As New ImageList With {.ImageSize = New System.Drawing.Size(16, 16)}
+        images.Images.Add(icon)
+        Dim tabs As New TabControlEx With {.ImageList = images, .RightToLeft = RightToLeft.Yes, .RightToLeftLayout = True, .ForeColor = System.Drawing.Color.Black}
+        tabs.TabPages.Add(New TabPage("Pagina") With {.ImageIndex = 0})
+        Using shot As New System.Drawing.Bitmap(160, 24), g = System.Drawing.Graphics.FromImage(shot)
+            g.Clear(System.Drawing.Color.White)
+            Raise(tabs, "DrawItem", New DrawItemEventArgs(g, tabs.Font, New System.Drawing.Rectangle(0, 0, 160, 24), 0, DrawItemState.None))
+            ' Columns holding image (red) pixels must hold no text (dark) pixels.
+            Dim red As New List(Of Integer), dark As New List(Of Integer)
+            For x = 0 To shot.Width - 1
+                For y = 0 To shot.Height - 1
+                    Dim c = shot.GetPixel(x, y)
+                    If c.R > 200 AndAlso c.G < 60 AndAlso c.B < 60 Then red.Add(x)
+                    If c.R < 128 AndAlso c.G < 128 AndAlso c.B < 128 Then dark.Add(x)
+                Next
+            Next
+            Assert.NotEmpty(red)
+            Assert.NotEmpty(dark)
+            Assert.DoesNotContain(dark, Function(x) x >= red.Min AndAlso x <= red.Max)
+        End Using
+    End Sub
 End Class

@@ -584,9 +584,9 @@ Namespace Controlli
 
             ' Workout image position
             imageBounds.X = If(isRightToLeft, padBounds.Right - imageBounds.Width, padBounds.Left)
-            ' The text is always placed at the right end of the centred block. The image takes the
-            ' left end, or the right end under mirrored layout.
-            textBounds.X = padBounds.Right - textBounds.Width
+            ' The image takes the left end of the centred block and the text the right end, or the
+            ' other way round under mirrored layout.
+            textBounds.X = If(isRightToLeft, padBounds.Left, padBounds.Right - textBounds.Width)
             imageBounds.Offset(0, (rect.Height - imageBounds.Height) \ 2)
             textBounds.Offset(0, (rect.Height - textBounds.Size.Height) \ 2)
 
