@@ -142,6 +142,16 @@ Public Class ControlsTests
     End Sub
 
     <Fact>
+    Public Sub FlatButtonLeavesTheSharedStringFormatAlone()
+        Using b As New FlatButton With {.Text = "Avvia", .Size = New System.Drawing.Size(80, 30)},
+              shot As New System.Drawing.Bitmap(80, 30), g = System.Drawing.Graphics.FromImage(shot)
+            Raise(b, "Paint", New PaintEventArgs(g, New System.Drawing.Rectangle(0, 0, 80, 30)))
+        End Using
+        Assert.Equal(System.Drawing.StringAlignment.Near, System.Drawing.StringFormat.GenericTypographic.Alignment)
+        Assert.Equal(System.Drawing.StringAlignment.Near, System.Drawing.StringFormat.GenericTypographic.LineAlignment)
+    End Sub
+
+    <Fact>
     Public Sub TabControlExRaisesTabMouseEnterOverATab()
         Dim tabs As New TabControlEx With {.Dock = DockStyle.Fill}
         tabs.TabPages.Add("Uno")

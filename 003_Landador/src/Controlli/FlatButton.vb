@@ -192,8 +192,9 @@ Namespace Controlli
                     singleLine = False
                 End If
 
-                ' Alloco un oggetto StringFormat e lo setto.
-                Dim sf As StringFormat = StringFormat.GenericTypographic
+                ' Alloco un oggetto StringFormat e lo setto: a copy, since GenericTypographic is
+                ' shared by every caller in the process.
+                Dim sf As New StringFormat(StringFormat.GenericTypographic)
                 sf.Trimming = StringTrimming.Word
                 ' LineLimit shows only whole lines, and word trimming cuts the text at a word
                 ' boundary when it does not fit.
@@ -259,6 +260,7 @@ Namespace Controlli
                 ' width.
                 rTest = New Rectangle(3, topOffset, Me.Bounds.Width - 6, Me.Bounds.Height - bottomOffset - topOffset)
                 e.Graphics.DrawString(Me.Text, Me.Font, br, rTest, sf)
+                sf.Dispose()
             End If
 
             br.Dispose()
