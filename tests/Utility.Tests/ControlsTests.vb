@@ -17,6 +17,11 @@ Public Class ControlsTests
         f.Show()
     End Sub
 
+    ''' <summary>Calls the protected On<name> of c with e, as Windows Forms does.</summary>
+    Private Shared Sub Raise(ByVal c As Control, ByVal name As String, ByVal e As EventArgs)
+        c.GetType().GetMethod("On" & name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, {e})
+    End Sub
+
     <Fact>
     Public Sub KeyboardSendsItsKeys()
         Dim kb As New KeyboardControl With {.KeyboardCulture = New Globalization.CultureInfo("it-IT")}
@@ -122,6 +127,73 @@ Public Class ControlsTests
             w.Pages.Remove(pages(1))
             Assert.Same(pages(0), w.CurrentPage)
             Assert.Equal("Porta", w.Controls.Find("lblHeaderCaption", True)(0).Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FlatButtonKeepsItsBackColorAfterHover()
+        Using b As New FlatButton
+            b.BackColor = System.Drawing.Color.Red
+            Raise(b, "MouseEnter", EventArgs.Empty)
+            Assert.Equal(System.Drawing.Color.Silver, b.BackColor)
+            Raise(b, "MouseLeave", EventArgs.Empty)
+            Assert.Equal(System.Drawing.Color.Red, b.BackColor)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FlatButtonLeavesTheSharedStringFormatAlone()
+        Using b As New FlatButton With {.Text = "Avvia", .Size = New System.Drawing.Size(80, 30)},
+              shot As New System.Drawing.Bitmap(80, 30), g = System.Drawing.Graphics.FromImage(shot)
+            Raise(b, "Paint", New PaintEventArgs(g, New System.Drawing.Rectangle(0, 0, 80, 30)))
+        End Using
+        Assert.Equal(System.Drawing.StringAlignment.Near, System.Drawing.StringFormat.GenericTypographic.Alignment)
+        Assert.Equal(System.Drawing.StringAlignment.Near, System.Drawing.StringFormat.GenericTypographic.LineAlignment)
+    End Sub
+
+    <Fact>
+    Public Sub TabControlExRaisesTabMouseEnterOverATab()
+        Dim tabs As New TabControlEx With {.Dock = DockStyle.Fill}
+        tabs.TabPages.Add("Uno")
+        tabs.TabPages.Add("Due")
+        Dim entered As Integer
+        AddHandler tabs.TabMouseEnter, Sub(s, e) entered += 1
+        Using f As New Form With {.StartPosition = FormStartPosition.Manual, .Location = New System.Drawing.Point(300, 200), .ClientSize = New System.Drawing.Size(300, 200)}
+            f.Controls.Add(tabs)
+            f.Show()
+            Application.DoEvents()
+            Dim r = tabs.GetTabRect(1)
+            Cursor.Position = tabs.PointToScreen(New System.Drawing.Point(r.X + r.Width \ 2, r.Y + r.Height \ 2))
+            Raise(tabs, "MouseEnter", EventArgs.Empty)
+        End Using
+        Assert.Equal(1, entered)
+    End Sub
+
+    <Fact>
+    Public Sub TabControlExMirroredTabKeepsTextOffItsImage()
+        Dim icon As New System.Drawing.Bitmap(16, 16)
+        Using g = System.Drawing.Graphics.FromImage(icon)
+            g.Clear(System.Drawing.Color.Red)
+        End Using
+        Dim images As New ImageList With {.ImageSize = New System.Drawing.Size(16, 16)}
+        images.Images.Add(icon)
+        Dim tabs As New TabControlEx With {.ImageList = images, .RightToLeft = RightToLeft.Yes, .RightToLeftLayout = True, .ForeColor = System.Drawing.Color.Black}
+        tabs.TabPages.Add(New TabPage("Pagina") With {.ImageIndex = 0})
+        Using shot As New System.Drawing.Bitmap(160, 24), g = System.Drawing.Graphics.FromImage(shot)
+            g.Clear(System.Drawing.Color.White)
+            Raise(tabs, "DrawItem", New DrawItemEventArgs(g, tabs.Font, New System.Drawing.Rectangle(0, 0, 160, 24), 0, DrawItemState.None))
+            ' Columns holding image (red) pixels must hold no text (dark) pixels.
+            Dim red As New List(Of Integer), dark As New List(Of Integer)
+            For x = 0 To shot.Width - 1
+                For y = 0 To shot.Height - 1
+                    Dim c = shot.GetPixel(x, y)
+                    If c.R > 200 AndAlso c.G < 60 AndAlso c.B < 60 Then red.Add(x)
+                    If c.R < 128 AndAlso c.G < 128 AndAlso c.B < 128 Then dark.Add(x)
+                Next
+            Next
+            Assert.NotEmpty(red)
+            Assert.NotEmpty(dark)
+            Assert.DoesNotContain(dark, Function(x) x >= red.Min AndAlso x <= red.Max)
         End Using
     End Sub
 End Class
