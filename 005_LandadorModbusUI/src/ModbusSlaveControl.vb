@@ -395,6 +395,7 @@ Public Class ModbusSlaveControl
                     If bit > 0 Then
                         offset += 1
                     End If
+                    bit = 0
                 End If
             End If
         Next
@@ -430,6 +431,7 @@ Public Class ModbusSlaveControl
                 If blkBitStarted AndAlso dataType <> ModbusSlaveDataType.TYPE_BOOLEAN Then
                     bit = 0
                     addressBase += 1US
+                    blkBitStarted = False
                 End If
             With var
                 .AddressBase1 = addressBase
@@ -442,6 +444,7 @@ Public Class ModbusSlaveControl
                     If bit = 16 Then
                         bit = 0
                         addressBase += 1US
+                        blkBitStarted = False
                     Else
                         blkBitStarted = True
                     End If

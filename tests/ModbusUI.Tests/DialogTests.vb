@@ -1,6 +1,7 @@
 Imports Landador
 Imports Landador.Modbus
 Imports Landador.ModbusUI
+Imports C1.Win.FlexGrid
 
 ''' <summary>
 ''' The dialogs on a made project: slave "S1" with a holding-register area "HR", shown in the
@@ -108,5 +109,57 @@ Public Class DialogTests
                           Ctl(Of CheckBox)(frm, "CheckBox15").Checked = True
                       End Sub)
         Assert.Equal(&H8001US, mArea.UInt16(3))
+    End Sub
+
+    ''' <summary>The host's side of a mapping: no parameters.</summary>
+    Private Class MapVuota
+        Inherits Mapping.Map
+        Public Overrides ReadOnly Property Parameters As New List(Of String)
+    End Class
+
+    Private Const Privato = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+
+    ''' <summary>
+    ''' Maps the variables into the area as the host does and shows them in the address grid of a
+    ''' ModbusSlaveControl on the host form.
+    ''' </summary>
+    Private Function Griglia(ParamArray vars As Variable()) As C1FlexGrid
+        For Each v In vars
+            mArea.Variables.Add(v)
+            Dim m As New Mapping.Mapping With {.Map1 = New MapVuota}
+            Project.Mappings.Add(m)
+            Project.DictionaryVars(v) = m
+        Next
+        ToolStripManager.Renderer = New Controlli.Renderer.Office2007Renderer()
+        Dim ctl As New ModbusSlaveControl With {.Dock = DockStyle.Fill}
+        mHost.Controls.Add(ctl)
+        ctl.UpdateTV(Project.Slaves, Project.DictionaryVars, Project.Mappings)
+        Application.DoEvents()
+        Return DirectCast(ctl.Controls.Find("grd", True)(0), C1FlexGrid)
+    End Function
+
+    ''' <summary>Selects the rows of the moved variables and drops them on a row, as a drag inside the grid does.</summary>
+    Private Shared Sub Trascina(grd As C1FlexGrid, riga As Integer, ParamArray spostate As Variable())
+        For r = 1 To grd.Rows.Count - 1
+            grd.Rows(r).Selected = spostate.Contains(grd.Rows(r).UserData)
+        Next
+        GetType(C1FlexGrid).BaseType.GetField("mMouseRow", Privato).SetValue(grd, riga)
+        GetType(Control).GetMethod("OnDragDrop", Privato).Invoke(grd, {New DragEventArgs(New DataObject("InternalDrop"), 0, 0, 0, DragDropEffects.Move, DragDropEffects.Move)})
+    End Sub
+
+    Private Shared Function RigaDi(grd As C1FlexGrid, indirizzo As Integer) As Integer
+        Return Enumerable.Range(1, grd.Rows.Count - 1).First(Function(r) CInt(grd.GetUserData(r, 0)) = indirizzo)
+    End Function
+
+    <Fact>
+    Public Sub MovingBitsAndTwoRegistersKeepsTheRegistersTogetherAndTheNextVariable()
+        Dim b As New Variable With {.Name = "B", .AddressBase1 = 1, .Bit = 0, .DataType = ModbusSlaveDataType.TYPE_BOOLEAN}
+        Dim i1 As New Variable With {.Name = "I1", .AddressBase1 = 2, .DataType = ModbusSlaveDataType.TYPE_INT}
+        Dim i2 As New Variable With {.Name = "I2", .AddressBase1 = 3, .DataType = ModbusSlaveDataType.TYPE_INT}
+        Dim y As New Variable With {.Name = "Y", .AddressBase1 = 9, .DataType = ModbusSlaveDataType.TYPE_INT}
+        Dim grd = Griglia(b, i1, i2, y)
+        Trascina(grd, RigaDi(grd, 6), b, i1, i2)
+        Assert.Equal({6US, 7US, 8US}, {b.AddressBase1, i1.AddressBase1, i2.AddressBase1})
+        Assert.Contains(y, mArea.Variables)
     End Sub
 End Class
