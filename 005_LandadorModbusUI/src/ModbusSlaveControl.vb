@@ -357,6 +357,10 @@ Public Class ModbusSlaveControl
     Private Sub dragDropVar()
         'Determino il target da cui iniziare la modifica
         Dim tgtRow As Integer = grd.MouseRow
+        ' A drop on the header row or below the last row moves nothing, as in GetStartingRow.
+        If tgtRow < grd.Rows.Fixed Then
+            Exit Sub
+        End If
         Dim pastRow As Integer
 
         Dim bit As Integer = -1

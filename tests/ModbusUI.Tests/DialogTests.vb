@@ -162,4 +162,16 @@ Public Class DialogTests
         Assert.Equal({6US, 7US, 8US}, {b.AddressBase1, i1.AddressBase1, i2.AddressBase1})
         Assert.Contains(y, mArea.Variables)
     End Sub
+
+    <Theory>
+    <InlineData(0)>
+    <InlineData(-1)>
+    Public Sub ADropOnTheHeaderOrBelowTheRowsMovesNothing(riga As Integer)
+        Dim i1 As New Variable With {.Name = "I1", .AddressBase1 = 2, .DataType = ModbusSlaveDataType.TYPE_INT}
+        Dim y As New Variable With {.Name = "Y", .AddressBase1 = 1, .DataType = ModbusSlaveDataType.TYPE_INT}
+        Dim grd = Griglia(i1, y)
+        Trascina(grd, riga, i1)
+        Assert.Equal(2US, i1.AddressBase1)
+        Assert.Equal({y, i1}.ToList(), mArea.Variables.OrderBy(Function(v) v.AddressBase1).ToList())
+    End Sub
 End Class
