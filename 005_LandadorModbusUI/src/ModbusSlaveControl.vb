@@ -426,6 +426,8 @@ Public Class ModbusSlaveControl
         Loop Until pastRow = grd.Rows.Count OrElse CShort(grd.GetUserData(pastRow, 0)) >= addressBase + offset
 
         'Applicazione spostamento
+        ' The moved bits start again from the bit of the drop row.
+        bit = bitTmp
         For Each var As Variable In selVars
                 Dim m As Mapping.Mapping = mDictionaryVars(var)
                 Dim dataType As ModbusSlaveDataType = var.DataType

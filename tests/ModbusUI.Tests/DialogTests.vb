@@ -163,6 +163,14 @@ Public Class DialogTests
         Assert.Contains(y, mArea.Variables)
     End Sub
 
+    <Fact>
+    Public Sub ABitMovedOnARegisterLandsOnItsFirstBit()
+        Dim b As New Variable With {.Name = "B", .AddressBase1 = 1, .Bit = 0, .DataType = ModbusSlaveDataType.TYPE_BOOLEAN}
+        Dim grd = Griglia(b)
+        Trascina(grd, RigaDi(grd, 6), b)
+        Assert.Equal((6US, 0), (b.AddressBase1, b.Bit))
+    End Sub
+
     <Theory>
     <InlineData(0)>
     <InlineData(-1)>
