@@ -342,7 +342,7 @@ Public Class frmConnessioni
             .Parity = CType(cmbParità.SelectedIndex, ParityEnum)
             .SerialPort = Integer.Parse(cmbPortaCOM.Text)
             .Description = txtDescrizione.Text
-            .ReadIntervalTimeout = 5
+            .ReadIntervalTimeout = txtReadIntervalTimeout.IntegerValue()
             ' Rounds down to an even count in the same way as frmToConn, for example 7 becomes 6.
             txtMaxByteData.Value = CDec((Decimal.ToInt32(txtMaxByteData.Value) \ 2) * 2)
             .MaxByteData = Decimal.ToInt32(txtMaxByteData.Value)

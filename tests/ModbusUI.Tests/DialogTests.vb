@@ -111,6 +111,17 @@ Public Class DialogTests
         Assert.Equal(&H8001US, mArea.UInt16(3))
     End Sub
 
+    <Fact>
+    Public Sub TheSlaveDialogStoresTheTimeoutTypedForANewSerialSlave()
+        Dim frm As New frmConnessioni(Me)
+        Conferma(frm, Sub()
+                          Ctl(Of TextBox)(frm, "txtNome").Text = "S2"
+                          Ctl(Of ComboBox)(frm, "cmbTipoConnessione").SelectedIndex = ConnectionType.Serial
+                          Ctl(Of NumericUpDown)(frm, "txtReadIntervalTimeout").Value = 20
+                      End Sub)
+        Assert.Equal(20, Project.Slaves("S2").ReadIntervalTimeout)
+    End Sub
+
     ''' <summary>The host's side of a mapping: no parameters.</summary>
     Private Class MapVuota
         Inherits Mapping.Map
