@@ -359,6 +359,7 @@ Public Class frmMBSlave
             Case grdVariabiliCols.Valore
                 vc.SortBy(VariableComparer.ComparerType.Value)
             Case grdVariabiliCols.Name
+                vc.SortBy(VariableComparer.ComparerType.Name)
             Case Else
                 'altre colonne, ad es. quelli mostrati con setunboundvalue
                 e.Cancel = True

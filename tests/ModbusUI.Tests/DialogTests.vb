@@ -122,6 +122,22 @@ Public Class DialogTests
         Assert.Equal(20, Project.Slaves("S2").ReadIntervalTimeout)
     End Sub
 
+    <Fact>
+    Public Sub TheNameHeaderSortsTheVariablesByNameAfterAnotherColumn()
+        For Each n In {"B", "A", "C"}
+            mArea.Variables.Add(New Variable With {.Name = n, .AddressBase1 = CUShort(mArea.Variables.Count + 1), .DataType = ModbusSlaveDataType.TYPE_INT})
+        Next
+        mWindow.GetTreeView().SelectedNode = Nodo.Nodes(0)
+        mWindow.AggiornaGrids(True)
+        Dim grd = Ctl(Of C1FlexGrid)(mWindow, "grdVariabili")
+        ' A click on a header cell: Indirizzo, then Nome.
+        Dim clic = GetType(C1FlexGrid).BaseType.GetMethod("Sort", Privato)
+        clic.Invoke(grd, {1})
+        clic.Invoke(grd, {0})
+        Dim nomi = Enumerable.Range(1, 3).Select(Function(r) DirectCast(grd.Rows(r).DataSource, Variable).Name).ToArray()
+        Assert.Equal(If(VariableComparer.Default.IsAscending, {"A", "B", "C"}, {"C", "B", "A"}), nomi)
+    End Sub
+
     ''' <summary>The host's side of a mapping: no parameters.</summary>
     Private Class MapVuota
         Inherits Mapping.Map
