@@ -392,11 +392,12 @@ Public Class ModbusSlaveControl
                     End If
 
                 Else
-                    ' A non-bit variable takes NumElements registers, plus one if bits were
+                    ' A non-bit variable takes NumElements registers, plus one if moved bits were
                     ' pending. For example, 3 bits then a 2-register variable give an offset of 3.
+                    ' The bit of the drop row alone adds none, since the variable takes that register.
                     offsetItSet = False
                     offset += var.NumElements
-                    If bit > 0 Then
+                    If bit > 0 AndAlso selVars.Count > 1 Then
                         offset += 1
                     End If
                     bit = 0

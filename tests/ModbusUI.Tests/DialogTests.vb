@@ -209,4 +209,15 @@ Public Class DialogTests
         Assert.Equal(2US, i1.AddressBase1)
         Assert.Equal({y, i1}.ToList(), mArea.Variables.OrderBy(Function(v) v.AddressBase1).ToList())
     End Sub
+
+    <Fact>
+    Public Sub ARegisterDroppedOnABitRowTakesThatRegisterAndKeepsTheNext()
+        Dim i1 As New Variable With {.Name = "I1", .AddressBase1 = 2, .DataType = ModbusSlaveDataType.TYPE_INT}
+        Dim b As New Variable With {.Name = "B", .AddressBase1 = 6, .Bit = 0, .DataType = ModbusSlaveDataType.TYPE_BOOLEAN}
+        Dim y As New Variable With {.Name = "Y", .AddressBase1 = 7, .DataType = ModbusSlaveDataType.TYPE_INT}
+        Dim grd = Griglia(i1, b, y)
+        Trascina(grd, RigaDi(grd, 6) + 5, i1)
+        Assert.Equal(6US, i1.AddressBase1)
+        Assert.Contains(y, mArea.Variables)
+    End Sub
 End Class
