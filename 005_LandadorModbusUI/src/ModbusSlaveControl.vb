@@ -357,6 +357,10 @@ Public Class ModbusSlaveControl
     Private Sub dragDropVar()
         'Determino il target da cui iniziare la modifica
         Dim tgtRow As Integer = grd.MouseRow
+        ' A drop on the header row or below the last row moves nothing, as in GetStartingRow.
+        If tgtRow < grd.Rows.Fixed Then
+            Exit Sub
+        End If
         Dim pastRow As Integer
 
         Dim bit As Integer = -1
@@ -388,13 +392,15 @@ Public Class ModbusSlaveControl
                     End If
 
                 Else
-                    ' A non-bit variable takes NumElements registers, plus one if bits were
+                    ' A non-bit variable takes NumElements registers, plus one if moved bits were
                     ' pending. For example, 3 bits then a 2-register variable give an offset of 3.
+                    ' The bit of the drop row alone adds none, since the variable takes that register.
                     offsetItSet = False
                     offset += var.NumElements
-                    If bit > 0 Then
+                    If bit > 0 AndAlso selVars.Count > 1 Then
                         offset += 1
                     End If
+                    bit = 0
                 End If
             End If
         Next
@@ -421,6 +427,8 @@ Public Class ModbusSlaveControl
         Loop Until pastRow = grd.Rows.Count OrElse CShort(grd.GetUserData(pastRow, 0)) >= addressBase + offset
 
         'Applicazione spostamento
+        ' The moved bits start again from the bit of the drop row.
+        bit = bitTmp
         For Each var As Variable In selVars
                 Dim m As Mapping.Mapping = mDictionaryVars(var)
                 Dim dataType As ModbusSlaveDataType = var.DataType
@@ -430,6 +438,7 @@ Public Class ModbusSlaveControl
                 If blkBitStarted AndAlso dataType <> ModbusSlaveDataType.TYPE_BOOLEAN Then
                     bit = 0
                     addressBase += 1US
+                    blkBitStarted = False
                 End If
             With var
                 .AddressBase1 = addressBase
@@ -442,6 +451,7 @@ Public Class ModbusSlaveControl
                     If bit = 16 Then
                         bit = 0
                         addressBase += 1US
+                        blkBitStarted = False
                     Else
                         blkBitStarted = True
                     End If
