@@ -13,7 +13,7 @@ namespace it.dratefen.logimporter
 
         public static void Init()
         {
-            updater = new Updater(ConfigurationManager.AppSettings["UpdateURL"] ?? "http://updates.example/Software/LOG-IMPORTER/li_ver.xml", "/li/version", "/li/url", "li_setup.exe");
+            updater = new Updater(ConfigurationManager.AppSettings["UpdateURL"] ?? "https://updates.example/Software/LOG-IMPORTER/li_ver.xml", "/li/version", "/li/url", "li_setup.exe");
             updater.OnUpdateAvailable += OnUpdateAvailableHandler;
             updater.OnUpdateDownloaded += OnUpdateDownloaded;
         }

@@ -20,7 +20,8 @@ namespace it.dratefen.updater
     }
 
     /// <summary>
-    /// Reads the version and the setup URL from an XML file at url, at the XPaths given; Download saves the setup to the temp folder.
+    /// Reads the version and the setup URL from an XML file at url, at the XPaths given; Download saves the setup to the temp folder,
+    /// only from an https setup URL (else it reports an error and downloads nothing).
     /// Both events are raised on the caller's synchronization context.
     /// </summary>
     public class Updater
@@ -61,6 +62,12 @@ namespace it.dratefen.updater
         public void Download()
         {
             string exe = Path.Combine(Path.GetTempPath(), setupName);
+            if (new Uri(setupUrl).Scheme != Uri.UriSchemeHttps)
+            {
+                // A setup over plain http could be swapped on the way: it is neither downloaded nor run.
+                OnUpdateDownloaded?.Invoke(this, new OnUpdateDownloadCompleteHandlerEventArgs { Error = true, Exe = exe });
+                return;
+            }
             WebClient client = new WebClient();
             client.DownloadFileCompleted += (s, e) =>
             {

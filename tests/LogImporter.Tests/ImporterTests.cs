@@ -143,9 +143,9 @@ public class ImporterTests : IDisposable
         Assert.Empty(Directory.GetFiles(destination, "*.sqlite"));
     }
 
-    // The start checks the UpdateURL of App.config quietly and logs the answer; a newer version's setup downloads.
+    // The start checks the UpdateURL of App.config quietly and logs the answer; a newer version's setup over plain http is refused.
     [Fact]
-    public void StartChecksForUpdatesAndUpdaterDownloadsSetup()
+    public void StartChecksForUpdatesAndUpdaterRefusesPlainHttpSetup()
     {
         string url = "http://127.0.0.1:16420/";
         string served = "1.0.0.0";
@@ -188,10 +188,11 @@ public class ImporterTests : IDisposable
             Assert.True(newer.Available);
             Assert.Equal(new Version(2, 1, 0, 0), newer.Version);
 
+            File.Delete(Path.Combine(Path.GetTempPath(), "li_test_setup.exe"));
             updater.Download();
             Assert.True(downloads.TryTake(out OnUpdateDownloadCompleteHandlerEventArgs setup, 20000));
-            Assert.False(setup.Error);
-            Assert.Equal("SETUP", File.ReadAllText(setup.Exe));
+            Assert.True(setup.Error);
+            Assert.False(File.Exists(setup.Exe));
         }
         finally
         {
