@@ -290,6 +290,8 @@ namespace it.dratefen.logimporter.csv
                         Thread.Sleep(5);
                         Logger.Error(string.Format("ERROR RECORD {0}", values.Count + 1));
                         Logger.Error(ex);
+                        // A failed record fails the whole file: nothing is written and the source goes to the errors folder.
+                        throw;
                     }
                 }
             }

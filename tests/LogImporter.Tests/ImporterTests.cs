@@ -143,6 +143,16 @@ public class ImporterTests : IDisposable
         Assert.Empty(Directory.GetFiles(destination, "*.sqlite"));
     }
 
+    // A log whose rows fail (two columns of one name) is not taken as imported: it goes to err/, as a file that fails whole.
+    [Fact]
+    public void MovesFileWithFailedRecordsToErrors()
+    {
+        WriteLog(Path.Combine(root, "in"), LogName, "INDEX;TIME;T1;T1\n1;2024-01-02 10:00:00;21;22\n");
+        Start(new Source { Type = ConfigurationSource.DIRCTORY, Path = Path.Combine(root, "in") });
+        WaitFor(() => Directory.GetFiles(destination, LogName, SearchOption.AllDirectories).Any());
+        Assert.True(File.Exists(Path.Combine(destination, "err", LogName)));
+    }
+
     // The start checks the UpdateURL of App.config quietly and logs the answer; a newer version's setup over plain http is refused.
     [Fact]
     public void StartChecksForUpdatesAndUpdaterRefusesPlainHttpSetup()
