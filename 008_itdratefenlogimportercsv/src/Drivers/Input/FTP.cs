@@ -96,6 +96,7 @@ namespace it.dratefen.logimporter.csv.Drivers.Input
             int cnt = 0;
             List<string> deleterFiles = new List<string>();
             string tmp_path = Path.Combine(config.Destination, "tmp");
+            string tmp_file = null;
             Logger.Info(String.Format("FOUND {0} FILES, DOWNLOADING...", files.Count));
             try
             {
@@ -109,11 +110,13 @@ namespace it.dratefen.logimporter.csv.Drivers.Input
                     string filename = fp[fp.Length - 1];
 
                     // Create truncates any existing same-named file before writing.
+                    tmp_file = Path.Combine(tmp_path, filename);
                     using (st)
-                    using (var fileStream = new FileStream(Path.Combine(tmp_path, filename), FileMode.Create))
+                    using (var fileStream = new FileStream(tmp_file, FileMode.Create))
                     {
                         st.CopyTo(fileStream);
                     }
+                    tmp_file = null;
                     deleterFiles.Add(file);
                     conn.Delete((FtpPath)file, false);
                     cnt++;
@@ -128,6 +131,9 @@ namespace it.dratefen.logimporter.csv.Drivers.Input
             catch (Exception ex)
             {
                 Logger.Error(ex);
+                // A download cut short leaves no half file in tmp to be imported; the server keeps it for the next run.
+                if (tmp_file != null)
+                    File.Delete(tmp_file);
             }
             
             return deleterFiles;
