@@ -308,7 +308,8 @@ Namespace Drawing
 
         Dim b As New SolidBrush(color)
         Dim size As SizeF = g.MeasureString(text, font)
-        Dim fmt As StringFormat = StringFormat.GenericTypographic
+        ' A copy, since GenericTypographic is shared by every caller in the process.
+        Dim fmt As New StringFormat(StringFormat.GenericTypographic)
         fmt.Trimming = StringTrimming.Word
         ' LineLimit shows only lines that fit whole in the layout box, and Word trimming cuts at a
         ' word boundary.
@@ -352,6 +353,7 @@ Namespace Drawing
         Dim rxt As Rectangle = New Rectangle(r.Left + padding.Left, r.Top + padding.Top, r.Width - padding.Left - padding.Right, r.Height - padding.Top - padding.Bottom)
         g.DrawString(text, font, b, rxt, fmt)
         b.Dispose()
+        fmt.Dispose()
       End If
     End Sub
 
