@@ -189,4 +189,16 @@ Public Class ModbusSlaveTests
         mSlave.SimulationUpdate()
         Assert.Equal(New Byte() {1, 3, 2, 0, 5}, mMaster.Request(1, 3, 0, 0, 0, 1))
     End Sub
+
+    <Theory>
+    <InlineData(ConnectionType.TCP)>
+    <InlineData(ConnectionType.UDP)>
+    <InlineData(ConnectionType.Serial)>
+    Public Sub AnswersAgainAfterARequestThatFails(type As ConnectionType)
+        Start(type)
+        Area(DataModel.HoldingRegisters).Int16(0) = 5
+        ' A write of two registers with its byte count (4) but no data gets no reply.
+        Record.Exception(Sub() mMaster.Request(1, 16, 0, 0, 0, 2, 4))
+        Assert.Equal(New Byte() {1, 3, 2, 0, 5}, mMaster.Request(1, 3, 0, 0, 0, 1))
+    End Sub
 End Class

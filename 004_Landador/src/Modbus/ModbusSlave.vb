@@ -373,16 +373,22 @@ Partial Public Class ModbusSlave
           End Try
 
           While True
+            Try
 
-            Dim client As TCPConnection = New TCPConnection(Nothing, mTcpListener.AcceptTcpClient(), 300)
-            OnLogInfo("Master Modbus Connected: " & client.Client.Client.RemoteEndPoint.ToString())
-            mClients.Add(client)
-            AddHandler client.DataReceived, AddressOf mConn_DataReceived
-            AddHandler client.Disconnected, AddressOf mConn_Disconnected
-            AddHandler client.Error, AddressOf mConn_Error
-            ' Each client has one outstanding read. mConn_DataReceived re-arms it after handling
-            ' every request.
-            client.Receive()
+              Dim client As TCPConnection = New TCPConnection(Nothing, mTcpListener.AcceptTcpClient(), 300)
+              OnLogInfo("Master Modbus Connected: " & client.Client.Client.RemoteEndPoint.ToString())
+              mClients.Add(client)
+              AddHandler client.DataReceived, AddressOf mConn_DataReceived
+              AddHandler client.Disconnected, AddressOf mConn_Disconnected
+              AddHandler client.Error, AddressOf mConn_Error
+              ' Each client has one outstanding read. mConn_DataReceived re-arms it after handling
+              ' every request.
+              client.Receive()
+            Catch ex As Exception When IsConnected
+              ' A master that went away before it was taken in is logged and the next one accepted;
+              ' only Disconnect ends the loop.
+              OnLogException(ex.ToString())
+            End Try
 
           End While
 
@@ -407,13 +413,19 @@ Partial Public Class ModbusSlave
           Dim remoteEndPoint As IPEndPoint = New IPEndPoint(IPAddress.IPv6Any, mLocalPort)
 
           While True
-            Dim b As Byte() = mUdpClient.Receive(remoteEndPoint)
-            Dim r As Byte() = getResponse(b)
-            ' An empty response means the request gets no reply.
-            If r.Length > 0 Then
-              dataLog(r, True, mIsASCII)
-              mUdpClient.Send(r, r.Length, remoteEndPoint)
-            End If
+            Try
+              Dim b As Byte() = mUdpClient.Receive(remoteEndPoint)
+              Dim r As Byte() = getResponse(b)
+              ' An empty response means the request gets no reply.
+              If r.Length > 0 Then
+                dataLog(r, True, mIsASCII)
+                mUdpClient.Send(r, r.Length, remoteEndPoint)
+              End If
+            Catch ex As Exception When IsConnected
+              ' A request that fails, or a reset that Receive reports after a master went away, is
+              ' logged and the next datagram read; only Disconnect ends the loop.
+              OnLogException(ex.ToString())
+            End Try
 
           End While
         Case ConnectionType.Serial
@@ -591,6 +603,12 @@ Partial Public Class ModbusSlave
     Catch ex As Exception
 
       OnLogException(ex.ToString())
+      ' A request that fails is logged, and the link reads the next one as after a reply.
+      If mConnectionType = ConnectionType.TCP Then
+        CType(sender, TCPConnection).Receive()
+      Else
+        mCOM.Receive()
+      End If
     End Try
   End Sub
 
