@@ -201,4 +201,26 @@ Public Class ModbusSlaveTests
         Record.Exception(Sub() mMaster.Request(1, 16, 0, 0, 0, 2, 4))
         Assert.Equal(New Byte() {1, 3, 2, 0, 5}, mMaster.Request(1, 3, 0, 0, 0, 1))
     End Sub
+
+    <Fact>
+    Public Sub TcpAcceptsAndStopsAfterMastersThatReset()
+        Start(ConnectionType.TCP)
+        ' Masters that connect and go away at once, with a reset.
+        For i = 1 To 20
+            Using c As New TcpClient("127.0.0.1", mSlave.LocalPort)
+                c.LingerState = New LingerOption(True, 0)
+            End Using
+        Next
+        mMaster.Dispose()
+        mMaster = ModbusMaster.Tcp(mSlave.LocalPort)
+        Assert.Equal(New Byte() {1, 3, 2, 0, 0}, mMaster.Request(1, 3, 0, 0, 0, 1))
+        ' Those that were taken in are dropped, leaving the one master.
+        Dim t0 = DateTime.Now
+        While mSlave.ClientNumber > 1 AndAlso (DateTime.Now - t0).TotalSeconds < 5
+            Thread.Sleep(50)
+        End While
+        Assert.Equal(1, mSlave.ClientNumber)
+        mSlaves.DisconnectAll()
+        Assert.False(mSlave.IsConnected)
+    End Sub
 End Class

@@ -474,9 +474,14 @@ Partial Public Class ModbusSlave
 
       Dim conn As TCPConnection = CType(sender, TCPConnection)
       OnLogError(e.Message)
-      If conn.Client IsNot Nothing AndAlso conn.Client.Client.RemoteEndPoint IsNot Nothing Then
-        OnLogInfo("Master Modbus Disconnected: " & conn.Client.Client.RemoteEndPoint.ToString())
-      End If
+      ' The end point of a master that reset the connection can no longer be read; the
+      ' connection is still closed and dropped.
+      Try
+        If conn.Client IsNot Nothing AndAlso conn.Client.Client.RemoteEndPoint IsNot Nothing Then
+          OnLogInfo("Master Modbus Disconnected: " & conn.Client.Client.RemoteEndPoint.ToString())
+        End If
+      Catch ex As SocketException
+      End Try
 
       conn.Close()
       RemoveHandler conn.DataReceived, AddressOf mConn_DataReceived
@@ -740,7 +745,11 @@ Partial Public Class ModbusSlave
       Case ConnectionType.TCP
 
         For Each client As TCPConnection In mClients
-          OnLogInfo("Master Modbus Disconnected: " & client.Client.Client.RemoteEndPoint.ToString())
+          ' As in mConn_Error, a master that reset the connection is closed without its end point.
+          Try
+            OnLogInfo("Master Modbus Disconnected: " & client.Client.Client.RemoteEndPoint.ToString())
+          Catch ex As SocketException
+          End Try
           RemoveHandler client.DataReceived, AddressOf mConn_DataReceived
           RemoveHandler client.Disconnected, AddressOf mConn_Disconnected
           RemoveHandler client.Error, AddressOf mConn_Error
