@@ -1,3 +1,4 @@
+Imports System.ComponentModel
 Imports System.Diagnostics
 Imports System.IO
 Imports System.Net
@@ -223,4 +224,48 @@ Public Class ModbusSlaveTests
         mSlaves.DisconnectAll()
         Assert.False(mSlave.IsConnected)
     End Sub
+
+    <Fact>
+    Public Sub TargetIsHandedOnlyEventsWithHandlers()
+        ' The collection has Log and ConnectedChanged handlers, the slave none.
+        Dim target As New Target
+        mSlave.Target = target
+        Start(ConnectionType.TCP)
+        Assert.Equal(New Byte() {1, 3, 2, 0, 0}, mMaster.Request(1, 3, 0, 0, 0, 1))
+        SyncLock mLog
+            Assert.Contains("Slave S1: <= 00-01-00-00-00-06-01-03-00-00-00-01", mLog)
+        End SyncLock
+        SyncLock target.Handed
+            Assert.DoesNotContain(Nothing, target.Handed)
+        End SyncLock
+    End Sub
+
+    ''' <summary>Stands in for a window as Target: keeps what it is handed and runs it at once.</summary>
+    Private Class Target
+        Implements ISynchronizeInvoke
+
+        Public ReadOnly Handed As New List(Of [Delegate])
+
+        Public Function BeginInvoke(method As [Delegate], args() As Object) As IAsyncResult Implements ISynchronizeInvoke.BeginInvoke
+            SyncLock Handed
+                Handed.Add(method)
+            End SyncLock
+            If method IsNot Nothing Then method.DynamicInvoke(args)
+            Return Nothing
+        End Function
+
+        Public Function EndInvoke(result As IAsyncResult) As Object Implements ISynchronizeInvoke.EndInvoke
+            Return Nothing
+        End Function
+
+        Public Function Invoke(method As [Delegate], args() As Object) As Object Implements ISynchronizeInvoke.Invoke
+            Return BeginInvoke(method, args)
+        End Function
+
+        Public ReadOnly Property InvokeRequired As Boolean Implements ISynchronizeInvoke.InvokeRequired
+            Get
+                Return False
+            End Get
+        End Property
+    End Class
 End Class

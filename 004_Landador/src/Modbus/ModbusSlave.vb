@@ -67,7 +67,7 @@ Partial Public Class ModbusSlave
     ' synchronously.
     If mTarget Is Nothing Then
       RaiseEvent Log(Me, tmp)
-    Else
+    ElseIf LogEvent IsNot Nothing Then
       mTarget.BeginInvoke(LogEvent, New Object() {Me, tmp})
     End If
 
@@ -112,7 +112,7 @@ Partial Public Class ModbusSlave
 
     If mTarget Is Nothing Then
       RaiseEvent ConnectedChanged(Me, e)
-    Else
+    ElseIf ConnectedChangedEvent IsNot Nothing Then
       mTarget.BeginInvoke(ConnectedChangedEvent, New Object() {Me, e})
     End If
 

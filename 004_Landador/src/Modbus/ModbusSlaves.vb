@@ -15,7 +15,7 @@ Namespace Modbus
             ' Without a target, handlers run on the calling thread before this method returns.
             If modbusSlave.Target Is Nothing Then
                 RaiseEvent Log(modbusSlave, e)
-            Else
+            ElseIf LogEvent IsNot Nothing Then
                 ' With a target, the event's delegate is queued on the target's thread and not
                 ' awaited, so handlers run there after this method returns.
                 modbusSlave.Target.BeginInvoke(LogEvent, New Object() {modbusSlave, e})
@@ -26,7 +26,7 @@ Namespace Modbus
             Dim e = EventArgs.Empty
             If modbusSlave.Target Is Nothing Then
                 RaiseEvent ConnectedChanged(modbusSlave, e)
-            Else
+            ElseIf ConnectedChangedEvent IsNot Nothing Then
                 modbusSlave.Target.BeginInvoke(ConnectedChangedEvent, New Object() {modbusSlave, e})
             End If
         End Sub
