@@ -180,8 +180,11 @@ Public Class TrendTests
         File.Delete(layout)
     End Sub
 
-    <Fact>
-    Public Sub Export2OfAllChannelsAveragesTheRowsBeforeTheMoment()
+    ''' <summary>
+    ''' Exports the average of every channel over the minute before 10:30 with the Export... dialog
+    ''' and returns the CSV file written.
+    ''' </summary>
+    Private Function Esporta2MediaTutti() As String
         modMain.Setting = New Settings
         Using f As New frmEsporta(mTrend)
             f.dtpMomento.Value = T0.AddMinutes(30)
@@ -193,8 +196,13 @@ Public Class TrendTests
             Rispondi(Of Form)(Sub(m) m.Close())
             f.btnEsporta.PerformClick()
         End Using
+        Return Path.Combine(Path.GetDirectoryName(mFile), Path.GetFileNameWithoutExtension(mFile) & "_2_1.csv")
+    End Function
+
+    <Fact>
+    Public Sub Export2OfAllChannelsAveragesTheRowsBeforeTheMoment()
+        Dim csv = Esporta2MediaTutti()
         ' Rows strictly between 10:29:00 and 10:30:00 are 175 to 179; T1 and its min and max are the row number, P1 is 50.
-        Dim csv = Path.Combine(Path.GetDirectoryName(mFile), Path.GetFileNameWithoutExtension(mFile) & "_2_1.csv")
         Assert.Equal({"TimeStamp;P1;P1_Max;P1_Min;T1;T1_Max;T1_Min", T0.AddSeconds(1790).ToString & ";50;50;50;177;177;177"}, File.ReadAllLines(csv))
         File.Delete(csv)
     End Sub
@@ -205,19 +213,8 @@ Public Class TrendTests
             db.Open()
             cmd.ExecuteNonQuery()
         End Using
-        modMain.Setting = New Settings
-        Using f As New frmEsporta(mTrend)
-            f.dtpMomento.Value = T0.AddMinutes(30)
-            f.nudPrima.Value = 1
-            f.nudDopo.Value = 0
-            f.chkMedia.Checked = True
-            f.chkTutti.Checked = True
-            f.Show()
-            Rispondi(Of Form)(Sub(m) m.Close())
-            f.btnEsporta.PerformClick()
-        End Using
+        Dim csv = Esporta2MediaTutti()
         ' T1 is null in row 177: its average is that of rows 175, 176, 178 and 179.
-        Dim csv = Path.Combine(Path.GetDirectoryName(mFile), Path.GetFileNameWithoutExtension(mFile) & "_2_1.csv")
         Assert.Equal({"TimeStamp;P1;P1_Max;P1_Min;T1;T1_Max;T1_Min", T0.AddSeconds(1790).ToString & ";50;50;50;177;177;177"}, File.ReadAllLines(csv))
         File.Delete(csv)
     End Sub
