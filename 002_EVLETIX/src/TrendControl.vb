@@ -1868,7 +1868,8 @@ Public Class TrendControl
         Else
             For i = 0 To dati.Length - 1
                 If dati(i) <> hole Then
-                    ret(i) = 100 * (dati(i) - min) / (max - min)
+                    ' A constant signal (max = min) maps to 0 instead of 0 / 0.
+                    ret(i) = 100 * (dati(i) - min) / If(max = min, 1, max - min)
                 Else
                     ret(i) = dati(i)
                 End If

@@ -98,6 +98,14 @@ Public Class TrendTests
         Assert.Equal(mTrend.Chart.ChartGroups(0).ChartData.Hole, CType(serie.Y.CopyDataOut(GetType(Double)), Double()).Last)
     End Sub
 
+    <Fact>
+    Public Sub MaxMinOfAConstantChannelPutsItsPenAtZero()
+        Penna.SetCanale("P1")
+        mTrend.cmbNormalizzazione.SelectedIndex = 1
+        Dim serie = mTrend.Chart.ChartGroups(0).ChartData.SeriesList(0)
+        Assert.All(CType(serie.Y.CopyDataOut(GetType(Double)), Double()), Sub(v) Assert.Equal(0.0, v))
+    End Sub
+
     ''' <summary>The chart as the mouse reaches it, at a point on the screen.</summary>
     Private Sub Mouse(ByVal evento As String, ByVal tasto As MouseButtons, ByVal schermo As Drawing.Point)
         Cursor.Position = schermo
