@@ -1322,8 +1322,9 @@ Public Class TrendControl
 
 #Region " ctlPenna "
     ''' <summary>
-    ''' Reloads data for the whole selection but redraws only the pen that changed. Ignored while
-    ''' mUpdateCtl is set.
+    ''' Reloads data for the whole selection and redraws every checked pen on times rebuilt for the
+    ''' current range, which may have changed without a redraw while automatic update is off.
+    ''' Ignored while mUpdateCtl is set.
     ''' </summary>
     Private Sub ctlPenna_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         If Me.DesignMode Then Exit Sub
@@ -1343,7 +1344,7 @@ Public Class TrendControl
                 pd.Serie.Label = p.Canale
                 pd.Serie.TooltipText = dataSeriesTooltipText
                 'aggiorna grafico chiede l'aggiornamento del colore penna e ricalcola il grafico a schermo
-                aggiornaGrafico(p.Index)
+                aggiornaGrafico(rbLineaCont.Checked)
 
 
                 If pd.Serie.PointData.Length > 0 Then

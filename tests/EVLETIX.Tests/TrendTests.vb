@@ -106,6 +106,17 @@ Public Class TrendTests
         Assert.All(CType(serie.Y.CopyDataOut(GetType(Double)), Double()), Sub(v) Assert.Equal(0.0, v))
     End Sub
 
+    <Fact>
+    Public Sub AChannelChosenAfterARangeChangeWithoutAutoUpdateGetsTheTimesOfItsValues()
+        mTrend.chkAggiornamentoAuto.Checked = False
+        CType(GetType(TrendControl).GetProperty("dtpDateStart", Privato).GetValue(mTrend), DateTimePicker).Value = T0.AddMinutes(30)
+        Penna.SetCanale("T1")
+        Dim serie = mTrend.Chart.ChartGroups(0).ChartData.SeriesList(0)
+        Dim tempi = CType(serie.X.CopyDataOut(GetType(Date)), Date())
+        Assert.Equal(CType(serie.Y.CopyDataOut(GetType(Double)), Double()).Length, tempi.Length)
+        Assert.Equal(T0.AddMinutes(30), tempi(0))
+    End Sub
+
     ''' <summary>The chart as the mouse reaches it, at a point on the screen.</summary>
     Private Sub Mouse(ByVal evento As String, ByVal tasto As MouseButtons, ByVal schermo As Drawing.Point)
         Cursor.Position = schermo
