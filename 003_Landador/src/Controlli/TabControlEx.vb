@@ -745,7 +745,9 @@ Namespace Controlli
         Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
             ' Key values 37 to 40 are Left, Up, Right and Down. Alt+arrow wraps at both ends. A
             ' disabled target is refused by OnSelecting instead of being skipped.
-            If e.Alt AndAlso e.KeyValue >= 37 AndAlso e.KeyValue <= 40 Then
+            ' With no page selected, Left and Up take the last page and Right and Down the first; a
+            ' control with no pages lets the keys pass.
+            If e.Alt AndAlso TabCount > 0 AndAlso e.KeyValue >= 37 AndAlso e.KeyValue <= 40 Then
                 ' Handle alt left/right/up/down
                 Dim index As Integer
                 Dim e2 As TabControlCancelEventArgs
@@ -755,7 +757,7 @@ Namespace Controlli
 
                 If e.KeyCode = Keys.Left OrElse e.KeyCode = Keys.Up Then
                     ' move to the left
-                    If index = 0 Then
+                    If index <= 0 Then
                         index = TabCount - 1
                     Else
                         index -= 1
