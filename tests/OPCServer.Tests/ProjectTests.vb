@@ -180,13 +180,18 @@ Public Class ProjectTests
         Assert.Equal("T1(F1)", Albero())
     End Sub
 
-    <Fact>
-    Public Sub DeletingTheSelectedDeviceLeavesItsConnectionInTheGrids()
+    ''' <summary>Opens, from the recent list, a saved project whose connection Bus holds devices F1 and F2.</summary>
+    Private Sub ApriBusConF1F2()
         mApp.Progetto.Connessioni.Add(New Connessione With {.Name = "Bus"})
         For Each n In {"F1", "F2"}
             mApp.Progetto.Connessioni(0).Dispositivi.Add(New Dispositivo With {.Name = n})
         Next
         ApriDaRecenti(SalvaProgetto())
+    End Sub
+
+    <Fact>
+    Public Sub DeletingTheSelectedDeviceLeavesItsConnectionInTheGrids()
+        ApriBusConF1F2()
         mMain.ActiveControl = mMain.TV
         mMain.TV.SelectedNode = mMain.TV.Nodes(0).Nodes(1)
 
@@ -200,11 +205,7 @@ Public Class ProjectTests
 
     <Fact>
     Public Sub VariableRowPastTheShorterListStopsOnItsLastRow()
-        mApp.Progetto.Connessioni.Add(New Connessione With {.Name = "Bus"})
-        For Each n In {"F1", "F2"}
-            mApp.Progetto.Connessioni(0).Dispositivi.Add(New Dispositivo With {.Name = n})
-        Next
-        ApriDaRecenti(SalvaProgetto())
+        ApriBusConF1F2()
         mMain.TabControl.SelectedTab = mMain.tpVariabili
         mMain.TV.SelectedNode = mMain.TV.Nodes(0)
         mMain.grdVariabili.Row = 1 + 16 + 15
