@@ -65,27 +65,35 @@ Public Class FtpTests
             End Sub)
     End Sub
 
-    <Fact>
-    Public Sub DownloadReplacesALongerLocalFile()
+    ''' <summary>
+    ''' Runs body, as WithServer does, with a passive-mode client of that server, and logs it out after.
+    ''' </summary>
+    Private Shared Sub WithPassiveClient(body As Action(Of ClientFTP, String, String))
         WithServer(
             Sub(root, data, port)
                 Dim ftp As New ClientFTP("127.0.0.1", "/data", "anonymous", "test", port) With {.Timeout = 5000, .PassiveMode = True}
-                Dim local As String = Path.Combine(root, "copy.log")
-                IO.File.WriteAllText(local, "speed=900, an older and longer log")
-                ftp.DownloadFile("fan 1.log", local)
-                Assert.Equal("speed=1200", IO.File.ReadAllText(local))
+                body(ftp, root, data)
                 ftp.Logout()
             End Sub)
     End Sub
 
     <Fact>
+    Public Sub DownloadReplacesALongerLocalFile()
+        WithPassiveClient(
+            Sub(ftp, root, data)
+                Dim local As String = Path.Combine(root, "copy.log")
+                IO.File.WriteAllText(local, "speed=900, an older and longer log")
+                ftp.DownloadFile("fan 1.log", local)
+                Assert.Equal("speed=1200", IO.File.ReadAllText(local))
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub UploadOfAMissingLocalFileKeepsTheRemoteFile()
-        WithServer(
-            Sub(root, data, port)
-                Dim ftp As New ClientFTP("127.0.0.1", "/data", "anonymous", "test", port) With {.Timeout = 5000, .PassiveMode = True}
+        WithPassiveClient(
+            Sub(ftp, root, data)
                 Assert.Throws(Of IOException)(Sub() ftp.UploadFile(Path.Combine(root, "fan 1.log")))
                 Assert.Equal("speed=1200", IO.File.ReadAllText(Path.Combine(data, "fan 1.log")))
-                ftp.Logout()
             End Sub)
     End Sub
 End Class
